@@ -1,0 +1,4 @@
+Partial Class BulkXmlImportForm
+    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+
+End Class

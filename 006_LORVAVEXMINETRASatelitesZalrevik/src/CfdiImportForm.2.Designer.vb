@@ -1,0 +1,52 @@
+Partial Class CfdiImportForm
+    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+
+    Friend WithEvents RibbonPage1 As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RibbonPageGroup1 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents SplitContainerControl1 As DevExpress.XtraEditors.SplitContainerControl
+    Friend WithEvents LabelControl2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents SearchSimpleButton As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents AnioSpinEdit As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents MonthComboBoxEdit As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents ExpandBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ColapsBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup2 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents ImportGrid2Control1 As DevExpress.XtraGrid.GridControl
+    Friend WithEvents IdGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents OrigenGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents SerieGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents FolioGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents FechaTimbradoGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RFCEmisorGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RFCReceptorGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents TotalGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents AgrupacionGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents AgrupacionRepositoryItemLookUpEdit As DevExpress.XtraEditors.Repository.RepositoryItemLookUpEdit
+    Friend WithEvents TipoComprobanteGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RazonSocialEmisorGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RazonSocialReceptorGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents UUIDGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents SubTotalGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents IvaGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RPTRepositoryItemLookUpEdit As DevExpress.XtraEditors.Repository.RepositoryItemLookUpEdit
+    Friend WithEvents VerXMLBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents VerPdfBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents VerPrintFormatBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents LargeImageCollection As DevExpress.Utils.ImageCollection
+    Friend WithEvents MonedaGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents AgrupacionBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ToolsRibbonPageGroup As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents CambiarañoBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ReportsBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents FiltrarBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents SearchBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ExportExcelBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents PrintPreviewBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents IsCancelledGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents IsCancelledRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents DownloadXMLBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents DownloadPDFBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents SeleccionarSINFBarButtonItem As DevExpress.XtraBars.BarButtonItem
+End Class

@@ -1,0 +1,67 @@
+Partial Class CfdiImportForm2
+    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+
+    Friend WithEvents RibbonPage1 As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RibbonPageGroup2 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonPageGroup3 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents SearchBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents PreviewBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ExcelBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents LargeImageCollection As DevExpress.Utils.ImageCollection
+    Friend WithEvents LayoutControl1 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents ValidatedFilesGridControl As DevExpress.XtraGrid.GridControl
+    Friend WithEvents ValidateFiles1GridView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents FileNameGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumnIsValid As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents IsValidRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents GridColumnResult As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents ResultMessageRepositoryItemMemoEdit As DevExpress.XtraEditors.Repository.RepositoryItemMemoEdit
+    Friend WithEvents InvoiceDateGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents EmisorRFCGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents ReceptorRFCGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents SerieGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents FolioGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents TotalAmountGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents SubTotalGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents NumEmpleadoGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemHyperLinkEdit2 As DevExpress.XtraEditors.Repository.RepositoryItemHyperLinkEdit
+    Friend WithEvents CFDStructRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents OriginalStringRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents CertificateRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents FoliosRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents DigitalSealRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents BasicContentRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents ImportedRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents LayoutControlGroup1 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem1 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents IvaGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents LayoutControlItem7 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents FiniTextEdit As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents FfinTextEdit As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents LayoutControlItem8 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents RetencionesGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GroupControl1 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents LayoutControlItem9 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ChkEValidaEstatusSAT As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents EmptySpaceItem1 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents EmptySpaceItem2 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents LayoutControlItem11 As DevExpress.XtraLayout.LayoutControlItem
+
+    Private WithEvents SplashScreenManager2 As DevExpress.XtraSplashScreen.SplashScreenManager
+    Friend WithEvents RFCTextEdit As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents LayoutControlItem10 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents TipoDocumentoLookUpEdit As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents LayoutControlItem12 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ProdTrabajadorCheckEdit As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ProdProveedorCheckEdit As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ProductoCheckEdit As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents TrabajadorCheckEdit As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ProveedorCheckEdit As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ClienteCheckEdit As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents QueryTimer As System.Windows.Forms.Timer
+    Friend WithEvents RibbonPageGroup1 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents WSBarButtonItem As DevExpress.XtraBars.BarButtonItem
+End Class

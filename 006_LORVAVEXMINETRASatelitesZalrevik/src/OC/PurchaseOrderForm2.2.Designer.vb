@@ -1,0 +1,69 @@
+Namespace OC
+Partial Public Class PurchaseOrderForm2
+    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+
+    Friend WithEvents BarButtonItemGuardar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageHerramientas As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RibbonPageGroupOpciones As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents LayoutControl1 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents TextEditProveedor As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditOC As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditTipo As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Root As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem1 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem3 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem4 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem5 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem7 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem8 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem9 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents TextEditRetIvaArren As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditRetFletes As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditRetISR As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditRetIVA As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditTotalGen As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditTotalIESP As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditTotalIVA As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditTotalDesc As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditSubtotal As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents LayoutControlItem10 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem11 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem12 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem13 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem14 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem15 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem16 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem17 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem18 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents TextEditGranTotal As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditRetISRArren As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents GridControlProd As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GridViewProd As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents LayoutControlItem19 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents EmptySpaceItem1 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents LayoutControlItem20 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem21 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents CheckEditMultiple As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents LayoutControlItem22 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents GridColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn2 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn3 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn4 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn5 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn6 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn7 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn8 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn9 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents TextEditJustificacion As DevExpress.XtraEditors.MemoEdit
+    Friend WithEvents TextEditContrato As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents TextEditGastos As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents TextEditCentros As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents TextEditCveProv As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents BarButtonItemAdjuntar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents TextEditMoneda As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditTipoCambio As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents LayoutControlItem6 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem23 As DevExpress.XtraLayout.LayoutControlItem
+End Class
+End Namespace

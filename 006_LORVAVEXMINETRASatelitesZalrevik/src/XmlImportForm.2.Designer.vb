@@ -1,0 +1,57 @@
+Partial Class XmlImportForm
+    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+
+    Friend WithEvents RibbonPage1 As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RibbonPageGroup2 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents ImportXMLBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup3 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents SearchBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents PreviewBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ExcelBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents LargeImageCollection As DevExpress.Utils.ImageCollection
+    Friend WithEvents DirectoryBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents LayoutControl1 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents ValidatedFilesGridControl As DevExpress.XtraGrid.GridControl
+    Friend WithEvents ValidateFiles1GridView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents FileNameGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumnIsValid As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents IsValidRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents GridColumnResult As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents ResultMessageRepositoryItemMemoEdit As DevExpress.XtraEditors.Repository.RepositoryItemMemoEdit
+    Friend WithEvents InvoiceDateGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents EmisorRFCGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents ReceptorRFCGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents SerieGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents FolioGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents TotalAmountGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents SubTotalGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents NumEmpleadoGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemHyperLinkEdit2 As DevExpress.XtraEditors.Repository.RepositoryItemHyperLinkEdit
+    Friend WithEvents CFDStructRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents OriginalStringRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents CertificateRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents FoliosRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents DigitalSealRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents BasicContentRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents ImportedRepositoryItemCheckEdit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents LayoutControlGroup1 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem1 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ImportProcesedPathButtonEdit As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents ImportXmlPathButtonEdit As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents LayoutControlItem2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem3 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem4 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ImportErrorPathButtonEdit As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents FolderBrowserDialog1 As FolderBrowserDialog
+    Friend WithEvents IvaGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents SucursalLookUpEdit As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents SucursalLayoutControlItem As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem5 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem6 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ImportXMLRecibidasEdit As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents ImportXMLRecibosEdit As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents LayoutControlItem7 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents FiniTextEdit As DevExpress.XtraEditors.DateEdit
+End Class
