@@ -1,0 +1,26 @@
+#!/bin/bash
+# Builds everything and runs the tests: starts Xvfb (WinForms tests) and the SQL Server stand-in
+# (loaded with database/*.sql) when they are not running yet, then `dotnet test Zalrevik.sln`.
+set -eo pipefail
+cd "$(dirname "$0")/.."
+ROOT=$PWD
+PORT=${ZALREVIK_SQL_PORT:-14330}
+pids=()
+cleanup() { for p in "${pids[@]}"; do kill "$p" 2>/dev/null || true; done; }
+trap cleanup EXIT
+
+dotnet build stubs/SqlServer/SqlServerStandIn.csproj -c Release -nologo -v q
+if [ -z "$DISPLAY" ]; then
+  export DISPLAY=:97
+  Xvfb $DISPLAY -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 & pids+=($!)
+  sleep 1
+fi
+if [ -z "$ZALREVIK_TEST_SQL" ]; then
+  DATA=$(mktemp -d)
+  dotnet stubs/SqlServer/bin/Release/net10.0/SqlServerStandIn.dll --port $PORT --data "$DATA" --load-dir database > "$DATA/server.log" 2>&1 & pids+=($!)
+  for i in $(seq 1 60); do (echo > /dev/tcp/127.0.0.1/$PORT) 2>/dev/null && break; sleep 0.5; done
+  export ZALREVIK_TEST_SQL="Data Source=127.0.0.1,$PORT;Initial Catalog=ZalrevikTest;User ID=sa;Password=zalrevik;"
+fi
+export MONO_IOMAP=all
+dotnet build Zalrevik.sln -nologo -v q
+dotnet test Zalrevik.sln --no-build -nologo
