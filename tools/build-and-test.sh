@@ -10,6 +10,7 @@ cleanup() { for p in "${pids[@]}"; do kill "$p" 2>/dev/null || true; done; }
 trap cleanup EXIT
 
 dotnet build stubs/SqlServer/SqlServerStandIn.csproj -c Release -nologo -v q
+dotnet build stubs/Services/Services.csproj -c Release -nologo -v q
 if [ -z "$DISPLAY" ]; then
   export DISPLAY=:97
   Xvfb $DISPLAY -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 & pids+=($!)
@@ -20,6 +21,10 @@ if [ -z "$ZALREVIK_TEST_SQL" ]; then
   dotnet stubs/SqlServer/bin/Release/net10.0/SqlServerStandIn.dll --port $PORT --data "$DATA" --load-dir database > "$DATA/server.log" 2>&1 & pids+=($!)
   for i in $(seq 1 60); do (echo > /dev/tcp/127.0.0.1/$PORT) 2>/dev/null && break; sleep 0.5; done
   export ZALREVIK_TEST_SQL="Data Source=127.0.0.1,$PORT;Initial Catalog=ZalrevikTest;User ID=sa;Password=zalrevik;"
+fi
+if ! (echo > /dev/tcp/127.0.0.1/8085) 2>/dev/null; then
+  SDATA=$(mktemp -d)
+  dotnet stubs/Services/bin/Release/net10.0/Services.dll 8085 "$SDATA" > "$SDATA/services.log" 2>&1 & pids+=($!)
 fi
 export MONO_IOMAP=all
 dotnet build Zalrevik.sln -nologo -v q

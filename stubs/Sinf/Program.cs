@@ -1,0 +1,15 @@
+// Stand-in for the external program Sinf.exe (another product, started by the program with Process.Start / Shell):
+// appends the arguments it was started with to Sinf.log beside it and exits 0.
+using System;
+using System.IO;
+
+static class Program
+{
+    static int Main(string[] args)
+    {
+        var dir = Path.GetDirectoryName(typeof(Program).Assembly.Location);
+        File.AppendAllText(Path.Combine(dir, "Sinf.log"),
+            DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "\t" + string.Join(" ", args) + Environment.NewLine);
+        return 0;
+    }
+}
