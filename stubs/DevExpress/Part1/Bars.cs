@@ -84,7 +84,6 @@ namespace DevExpress.XtraBars
         public bool CausesValidation { get; set; }
         public BarManager Manager { get; set; }
         public RibbonControl Ribbon { get; internal set; }
-        public bool AllowHtmlText2 { get; set; }
         public DefaultBoolean AllowHtmlText { get; set; }
         public bool IsVisible => visibility == BarItemVisibility.Always || visibility == BarItemVisibility.OnlyInRuntime;
 
@@ -218,7 +217,6 @@ namespace DevExpress.XtraBars
     public class BarStaticItem : BarItem
     {
         public StringAlignment TextAlignment { get; set; }
-        public bool AutoSize2 { get; set; }
         public BarStaticItemSize AutoSize { get; set; } = BarStaticItemSize.Content;
         public bool ShowImageInToolbar { get; set; } = true;
         public bool AllowRightClickInMenu { get; set; }
@@ -406,8 +404,10 @@ namespace DevExpress.XtraBars
     }
 
     /// <summary>A context menu of bar item links.</summary>
-    public class PopupMenu : Component
+    public class PopupMenu : Component, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         ContextMenuStrip strip;
         public PopupMenu() { ItemLinks = new BarItemLinkCollection(null); }
         public PopupMenu(IContainer container) : this() { container?.Add(this); }
@@ -444,7 +444,6 @@ namespace DevExpress.XtraBars
     public class BarDockControl : Control
     {
         public BarDockControl() { Height = 0; }
-        public bool CausesValidation2 { get; set; }
         public BarManager Manager { get; set; }
     }
 
@@ -558,7 +557,6 @@ namespace DevExpress.XtraBars.Ribbon
         public string Text { get => text; set { text = value ?? ""; Page?.Ribbon?.RequestRebuild(); } }
         public bool Visible { get => visible; set { visible = value; Page?.Ribbon?.RequestRebuild(); } }
         public bool ShowCaptionButton { get; set; }
-        public bool CaptionButtonVisible2 { get; set; }
         public DefaultBoolean CaptionButtonVisible { get; set; }
         public bool AllowTextClipping { get; set; } = true;
         public bool AllowMinimize { get; set; } = true;
@@ -689,6 +687,7 @@ namespace DevExpress.XtraBars.Ribbon
         int initCount;
         bool building;
         RibbonPage selectedPage;
+        int shownHeight;
         public event ItemClickEventHandler ItemClick;
         public event EventHandler SelectedPageChanged;
         public event RibbonPageChangingEventHandler SelectedPageChanging;
@@ -733,14 +732,11 @@ namespace DevExpress.XtraBars.Ribbon
         public int MaxItemId { get; set; }
         public RibbonControlStyle RibbonStyle { get; set; }
         public bool Minimized { get; set; }
-        public bool ShowApplicationButton2 { get; set; }
         public DefaultBoolean ShowApplicationButton { get; set; }
         public bool ShowToolbarCustomizeItem { get; set; }
-        public bool ShowExpandCollapseButton2 { get; set; }
         public DefaultBoolean ShowExpandCollapseButton { get; set; }
         public DefaultBoolean ShowSearchItem { get; set; }
         public bool ShowCategoryInCaption { get; set; } = true;
-        public bool ShowDisplayOptionsMenuButton2 { get; set; }
         public ShowPageHeadersMode ShowPageHeadersMode { get; set; }
         public RibbonQuickAccessToolbarLocation ToolbarLocation { get; set; }
         public bool AllowMinimizeRibbon { get; set; } = true;
@@ -824,6 +820,9 @@ namespace DevExpress.XtraBars.Ribbon
                 }
                 if (keep != null) foreach (TabPage tp in tabs.TabPages) if (tp.Tag == keep) tabs.SelectedTab = tp;
                 tabs.ResumeLayout();
+                // A ribbon without pages (a child form whose commands live elsewhere) takes no room.
+                if (tabs.TabPages.Count == 0) { if (Height > 0) { shownHeight = Height; Height = 0; } }
+                else if (Height == 0) Height = shownHeight > 0 ? shownHeight : 120;
             }
             finally { building = false; }
         }
@@ -870,7 +869,6 @@ namespace DevExpress.XtraBars.Ribbon
         public bool AllowDisplayRibbon { get; set; } = true;
         public bool AllowRibbonFormGlass { get; set; }
         public DefaultBoolean AllowMdiBar { get; set; }
-        public bool RibbonVisibility2 { get; set; }
     }
 }
 

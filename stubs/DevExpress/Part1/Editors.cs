@@ -15,8 +15,10 @@ namespace DevExpress.XtraEditors
 {
     /// <summary>The base of the editors: a Properties object, an EditValue and the events around it.</summary>
     [ToolboxItem(false)]
-    public class BaseEdit : Control
+    public class BaseEdit : Control, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         RepositoryItem properties;
         protected object editValue;
         protected int updating;
@@ -118,7 +120,7 @@ namespace DevExpress.XtraEditors
         public virtual void ClosePopup() { }
         public virtual void RefreshEditValue() { updating++; try { UpdateDisplay(); } finally { updating--; } }
         public void SendKey(object message, KeyEventArgs e) { }
-        new public bool Validate() { var e = new CancelEventArgs(); OnValidating(e); return !e.Cancel; }
+        public bool Validate() { var e = new CancelEventArgs(); OnValidating(e); return !e.Cancel; }
         protected override void OnEnabledChanged(EventArgs e) { base.OnEnabledChanged(e); }
         public override string Text
         {
@@ -223,7 +225,7 @@ namespace DevExpress.XtraEditors
             foreach (EditorButton eb in Properties.Buttons)
             {
                 if (!eb.Visible) continue;
-                var b = new Button { Text = eb.DisplayText, Image = eb.Image, Enabled = eb.Enabled, Width = eb.Width > 0 ? eb.Width : Math.Max(26, TextRenderer.MeasureText(eb.DisplayText, Font).Width + 12), Height = 20, Margin = Padding.Empty, Padding = Padding.Empty, TabStop = false, Tag = eb };
+                var b = new EditorButtonControl { Caption = eb.DisplayText, AccessibleName = eb.DisplayText, Image = eb.Image, Enabled = eb.Enabled, Width = eb.Width > 0 ? eb.Width : Math.Max(26, TextRenderer.MeasureText(eb.DisplayText, Font).Width + 12), Height = 20, Margin = Padding.Empty, Padding = Padding.Empty, TabStop = false, Tag = eb };
                 var button = eb;
                 b.Click += (s, e) => PerformClick(button);
                 buttonPanel.Controls.Add(b);
@@ -241,6 +243,18 @@ namespace DevExpress.XtraEditors
             OnButtonClick(button);
         }
         protected virtual void OnButtonClick(EditorButton button) { }
+    }
+
+    /// <summary>The WinForms button of an EditorButton; draws its caption itself so it fits a 20-pixel editor.</summary>
+    public class EditorButtonControl : Button
+    {
+        public string Caption { get; set; } = "";
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (Image == null && !string.IsNullOrEmpty(Caption))
+                TextRenderer.DrawText(e.Graphics, Caption, Font, ClientRectangle, Enabled ? ForeColor : SystemColors.GrayText, TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter | TextFormatFlags.SingleLine);
+        }
     }
 
     public class HyperLinkEdit : ButtonEdit
@@ -415,6 +429,7 @@ namespace DevExpress.XtraEditors
             if (editValue != null && !(editValue is DBNull))
                 for (int i = 0; i < Combo.Items.Count; i++)
                     if (RepositoryItemLookUpEditBase.KeyEquals(((Entry)Combo.Items[i]).Value, editValue)) { idx = i; break; }
+            if (idx < 0 && editValue != null && !(editValue is DBNull) && Properties.GetRows().Count != Combo.Items.Count) { Rebuild(); return; }
             if (Combo.SelectedIndex != idx) Combo.SelectedIndex = idx;
         }
         public override string Text { get => Combo != null && Combo.SelectedItem != null ? Combo.Text : (Combo != null ? Properties.NullText : base.Text); set => SetText(value); }
@@ -587,6 +602,7 @@ namespace DevExpress.XtraEditors
             var m = p.Mask.EditMask ?? "";
             int dot = m.IndexOf('.');
             if (dot >= 0) return m.Length - dot - 1;
+            if (m.Length > 0 && (m[0] == 'd' || m[0] == 'D' || m.Trim('#', '0', ',').Length == 0)) return 0;
             if (m.Length > 1 && (m[0] == 'n' || m[0] == 'N' || m[0] == 'f' || m[0] == 'F') && int.TryParse(m.Substring(1), out int k)) return k;
             return 2;
         }

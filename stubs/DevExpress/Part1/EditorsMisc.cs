@@ -54,8 +54,10 @@ namespace DevExpress.XtraEditors
     }
 
     /// <summary>A label; Appearance sets its font and colors.</summary>
-    public class LabelControl : Label
+    public class LabelControl : Label, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         LabelAutoSizeMode autoSizeMode;
         public LabelControl()
         {
@@ -74,7 +76,6 @@ namespace DevExpress.XtraEditors
         public ImageAlignToText ImageAlignToText { get; set; }
         public LabelImageOptions ImageOptions { get; } = new LabelImageOptions();
         public DefaultBoolean AllowHtmlString { get; set; }
-        public bool UseMnemonic2 { get; set; }
         public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
         public SuperToolTip SuperTip { get; set; }
         public IStyleController StyleController { get; set; }
@@ -128,8 +129,10 @@ namespace DevExpress.XtraEditors
     public class DropDownButton : SimpleButton { public object DropDownControl { get; set; } }
 
     /// <summary>A group box with a caption.</summary>
-    public class GroupControl : GroupBox
+    public class GroupControl : GroupBox, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         public GroupControl() { AppearanceCaption.Changed += (s, e) => AppearanceCaption.ApplyTo(this); }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
@@ -141,8 +144,10 @@ namespace DevExpress.XtraEditors
     }
     public class GroupCaptionImageOptions { public Image Image { get; set; } }
 
-    public class PanelControl : Panel
+    public class PanelControl : Panel, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         public PanelControl() { Appearance.Changed += (s, e) => Appearance.ApplyTo(this); }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public new DevExpress.XtraEditors.Controls.BorderStyles BorderStyle
@@ -154,16 +159,20 @@ namespace DevExpress.XtraEditors
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
     }
 
-    public class XtraScrollableControl : Panel
+    public class XtraScrollableControl : Panel, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         public XtraScrollableControl() { AutoScroll = true; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
     }
 
     /// <summary>Two panels with a splitter; Horizontal = side by side.</summary>
-    public class SplitContainerControl : SplitContainer
+    public class SplitContainerControl : SplitContainer, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { ApplyPosition(); }
         bool horizontal = true;
         int splitterPosition = -1;
         SplitPanelVisibility visibility;
@@ -203,15 +212,18 @@ namespace DevExpress.XtraEditors
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
     }
 
-    public class ListBoxControl : ListBox
+    public class ListBoxControl : ListBox, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public bool HotTrackItems { get; set; }
     }
-    public class CheckedListBoxControl : CheckedListBox
+    public class CheckedListBoxControl : CheckedListBox, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
-        public bool CheckOnClick2 { get; set; }
     }
 
     /// <summary>Shows a WinForms MessageBox and gives back the button pressed.</summary>

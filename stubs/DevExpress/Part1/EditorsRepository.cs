@@ -277,7 +277,7 @@ namespace DevExpress.XtraEditors.Repository
 
     /// <summary>Settings of an editor (the Properties of a control, or a grid column's ColumnEdit).</summary>
     [ToolboxItem(false)]
-    public class RepositoryItem : Component
+    public class RepositoryItem : Component, ISupportInitialize
     {
         /// <summary>Raised when a setting that changes what the editor shows is set (data source, items, read-only…).</summary>
         public event EventHandler PropertiesChanged;

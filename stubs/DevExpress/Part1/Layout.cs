@@ -41,7 +41,7 @@ namespace DevExpress.XtraLayout
     public class LayoutItemImageOptions { public Image Image { get; set; } }
 
     /// <summary>An element of a layout: position and size in the designed layout, caption, visibility.</summary>
-    public abstract class BaseLayoutItem : Component
+    public abstract class BaseLayoutItem : Component, ISupportInitialize
     {
         public string Name { get; set; } = "";
         public string Text { get; set; } = "";
@@ -78,8 +78,13 @@ namespace DevExpress.XtraLayout
         public void RestoreFromCustomization() { Visibility = LayoutVisibility.Always; }
         public void BeginInit() { }
         public void EndInit() { }
-        /// <summary>Puts the item's controls at rect (in the LayoutControl's client coordinates).</summary>
-        internal abstract void Arrange(Rectangle rect, float sx, float sy, bool visible);
+        /// <summary>Puts the item's controls where map puts its designed rectangle (design: in the root group's coordinates).</summary>
+        internal abstract void Arrange(Rectangle design, Func<Rectangle, Rectangle> map, bool visible);
+        /// <summary>Adds the vertical spans of items that take extra height (tall controls, tall empty space).</summary>
+        internal virtual void CollectStretch(Rectangle design, List<KeyValuePair<int, int>> spans)
+        {
+            if (!IsHidden && design.Height > 40) spans.Add(new KeyValuePair<int, int>(design.Top, design.Bottom));
+        }
     }
 
     /// <summary>An item that holds one control, with its caption label before or above it.</summary>
@@ -95,10 +100,12 @@ namespace DevExpress.XtraLayout
         public DevExpress.Utils.HorzAlignment ControlAlignment { get; set; }
         public bool FillControlToClientArea { get; set; } = true;
 
-        internal override void Arrange(Rectangle r, float sx, float sy, bool visible)
+        internal override void CollectStretch(Rectangle design, List<KeyValuePair<int, int>> spans) { if (control != null) base.CollectStretch(design, spans); }
+        internal override void Arrange(Rectangle design, Func<Rectangle, Rectangle> map, bool visible)
         {
             var owner = Owner;
             if (owner == null) return;
+            var r = map(design);
             bool show = visible && !IsHidden;
             r = new Rectangle(r.X + Padding.Left, r.Y + Padding.Top, Math.Max(0, r.Width - Padding.Width), Math.Max(0, r.Height - Padding.Height));
             Rectangle controlRect = r;
@@ -137,15 +144,17 @@ namespace DevExpress.XtraLayout
     public class EmptySpaceItem : BaseLayoutItem
     {
         public EmptySpaceItem() { TextVisible = false; }
-        internal override void Arrange(Rectangle rect, float sx, float sy, bool visible) { }
+        internal override void Arrange(Rectangle design, Func<Rectangle, Rectangle> map, bool visible) { }
     }
 
     public class SimpleSeparator : BaseLayoutItem
     {
         Label line;
-        internal override void Arrange(Rectangle r, float sx, float sy, bool visible)
+        internal override void CollectStretch(Rectangle design, List<KeyValuePair<int, int>> spans) { }
+        internal override void Arrange(Rectangle design, Func<Rectangle, Rectangle> map, bool visible)
         {
             var owner = Owner; if (owner == null) return;
+            var r = map(design);
             if (line == null) { line = new Label { BorderStyle = BorderStyle.Fixed3D, AutoSize = false }; owner.Controls.Add(line); }
             bool horizontal = r.Width >= r.Height;
             line.Bounds = horizontal ? new Rectangle(r.X, r.Y + r.Height / 2, r.Width, 2) : new Rectangle(r.X + r.Width / 2, r.Y, 2, r.Height);
@@ -156,9 +165,11 @@ namespace DevExpress.XtraLayout
     public class SimpleLabelItem : BaseLayoutItem
     {
         Label label;
-        internal override void Arrange(Rectangle r, float sx, float sy, bool visible)
+        internal override void CollectStretch(Rectangle design, List<KeyValuePair<int, int>> spans) { }
+        internal override void Arrange(Rectangle design, Func<Rectangle, Rectangle> map, bool visible)
         {
             var owner = Owner; if (owner == null) return;
+            var r = map(design);
             if (label == null) { label = new Label { AutoSize = false, TextAlign = ContentAlignment.MiddleLeft }; owner.Controls.Add(label); }
             label.Text = Text;
             AppearanceItemCaption.ApplyTo(label);
@@ -188,7 +199,6 @@ namespace DevExpress.XtraLayout
         public LayoutGroupItemCollection Items { get; }
         public bool GroupBordersVisible { get; set; } = true;
         public bool EnableIndentsWithoutBorders { get; set; }
-        public DefaultBoolean EnableIndentsWithoutBorders2 { get; set; }
         public AppearanceObject AppearanceGroup { get; } = new AppearanceObject();
         public LayoutMode LayoutMode { get; set; }
         public TextAlignModeGroup TextAlignModeGroup { get; set; }
@@ -205,10 +215,20 @@ namespace DevExpress.XtraLayout
         public void Clear() => Items.Clear();
         public new LayoutControl Owner => Parent?.Owner ?? ownerOfRoot;
 
-        internal override void Arrange(Rectangle r, float sx, float sy, bool visible)
+        /// <summary>Where the group's items start inside it (room for the border and caption).</summary>
+        Point ClientOffset => GroupBordersVisible && Parent != null ? new Point(4, TextVisible ? 22 : 4) : Point.Empty;
+        internal override void CollectStretch(Rectangle design, List<KeyValuePair<int, int>> spans)
+        {
+            if (IsHidden) return;
+            var o = ClientOffset;
+            foreach (BaseLayoutItem item in Items)
+                item.CollectStretch(new Rectangle(design.X + o.X + item.Location.X, design.Y + o.Y + item.Location.Y, item.Size.Width, item.Size.Height), spans);
+        }
+        internal override void Arrange(Rectangle design, Func<Rectangle, Rectangle> map, bool visible)
         {
             bool show = visible && !IsHidden;
-            int top = 0, left = 0;
+            var r = map(design);
+            var o = ClientOffset;
             if (GroupBordersVisible && Parent != null)
             {
                 var owner = Owner;
@@ -220,17 +240,10 @@ namespace DevExpress.XtraLayout
                     AppearanceItemCaption.ApplyTo(caption);
                     caption.Bounds = new Rectangle(r.X + 2, r.Y, r.Width - 4, 20);
                     caption.Visible = show;
-                    top = 22;
                 }
-                left = 4;
             }
             foreach (BaseLayoutItem item in Items)
-            {
-                var ir = new Rectangle(r.X + left + (int)(item.Location.X * sx), r.Y + top + (int)(item.Location.Y * sy),
-                    (int)Math.Round(item.Size.Width * sx), (int)Math.Round(item.Size.Height * sy));
-                if (item is LayoutControlItem li && li.Control != null && !(li.Control is TextBoxBase) && ir.Height < item.Size.Height) ir.Height = item.Size.Height;
-                item.Arrange(ir, sx, sy, show);
-            }
+                item.Arrange(new Rectangle(design.X + o.X + item.Location.X, design.Y + o.Y + item.Location.Y, item.Size.Width, item.Size.Height), map, show);
         }
     }
 
@@ -256,8 +269,10 @@ namespace DevExpress.XtraLayout
     public class OptionsItemText { public int TextToControlDistance { get; set; } = 5; public TextAlignMode TextAlignMode { get; set; } }
 
     /// <summary>Hosts controls placed by its Root group's items; stretches the designed layout to its own size.</summary>
-    public class LayoutControl : ContainerControl, DevExpress.XtraEditors.IStyleController
+    public class LayoutControl : ContainerControl, DevExpress.XtraEditors.IStyleController, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { BeginUpdate(); }
+        void ISupportInitialize.EndInit() { EndUpdate(); }
         LayoutControlGroup root;
         int suspended;
         bool arranging;
@@ -307,12 +322,35 @@ namespace DevExpress.XtraLayout
             arranging = true;
             try
             {
-                var design = root.Size;
+                // Widths stretch with the control; extra height goes to the tall items (grids, memos, empty space).
+                var design = new Rectangle(Point.Empty, root.Size);
                 var client = ClientSize;
                 float sx = design.Width > 0 && client.Width > design.Width ? (float)client.Width / design.Width : 1f;
-                float sy = design.Height > 0 && client.Height > design.Height ? (float)client.Height / design.Height : 1f;
-                var pad = root.Padding;
-                root.Arrange(new Rectangle(root.Location.X, root.Location.Y, Math.Max(client.Width, design.Width), Math.Max(client.Height, design.Height)), sx, sy, true);
+                int extra = Math.Max(0, client.Height - design.Height);
+                var spans = new List<KeyValuePair<int, int>>();
+                root.CollectStretch(design, spans);
+                spans.Sort((a, b) => a.Key.CompareTo(b.Key));
+                var merged = new List<KeyValuePair<int, int>>();
+                foreach (var sp in spans)
+                {
+                    if (merged.Count > 0 && sp.Key <= merged[merged.Count - 1].Value)
+                        merged[merged.Count - 1] = new KeyValuePair<int, int>(merged[merged.Count - 1].Key, Math.Max(merged[merged.Count - 1].Value, sp.Value));
+                    else merged.Add(sp);
+                }
+                int total = 0; foreach (var m in merged) total += m.Value - m.Key;
+                Func<int, int> mapY = y =>
+                {
+                    if (total == 0 || extra == 0) return y;
+                    int covered = 0;
+                    foreach (var m in merged) covered += Math.Max(0, Math.Min(y, m.Value) - m.Key);
+                    return y + (int)((long)extra * covered / total);
+                };
+                Func<Rectangle, Rectangle> map = d =>
+                {
+                    int x1 = (int)(d.Left * sx), x2 = (int)(d.Right * sx), y1 = mapY(d.Top), y2 = mapY(d.Bottom);
+                    return new Rectangle(x1 + AutoScrollPosition.X, y1 + AutoScrollPosition.Y, x2 - x1, y2 - y1);
+                };
+                root.Arrange(design, map, true);
                 foreach (BaseLayoutItem hidden in HiddenItems) if (hidden is LayoutControlItem hi && hi.Control != null) hi.Control.Visible = false;
             }
             finally { arranging = false; }

@@ -49,8 +49,10 @@ namespace DevExpress.XtraTab
     }
     public class XtraTabPageAppearance { public AppearanceObject Header { get; } = new AppearanceObject(); public AppearanceObject PageClient { get; } = new AppearanceObject(); }
 
-    public class XtraTabControl : TabControl
+    public class XtraTabControl : TabControl, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         readonly List<XtraTabPage> pages = new List<XtraTabPage>();
         XtraTabPage previous;
         bool moving;
@@ -148,8 +150,10 @@ namespace DevExpress.XtraBars.Navigation
     }
 
     /// <summary>Pages with tab headers (a TabControl).</summary>
-    public class TabPane : TabControl
+    public class TabPane : TabControl, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         NavigationPageBase previous;
         public event SelectedPageChangedEventHandler SelectedPageChanged;
         public TabPane() { Pages = new NavigationPageCollection(this); }
@@ -157,7 +161,6 @@ namespace DevExpress.XtraBars.Navigation
         public NavigationPageBase SelectedPage { get => SelectedTab as NavigationPageBase; set { if (value != null) SelectedTab = value; } }
         public int SelectedPageIndex { get => SelectedIndex; set => SelectedIndex = value; }
         public Size RegularSize { get; set; }
-        public bool AllowCollapse2 { get; set; }
         public DefaultBoolean AllowCollapse { get; set; }
         public AppearanceObject AppearanceButton { get; } = new AppearanceObject();
         protected override void OnSelectedIndexChanged(EventArgs e)

@@ -88,22 +88,36 @@ namespace DevExpress.Utils
 
     public class AppearanceDefault : AppearanceObject { }
 
-    /// <summary>The packed images of an ImageCollection in a .resx.</summary>
+    /// <summary>The packed images of an ImageCollection in a .resx: serialized as "Count" and "Image0".."ImageN" (bitmaps).</summary>
     [Serializable]
     public class ImageCollectionStreamer : System.Runtime.Serialization.ISerializable
     {
-        public ImageCollectionStreamer(ImageCollection owner) { }
-        protected ImageCollectionStreamer(System.Runtime.Serialization.SerializationInfo info, System.Runtime.Serialization.StreamingContext context) { }
-        public void GetObjectData(System.Runtime.Serialization.SerializationInfo info, System.Runtime.Serialization.StreamingContext context) { }
+        public ImageCollectionStreamer(ImageCollection owner) { if (owner != null) Images.AddRange(owner.Images); }
+        protected ImageCollectionStreamer(System.Runtime.Serialization.SerializationInfo info, System.Runtime.Serialization.StreamingContext context)
+        {
+            int count = 0;
+            foreach (var e in info) if (e.Name == "Count") count = Convert.ToInt32(e.Value);
+            for (int i = 0; i < count; i++) Images.Add((Image)info.GetValue("Image" + i, typeof(Bitmap)));
+        }
+        public List<Image> Images { get; } = new List<Image>();
+        public void GetObjectData(System.Runtime.Serialization.SerializationInfo info, System.Runtime.Serialization.StreamingContext context)
+        {
+            info.AddValue("Count", Images.Count);
+            for (int i = 0; i < Images.Count; i++) info.AddValue("Image" + i, new Bitmap(Images[i]));
+        }
     }
 
-    public class ImageCollection : Component
+    public class ImageCollection : Component, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         public ImageCollection() { }
         public ImageCollection(IContainer container) { container?.Add(this); }
         public ImageCollectionImages Images { get; } = new ImageCollectionImages();
         public Size ImageSize { get; set; } = new Size(16, 16);
-        public ImageCollectionStreamer ImageStream { get; set; }
+        ImageCollectionStreamer stream;
+        /// <summary>Setting the stream (from the .resx) loads its images.</summary>
+        public ImageCollectionStreamer ImageStream { get => stream ?? new ImageCollectionStreamer(this); set { stream = value; if (value != null) { Images.Clear(); Images.AddRange(value.Images); } } }
         public Color TransparentColor { get; set; }
         public Image this[int index] => index >= 0 && index < Images.Count ? Images[index] : null;
         public void AddImage(Image image) => Images.Add(image);
