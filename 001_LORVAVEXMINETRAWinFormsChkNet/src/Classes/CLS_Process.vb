@@ -183,6 +183,7 @@ Public Class CLS_Process
                     'Creamos el nombre entero del archovo
                     PathFiles._LogFullFileName = String.Format("{0}{1}{2}-{3}.txt", LogPath, CLS_Process.PathFiles.LogFileName, _SatelliteInfo.Version, Date.Now.ToString("yyyyMMddHHmmss"))
                 End If
+                File.AppendAllText(PathFiles._LogFullFileName, text & Environment.NewLine)
             End If
         Catch ex As Exception
         End Try
@@ -221,6 +222,7 @@ Public Class CLS_Process
 
     Public Sub CancelOnStep(paso As CLS_Process.StepType, Mssg As String)
         Try
+            InterruptStep(paso, Mssg)
 
         Catch ex As Exception
 

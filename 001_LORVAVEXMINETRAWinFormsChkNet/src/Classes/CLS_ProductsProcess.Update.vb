@@ -97,12 +97,12 @@ Public Class CLS_ProductsProcess
 
 
     ''' <summary>
-    ''' Only checks that the host name resolves through DNS; no connection is opened, so a resolved
-    ''' name with no reachable server still returns True.
+    ''' Only checks that the host name of the products service (its setting) resolves through DNS; no
+    ''' connection is opened, so a resolved name with no reachable server still returns True.
     ''' </summary>
     Public Shared Function IsConectedToInternet() As Boolean
         Try
-            Dim ipEntry As IPHostEntry = Dns.GetHostEntry("www.vendor-updates.example")
+            Dim ipEntry As IPHostEntry = Dns.GetHostEntry(New Uri(New ProductsService.Service().Url).Host)
             Return True
         Catch
             Return False

@@ -94,7 +94,7 @@ Public Class xCNC280010
             'Verificar que el archivo este bien formado
             Dim objInfo As New IO.FileInfo(CLS_Process.PathFiles.DownloadFullFileName)
             If objInfo.Length > 0 Then
-                KillProcess()
+                unZipFile()
             Else
                 ' Ha sucedido un error...
                 tryReDownload()
@@ -170,7 +170,7 @@ Public Class xCNC280010
                     ProcessClass.SetProgressToStep(CLS_Process.StepType.DownloadSatellite, 100)
                     ProcessClass.SetMessageToStep(CLS_Process.StepType.DownloadSatellite, "Descarga Finalizada")
                     ProcessGridView.SetRowCellValue(1, ProcesoGridColumn, 100)
-                    KillProcess()
+                    unZipFile()
                     Exit Sub
                 Else
                     ' Ha sucedido un error...
