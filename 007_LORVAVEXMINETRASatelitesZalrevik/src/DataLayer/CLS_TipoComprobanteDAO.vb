@@ -183,7 +183,7 @@ Namespace DataLayer
                 Filtro = String.Format("select * from {0} where (num_doc>0)and(num_doc={1})", HeaderTableName, _TipoId)
                 ' The select runs through the caller's transaction object. The table name itself
                 ' is still resolved on the system connection, outside that transaction.
-                Table = Transaction.ExecuteScalar(Filtro)
+                Table = Transaction.ExecuteDatatable(Filtro)
 
                 If Not Table Is Nothing AndAlso Table.Rows.Count > 0 Then
                     Row = Table.Rows(0)

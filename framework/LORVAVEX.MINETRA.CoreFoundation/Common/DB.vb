@@ -38,6 +38,8 @@ Friend Module DB
             Case Common.DataLayer.FieldType.numero, Common.DataLayer.FieldType.Numeric, Common.DataLayer.FieldType.Double
                 If TypeOf f.Value Is Boolean Then Return If(CBool(f.Value), 1, 0)
                 If TypeOf f.Value Is String AndAlso String.IsNullOrEmpty(CStr(f.Value)) Then Return DBNull.Value
+                Dim b As Boolean
+                If TypeOf f.Value Is String AndAlso Boolean.TryParse(CStr(f.Value), b) Then Return If(b, 1, 0)
                 Return CDec(f.Value)
             Case Else
                 Return CStr(f.Value)

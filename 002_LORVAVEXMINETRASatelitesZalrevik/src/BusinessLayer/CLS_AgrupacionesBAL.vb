@@ -1,0 +1,45 @@
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
+Imports LORVAVEX.PROCNASA.DataAccess
+
+Namespace BusinessLayer
+
+    ''' <summary>The classifications of the vouchers (option GAE), with the "Sin Clasificar" group of each origin and type.</summary>
+    Public Class CLS_AgrupacionesBAL
+
+        Public Property ConnectionString As String
+
+        Private Function Dal() As CLS_AgrupacionesDAL
+            Return New CLS_AgrupacionesDAL With {.ConnectionString = ConnectionString}
+        End Function
+
+        ''' <summary>Every active classification.</summary>
+        Public Function GetEntityObjects() As List(Of CLS_AgrupacionesInfo)
+            Return Dal().GetList(Nothing, Nothing, Nothing)
+        End Function
+
+        ''' <summary>The classification with that number, or Nothing.</summary>
+        Public Function GetEntityObjects(ByVal Id As Integer) As CLS_AgrupacionesInfo
+            Return Dal().GetList("NUM_DOC = @id", {"@id"}, {Id}).FirstOrDefault()
+        End Function
+
+        ''' <summary>The unclassified group of that origin and voucher type, or Nothing when there is none.</summary>
+        Public Function GetAgrupacionSinClasificar(ByVal Origen As String, ByVal TipoComprobante As String) As CLS_AgrupacionesInfo
+            Return Dal().GetList("Nombre = @n AND Origen = @o AND TipoComprobante = @t", {"@n", "@o", "@t"},
+                                 {CLS_AgrupacionesInfo.SinClasificar, If(Origen, ""), If(TipoComprobante, "")}).FirstOrDefault()
+        End Function
+
+        ''' <summary>Adds the classification; returns its number.</summary>
+        Public Function Save(ByVal Info As CLS_AgrupacionesInfo) As Integer
+            Info.Id = Dal().Insert(Info)
+            Return Info.Id
+        End Function
+
+        ''' <summary>Deletes the classification in the caller's transaction; True when it existed.</summary>
+        Public Function Delete(ByVal Id As Integer, ByVal Transaction As CLS_SqlCommandWithTransaction) As Boolean
+            Return Dal().Delete(Id, Transaction) > 0
+        End Function
+
+    End Class
+
+End Namespace

@@ -1,0 +1,162 @@
+' Requested by importer (004 CLS_ImportarCFDIv2, 006 import screens): members the CFDI import calls.
+Imports System.Data.SqlClient
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
+
+Namespace BusinessLayer
+
+    ''' <summary>The taxes of each product line of a voucher (book ImpuestoProducto).</summary>
+    Public Class CLS_ImpuestoProducto_BAL
+    End Class
+
+    Partial Public Class CLS_IoXMLBAL
+        ''' <summary>The text of the file, read as UTF-8.</summary>
+        Public Function ReadTextFile(ByVal FileName As String) As String
+            Return ReadTextFile(FileName, Nothing)
+        End Function
+    End Class
+
+    Partial Public Class CLS_AgrupacionesBAL
+        ''' <summary>The unclassified group of every origin and voucher type (where the import files a voucher).</summary>
+        Public Function GetAgreupacionesDefault() As List(Of CLS_AgrupacionesInfo)
+            Return Dal().GetList("Nombre = @n", {"@n"}, {CLS_AgrupacionesInfo.SinClasificar})
+        End Function
+    End Class
+
+    Partial Public Class CLS_gMaestraBAL
+        ''' <summary>#UUIDExistentes: the UUIDs an overwriting import replaces (local to the transaction's connection).</summary>
+        Public Sub CreateTableUUIDS_TMP(ByVal Transaction As SqlTransaction)
+            Run("CREATE TABLE #UUIDExistentes (UUID nvarchar(50))", Transaction)
+        End Sub
+
+        ''' <summary>Deletes the vouchers whose UUID is in #UUIDExistentes.</summary>
+        Public Sub ExecDeleteUUIDs(ByVal Transaction As SqlTransaction)
+            Run(String.Format("DELETE FROM {0} WHERE uuid IN (SELECT UUID FROM #UUIDExistentes)", Dal().HeaderTableName()), Transaction)
+        End Sub
+
+        Public Sub DROPTableUUIDS_TMP(ByVal Transaction As SqlTransaction)
+            Run("DROP TABLE #UUIDExistentes", Transaction)
+        End Sub
+
+        Private Shared Sub Run(ByVal Sql As String, ByVal Transaction As SqlTransaction)
+            Using cmd As New SqlCommand(Sql, Transaction.Connection, Transaction)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace DataLayer
+
+    Partial Public Class CLS_gMaestraDAL
+        Private Shared Function Scalar(ByVal Sql As String, ByVal Connection As SqlConnection, ByVal Transaction As SqlTransaction, ParamArray NamesAndValues As Object()) As Object
+            Using cmd As New SqlCommand(Sql, Connection, Transaction)
+                For i As Integer = 0 To NamesAndValues.Length - 2 Step 2
+                    cmd.Parameters.AddWithValue(CStr(NamesAndValues(i)), NamesAndValues(i + 1))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Function
+
+        ''' <summary>The book's next document number (its folio), without taking it.</summary>
+        Public Function GetFolioOnly(ByVal BookName As String, ByVal Connection As SqlConnection, ByVal Transaction As SqlTransaction) As Integer
+            Dim o = Scalar("SELECT FOL_ACT FROM dbCONF_BLOQ WHERE DES_BLOQ = @name AND ESTATUS = 'A'", Connection, Transaction, "@name", UCase(BookName))
+            If o Is Nothing OrElse IsDBNull(o) Then Throw New Exception(String.Format("No existe el book {0}", BookName))
+            Return Math.Max(1, CInt(o))
+        End Function
+
+        ''' <summary>Takes Count document numbers of the book (advances its folio); returns the first of them.</summary>
+        Public Function GetFolio(ByVal BookName As String, ByVal Count As Integer, ByVal Connection As SqlConnection, ByVal Transaction As SqlTransaction) As Integer
+            Dim first As Integer = GetFolioOnly(BookName, Connection, Transaction)
+            Scalar("UPDATE dbCONF_BLOQ SET FOL_ACT = @next WHERE DES_BLOQ = @name AND ESTATUS = 'A'", Connection, Transaction, "@next", first + Count, "@name", UCase(BookName))
+            Return first
+        End Function
+
+        ''' <summary>One more than the highest NUM_DOC of the table (1 when it is empty).</summary>
+        Public Function GetNextId(ByVal TableName As String, ByVal Connection As SqlConnection, ByVal Transaction As SqlTransaction) As Integer
+            Dim o = Scalar(String.Format("SELECT MAX(NUM_DOC) FROM {0}", TableName), Connection, Transaction)
+            Return If(o Is Nothing OrElse IsDBNull(o), 0, CInt(o)) + 1
+        End Function
+    End Class
+
+End Namespace
+
+Namespace BusinessLayer
+
+    ''' <summary>The document types the SAP XML list service is asked for (book gTipoDocumentos).</summary>
+    Public Class CLS_gTipoDocumentoBAL
+    End Class
+
+    ' CLS_gConfiguracionWS_BAL: merged by core into BusinessLayer/CLS_gConfiguracionWS_BAL.vb (with Save).
+
+End Namespace
+
+Namespace BusinessLayer.Multiempresa
+
+    ''' <summary>
+    ''' The log of the multi-company imports (book gBitacoraMultiempresa: one record a run, one detail line a file).
+    ''' </summary>
+    Public Class CLS_BitacoraMultiempresa_BAL
+        Public Const BookName As String = "gBitacoraMultiempresa"
+        Private Const SubsetCode As String = "SubSet-BitacoraMultiempresa"
+        Private ReadOnly F As New EntityObjects.Multiempresa.CLS_BitacoraMultiempresa_Info.FieldName
+
+        ''' <summary>Creates the book when it is missing; returns it.</summary>
+        Private Function VerifyBook() As CoreFoundation.eBook.EntityObjects.CLS_BookInfo
+            Dim template As New CoreFoundation.eBook.BusinessLayer.CLS_Template With {.Description = BookName, .Version = "1"}
+            Dim y As Integer = 5
+            For Each spec As String In {"FechaEjecucion:FECHA:E", "FechaTerminacion:FECHA:E", "FechaInicio:FECHA:E", "FechaFin:FECHA:E", "RFC:TEXTO:E",
+                                        "NumBuscados:NUMERO:E", "NumError:NUMERO:E", "NumImportados:NUMERO:E", "UUID:TEXTO:D", "FechaCreacion:FECHA:D",
+                                        "RealizadoPor:TEXTO:D", "Archivo:TEXTO:D", "RFCEmpresa:TEXTO:D", "Status:TEXTO:D", "Mensaje:TEXTO:D"}
+                Dim v() As String = spec.Split(":"c)
+                y += 20
+                template.Fields.Add(New CoreFoundation.eBook.BusinessLayer.CLS_Template_Fields With {.FieldName = v(0), .Description = v(0), .FieldType = v(1),
+                    .Length = If(v(0) = "Mensaje", 2000, 500), .SectionType = v(2), .Coord_X = 5, .Coord_Y = y, .TabIndex = y, .Width = 200, .DefaultValue = ""})
+            Next
+            Dim book As New CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = BookName, .Description = BookName, .IsForModule = True, .ModuleName = "Zalrevik"}
+            Dim s As New CoreFoundation.eBook.BusinessLayer.CLS_BookStructure("Zalrevik", book, "Bitácora de importación multiempresa", template)
+            s.Execute()
+            Return New CoreFoundation.eBook.BusinessLayer.CLS_Book().GetBook(BookName)
+        End Function
+
+        ''' <summary>Writes the run and its detail lines; returns the run's number.</summary>
+        Public Function Save(ByVal Info As EntityObjects.Multiempresa.CLS_BitacoraMultiempresa_Info) As Integer
+            VerifyBook()
+            Dim d = CoreFoundation.Common.DataLayer.FieldType.String, n = CoreFoundation.Common.DataLayer.FieldType.Numeric
+            Dim values As New List(Of CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues(F.FechaEjecucion, Info.FechaEjecucion.ToString("s"), d),
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues(F.FechaTerminacion, Info.FechaTerminacion.ToString("s"), d),
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues(F.FechaInicio, Info.FechaInicio.ToString("s"), d),
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues(F.FechaFin, Info.FechaFin.ToString("s"), d),
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues(F.RFC, Info.RFC, d),
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues(F.NumBuscados, Info.NumBuscados, n),
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues(F.NumError, Info.NumError, n),
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues(F.NumImportados, Info.NumImportados, n)}
+            Dim detail = If(Info.details, New List(Of EntityObjects.Multiempresa.CLS_BitacoraMultiempresa_Info.detailsInfo)).Select(
+                Function(x) New List(Of CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+                    New CoreFoundation.Common.DataLayer.CLS_FieldValues("UUID", x.UUID, d),
+                    New CoreFoundation.Common.DataLayer.CLS_FieldValues("FechaCreacion", x.FechaCreacion.ToString("s"), d),
+                    New CoreFoundation.Common.DataLayer.CLS_FieldValues("RealizadoPor", x.RealizadoPor, d),
+                    New CoreFoundation.Common.DataLayer.CLS_FieldValues("Archivo", x.Archivo, d),
+                    New CoreFoundation.Common.DataLayer.CLS_FieldValues("RFCEmpresa", x.RFCEmpresa, d),
+                    New CoreFoundation.Common.DataLayer.CLS_FieldValues("Status", x.Status, d),
+                    New CoreFoundation.Common.DataLayer.CLS_FieldValues("Mensaje", x.Mensaje, d)}).ToList()
+            Info.Id = CoreFoundation.Common.DataLayer.Functions.InsertinBook(BookName, values, detail, Nothing)
+            Return Info.Id
+        End Function
+
+        ''' <summary>The subset that lists the log (created with the book when missing).</summary>
+        Public Function GetOrCreateSubsetGenericBitacoraMultiempresa() As CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_SubsetInfo
+            Dim subsets As New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet
+            Dim info = subsets.GetSubSetConfiguration(SubsetCode)
+            If info IsNot Nothing Then Return info
+            Dim book = VerifyBook()
+            info = New CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_SubsetInfo With {.Code = SubsetCode, .Title = "Bitácora Multiempresa",
+                .SourceType = CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_SubsetInfo.eSubSetSourceType.Book, .SourceId = book.Id,
+                .TemplateId = book.TemplateId, .DisplayExcelButton = True}
+            subsets.Save(info)
+            Return info
+        End Function
+    End Class
+
+End Namespace
