@@ -238,6 +238,11 @@ Public Class CLS_ImportarCFDIv2
                 loader.InitConfig()
                 If indexStart > 0 Then loader.Counter = listFilesToImport(indexStart - 1).Count
                 dataToImport = loader.Load(files)
+                If IDSucursal > 0 Then
+                    For Each row As DataRow In dataToImport.Tables("gMaestra").Rows
+                        row("Sucursal") = IDSucursal.ToString()
+                    Next
+                End If
                 ' dtMaestra and dtBitacora keep the tables of the last batch that had rows. A
                 ' result without a gMaestra or gBitacora table throws here and fails only this
                 ' batch.

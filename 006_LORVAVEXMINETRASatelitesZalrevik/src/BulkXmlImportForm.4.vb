@@ -84,10 +84,10 @@ Partial Public Class BulkXmlImportForm
             gComercioExterior = gMaestraBAL.GetTableSchemaG("gComercioExterior", "1")
             gComercioExteriorMercancia = gMaestraBAL.GetTableSchemaG("gComercioExteriorMercancia", "1")
             GmercanciaDescripcionEspecifica = gMaestraBAL.GetTableSchemaG("gMercanciaDescripcionEspecifica", "1")
-            ' AddendaNumOrden exists only when IsPaccar is set. The BooksList entry and
+            ' AddendaNumOrden exists only when IsMisatix is set. The BooksList entry and
             ' IdAddendanumOrden are guarded by the same flag and must stay in step with this
             ' one.
-            If IsPaccar Then
+            If IsMisatix Then
                 AddendaNumOrden = gMaestraBAL.GetTableSchemaG("AddendaNumOrden", "1")
             End If
 
@@ -200,7 +200,7 @@ Partial Public Class BulkXmlImportForm
                             DataAccess.BooksList.Add(DataAccess.AddDTToProcessG(gComercioExterior, "gComercioExterior"))
                             DataAccess.BooksList.Add(DataAccess.AddDTToProcessG(gComercioExteriorMercancia, "gComercioExteriorMercancia"))
                             DataAccess.BooksList.Add(DataAccess.AddDTToProcessG(GmercanciaDescripcionEspecifica, "gMercanciaDescripcionEspecifica"))
-                            If IsPaccar Then
+                            If IsMisatix Then
                                 DataAccess.BooksList.Add(DataAccess.AddDTToProcessG(AddendaNumOrden, "AddendaNumOrden"))
                             End If
 
@@ -220,7 +220,7 @@ Partial Public Class BulkXmlImportForm
                             DataAccess.IdComercioExterior = 0
                             DataAccess.IdComercioExteriorMercancia = 0
                             DataAccess.IdMercanciaDescripcionEspecifica = 0
-                            If IsPaccar Then
+                            If IsMisatix Then
                                 DataAccess.IdAddendanumOrden = 0
                             End If
                             DataAccess.IdValesDeDespensa = 0
@@ -301,7 +301,7 @@ Partial Public Class BulkXmlImportForm
                                             gMaestraInfo.Descuento = Convert.ToDouble(GetDescuento33(gComprobante33))
                                             NewUUID = gMaestraInfo.uuid
 
-                                            If IsPaccar Then
+                                            If IsMisatix Then
                                                 ComplementoAddendaNumOrden = GetAddendaNumOrden(gMaestraInfo, ComplementoAddendaNumOrden)
                                             End If
                                             ComplementoValesDeDespensa = GetComplementoValesDeDespensa(gMaestraInfo)
@@ -315,7 +315,7 @@ Partial Public Class BulkXmlImportForm
                                             gComprobanteInfo = CLS_IoXMLBAL.CreategComprobanteObject(gComprobanteInfo, gComprobante32, newPath)
                                             NewUUID = gMaestraInfo.uuid
                                             gMaestraInfo.Descuento = Convert.ToDouble(GetDescuento32(gComprobante32))
-                                            If IsPaccar Then
+                                            If IsMisatix Then
                                                 ComplementoAddendaNumOrden = GetAddendaNumOrden(gMaestraInfo, ComplementoAddendaNumOrden)
                                             End If
                                             ComplementoValesDeDespensa = GetComplementoValesDeDespensa(gMaestraInfo)

@@ -458,6 +458,7 @@ Partial Public Class CfdiImportForm
                                                        lgMaestra.TipoDeCambio,
                                                        lgMaestra.VersionCFDI,
                                                        gMaestra.SelloCFD,
+                                                       lgMaestra.RFCEmisor,
                                                        lgMaestra.RFCReceptor,
                                                        lgMaestra.uuid,
                                                        2)

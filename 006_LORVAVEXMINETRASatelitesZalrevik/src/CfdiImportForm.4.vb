@@ -251,7 +251,7 @@ Partial Public Class CfdiImportForm
                                 FileAttachInfo = (New CLS_FileAttach).GetFileAttach(ZalrevikInfo.IdPDF, True)
 
                                 If (FileAttachInfo IsNot Nothing) AndAlso (FileAttachInfo.Id > 0) Then
-                                    CLS_FileAccess.WriteFile(IO.Path.Combine(FolderBrowserDialog1.SelectedPath, FileAttachInfo.FileName), FileAttachInfo.FileData)
+                                    PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(IO.Path.Combine(FolderBrowserDialog1.SelectedPath, FileAttachInfo.FileName), FileAttachInfo.FileData)
 
                                     CLS_BitacoraBAL.PushBitacora("Descargas de PDF", $"{ZalrevikInfo.Serie}{ZalrevikInfo.Folio}.xml", "", 0, "Descarga OK", ZalrevikInfo.Origen, "")
 

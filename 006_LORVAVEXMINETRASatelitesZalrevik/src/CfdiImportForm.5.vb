@@ -49,7 +49,7 @@ Partial Public Class CfdiImportForm
                             Dim info = gMaestra.Informacion
                             ' The company RFC is read again for each row and compared upper-cased,
                             ' so differences in letter case do not block cancellation.
-                            Dim rfcCompania = (New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.CLS_CompaniaBAL).GetCompaniaInfo.Rfc.ToUpper
+                            Dim rfcCompania = (New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL).GetCompaniaInfo.Rfc.ToUpper
 
                             ' The first row issued under another RFC stops the whole batch. Rows
                             ' handled before it stay saved as cancelled, and the grid refresh

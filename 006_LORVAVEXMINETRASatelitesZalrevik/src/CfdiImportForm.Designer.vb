@@ -80,8 +80,8 @@ Partial Class CfdiImportForm
         Me.ReportsBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.CancelarBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.ShowCancelledBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
-        Me.TrabajadoresZalbenobarButtonItem = New DevExpress.XtraBars.BarButtonItem()
-        Me.ExportarZalbenobarButtonItem = New DevExpress.XtraBars.BarButtonItem()
+        Me.TrabajadoresEspiritbarButtonItem = New DevExpress.XtraBars.BarButtonItem()
+        Me.ExportarEspiritbarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.ShowInfoBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.DesmarcarPolizaBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.RibbonPageGroup4 = New DevExpress.XtraBars.Ribbon.RibbonPageGroup()
@@ -95,7 +95,7 @@ Partial Class CfdiImportForm
         Me.ExportExcelBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.PrintPreviewBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.SplitContainerControl1 = New DevExpress.XtraEditors.SplitContainerControl()
-        Me.CtrL_GeneralAgrupaciones1 = New LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.CTRL_GeneralAgrupaciones()
+        Me.CtrL_GeneralAgrupaciones1 = New LORVAVEX.MINETRA.Satelites.Zalrevik.CTRL_GeneralAgrupaciones()
         Me.ImportGrid2Control1 = New DevExpress.XtraGrid.GridControl()
         Me.ImportGrid1View = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.IdGridColumn = New DevExpress.XtraGrid.Columns.GridColumn()
@@ -170,7 +170,7 @@ Partial Class CfdiImportForm
         '
         Me.RibbonControl.ApplicationButtonImageOptions.Image = CType(resources.GetObject("RibbonControl.ApplicationButtonImageOptions.Image"), System.Drawing.Image)
         Me.RibbonControl.ExpandCollapseItem.Id = 0
-        Me.RibbonControl.Items.AddRange(New DevExpress.XtraBars.BarItem() {Me.ExpandBarButtonItem, Me.ColapsBarButtonItem, Me.VerXMLBarButtonItem, Me.VerPdfBarButtonItem, Me.VerPrintFormatBarButtonItem, Me.AgrupacionBarButtonItem, Me.CambiarañoBarButtonItem, Me.ReportsBarButtonItem, Me.FiltrarBarButtonItem, Me.SearchBarButtonItem, Me.ExportExcelBarButtonItem, Me.PrintPreviewBarButtonItem, Me.DownloadXMLBarButtonItem, Me.DownloadPDFBarButtonItem, Me.SeleccionarSINFBarButtonItem, Me.ShowCancelledBarButtonItem, Me.ShowInfoBarButtonItem, Me.ValidateBarButtonItem, Me.CancelarBarButtonItem, Me.DesmarcarPolizaBarButtonItem, Me.CrearGruposBarButtonItem, Me.GruposBarButtonItem, Me.DescargarAcuseCanceladoBarButtonItem, Me.VerAcuseCanceladoBarButtonItem, Me.ValidarVsSATBarButtonItem, Me.ExportarZalbenobarButtonItem, Me.TrabajadoresZalbenobarButtonItem})
+        Me.RibbonControl.Items.AddRange(New DevExpress.XtraBars.BarItem() {Me.ExpandBarButtonItem, Me.ColapsBarButtonItem, Me.VerXMLBarButtonItem, Me.VerPdfBarButtonItem, Me.VerPrintFormatBarButtonItem, Me.AgrupacionBarButtonItem, Me.CambiarañoBarButtonItem, Me.ReportsBarButtonItem, Me.FiltrarBarButtonItem, Me.SearchBarButtonItem, Me.ExportExcelBarButtonItem, Me.PrintPreviewBarButtonItem, Me.DownloadXMLBarButtonItem, Me.DownloadPDFBarButtonItem, Me.SeleccionarSINFBarButtonItem, Me.ShowCancelledBarButtonItem, Me.ShowInfoBarButtonItem, Me.ValidateBarButtonItem, Me.CancelarBarButtonItem, Me.DesmarcarPolizaBarButtonItem, Me.CrearGruposBarButtonItem, Me.GruposBarButtonItem, Me.DescargarAcuseCanceladoBarButtonItem, Me.VerAcuseCanceladoBarButtonItem, Me.ValidarVsSATBarButtonItem, Me.ExportarEspiritbarButtonItem, Me.TrabajadoresEspiritbarButtonItem})
         Me.RibbonControl.LargeImages = Me.LargeImageCollection
         Me.RibbonControl.MaxItemId = 55
         Me.RibbonControl.OptionsPageCategories.Alignment = DevExpress.XtraBars.Ribbon.RibbonPageCategoryAlignment.Left
@@ -328,8 +328,8 @@ Partial Class CfdiImportForm
         Me.ToolsRibbonPageGroup.ItemLinks.Add(Me.ReportsBarButtonItem, True)
         Me.ToolsRibbonPageGroup.ItemLinks.Add(Me.CancelarBarButtonItem, True)
         Me.ToolsRibbonPageGroup.ItemLinks.Add(Me.ShowCancelledBarButtonItem)
-        Me.ToolsRibbonPageGroup.ItemLinks.Add(Me.TrabajadoresZalbenobarButtonItem)
-        Me.ToolsRibbonPageGroup.ItemLinks.Add(Me.ExportarZalbenobarButtonItem)
+        Me.ToolsRibbonPageGroup.ItemLinks.Add(Me.TrabajadoresEspiritbarButtonItem)
+        Me.ToolsRibbonPageGroup.ItemLinks.Add(Me.ExportarEspiritbarButtonItem)
         Me.ToolsRibbonPageGroup.ItemLinks.Add(Me.ShowInfoBarButtonItem, True)
         Me.ToolsRibbonPageGroup.ItemLinks.Add(Me.DesmarcarPolizaBarButtonItem)
         Me.ToolsRibbonPageGroup.Name = "ToolsRibbonPageGroup"
@@ -372,17 +372,17 @@ Partial Class CfdiImportForm
         '
         'TrabajadoresZalbenobarButtonItem
         '
-        Me.TrabajadoresZalbenobarButtonItem.Caption = "Trabajadores Zalbeno"
-        Me.TrabajadoresZalbenobarButtonItem.Id = 47
-        Me.TrabajadoresZalbenobarButtonItem.ImageOptions.LargeImageIndex = 33
-        Me.TrabajadoresZalbenobarButtonItem.Name = "TrabajadoresZalbenobarButtonItem"
+        Me.TrabajadoresEspiritbarButtonItem.Caption = "Trabajadores Zalbeno"
+        Me.TrabajadoresEspiritbarButtonItem.Id = 47
+        Me.TrabajadoresEspiritbarButtonItem.ImageOptions.LargeImageIndex = 33
+        Me.TrabajadoresEspiritbarButtonItem.Name = "TrabajadoresZalbenobarButtonItem"
         '
         'ExportarZalbenobarButtonItem
         '
-        Me.ExportarZalbenobarButtonItem.Caption = "Exportar Zalbeno"
-        Me.ExportarZalbenobarButtonItem.Id = 46
-        Me.ExportarZalbenobarButtonItem.ImageOptions.LargeImageIndex = 32
-        Me.ExportarZalbenobarButtonItem.Name = "ExportarZalbenobarButtonItem"
+        Me.ExportarEspiritbarButtonItem.Caption = "Exportar Zalbeno"
+        Me.ExportarEspiritbarButtonItem.Id = 46
+        Me.ExportarEspiritbarButtonItem.ImageOptions.LargeImageIndex = 32
+        Me.ExportarEspiritbarButtonItem.Name = "ExportarZalbenobarButtonItem"
         '
         'ShowInfoBarButtonItem
         '

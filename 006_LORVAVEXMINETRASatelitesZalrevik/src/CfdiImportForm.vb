@@ -1,6 +1,6 @@
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
-Imports LORVAVEX.EVRERA.Classes
+Imports LORVAVEX.PROCNASA.Classes
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class CfdiImportForm

@@ -19,7 +19,6 @@ Partial Public Class CfdiImportForm2
 
 #Region "Declaraciones"
 
-    Const FileName As String = "MonitorWebServiceVelmora.xml"
 
 #End Region
 

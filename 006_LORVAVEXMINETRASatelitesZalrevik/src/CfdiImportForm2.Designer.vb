@@ -29,7 +29,7 @@ Partial Class CfdiImportForm2
         Me.ExcelBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.RibbonPageGroup1 = New DevExpress.XtraBars.Ribbon.RibbonPageGroup()
         Me.WSBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
-        Me.SplashScreenManager2 = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(GeneralWaitForm), True, True)
+        Me.SplashScreenManager2 = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(WinForms.GeneralWaitForm), True, True)
         Me.LargeImageCollection = New DevExpress.Utils.ImageCollection()
         Me.LayoutControl1 = New DevExpress.XtraLayout.LayoutControl()
         Me.TipoDocumentoLookUpEdit = New DevExpress.XtraEditors.LookUpEdit()

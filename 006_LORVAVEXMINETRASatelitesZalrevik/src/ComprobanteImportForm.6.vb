@@ -120,7 +120,7 @@ Partial Public Class ComprobanteImportForm
     Public Sub LoadProjectsConfig()
         Try
             '::Carga las configuraciones
-            EmpresasProjectsConfig = MultiCompanyConfigLoader.CargarConfiguracionMultiempresa()
+            EmpresasProjectsConfig = WebServiceCredentialsForm.CargarConfiguracionMultiempresa().Select(Function(x) New CLS_gConfigMultiempresa_Info With {.RFC = x.RFC, .IdProject = x.ProjectId}).ToList()
             If Not EmpresasProjectsConfig Is Nothing AndAlso EmpresasProjectsConfig.Count > 0 Then
                 EmpresasProjectsConfig.Add(New CLS_gConfigMultiempresa_Info With {.Id = 0, .IdProject = 0, .RFC = "Todos"})
                 ' IsNormal is set only here; the single-company branch leaves it unchanged.

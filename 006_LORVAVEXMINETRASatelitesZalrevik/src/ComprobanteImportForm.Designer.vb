@@ -53,7 +53,7 @@ Partial Class ComprobanteImportForm
         ReporteBitacoraBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         PreviewBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         ExcelBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
-        SplashScreenManager2 = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(GeneralWaitForm), True, True)
+        SplashScreenManager2 = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(WinForms.GeneralWaitForm), True, True)
         LargeImageCollection = New DevExpress.Utils.ImageCollection(components)
         LayoutControl1 = New DevExpress.XtraLayout.LayoutControl()
         GroupControl1 = New DevExpress.XtraEditors.GroupControl()

@@ -30,7 +30,7 @@ Partial Class InvoiceImportForm2
         Me.RibbonPageGroup3 = New DevExpress.XtraBars.Ribbon.RibbonPageGroup()
         Me.PreviewBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
         Me.ExcelBarButtonItem = New DevExpress.XtraBars.BarButtonItem()
-        Me.SplashScreenManager2 = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(GeneralWaitForm), True, True)
+        Me.SplashScreenManager2 = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(WinForms.GeneralWaitForm), True, True)
         Me.LargeImageCollection = New DevExpress.Utils.ImageCollection(Me.components)
         Me.LayoutControl1 = New DevExpress.XtraLayout.LayoutControl()
         Me.FieldDateComboBoxEdit = New DevExpress.XtraEditors.ComboBoxEdit()

@@ -770,7 +770,7 @@ Public Class InvoiceImportForm2
     Private Sub ImportComprobante(ByVal Row As DataRow, ByVal Counter As Integer)
         ' SystemConnectionString is shared state that Import and gMaestraSave read. It is saved
         ' here and restored after the imports, so later records start from the default.
-        Dim sysConString = SystemConnectionString
+        Dim sysConString = [GLOBAL].CONFIG.SystemConnectionString
         'Verificamos si la empresa tiene configuradas sucursales o si tiene más de una compañía.
         'Si no tiene configuradas sucursales se hará la importación por la cadena predeterminada.
         Dim oCompConBAL As New CLS_ComConBAL
@@ -799,16 +799,16 @@ Public Class InvoiceImportForm2
         End If
         'Siempre se intentara importar a la cadena configurada del emisor primero
         If SysCnEmisor <> "" Then
-            SystemConnectionString = SysCnEmisor
+            [GLOBAL].CONFIG.SystemConnectionString = SysCnEmisor
             Import(Row, Counter)
         End If
         'Por último, se intentara importar a la cadena configurada del receptor.
         If SysCnReceptor <> "" Then
-            SystemConnectionString = SysCnReceptor
+            [GLOBAL].CONFIG.SystemConnectionString = SysCnReceptor
             Import(Row, Counter)
         End If
         ' Regresamos la cadena de conexión a la original
-        SystemConnectionString = sysConString
+        [GLOBAL].CONFIG.SystemConnectionString = sysConString
     End Sub
 
     Private Sub Import(ByVal Row As DataRow, ByVal Counter As Integer)
@@ -1005,7 +1005,7 @@ Public Class InvoiceImportForm2
     ''' which marks the row as failed.
     ''' </summary>
     Private Function gMaestraSave(gMaestraInfo As CLS_gMaestraInfo, gMaestraBal As CLS_gMaestraBAL, Row As DataRow) As Integer
-        Dim cmd As New CLS_SqlCommandWithTransaction(SystemConnectionString)
+        Dim cmd As New CLS_SqlCommandWithTransaction([GLOBAL].CONFIG.SystemConnectionString)
         Try
             Dim newId As Integer = gMaestraBal.Save(gMaestraInfo, Nothing, cmd)
 

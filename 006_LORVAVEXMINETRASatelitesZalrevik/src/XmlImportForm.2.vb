@@ -42,7 +42,7 @@ Partial Public Class XmlImportForm
                         Close()
                         Exit Sub
                     End If
-                    EmpresasProjectsConfig = CompanyProjectsForm.CargarConfiguracionMultiempresa()
+                    EmpresasProjectsConfig = xGDC460010.CargarConfiguracionMultiempresa()
                     LoadImportOptions()
                     ' Must be True before PerformClick, because the search handler does
                     ' nothing while bEnableEvents is False.

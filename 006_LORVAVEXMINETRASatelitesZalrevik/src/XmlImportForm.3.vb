@@ -18,7 +18,6 @@ Imports DevExpress.XtraSplashScreen
 Partial Public Class XmlImportForm
     Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
-    Public Property SucursalParam As String
 
     Private Sub SucursalLookUpEdit_EditValueChanged(sender As Object, e As EventArgs) Handles SucursalLookUpEdit.EditValueChanged
 

@@ -204,7 +204,7 @@ Partial Public Class XmlImportForm
                 Return
             End If
 
-            Using accessTestStream As FileStream = Nothing
+            Dim accessTestStream As FileStream = Nothing
                 Try
                     ' Write-permission probe: the file is deleted when the stream closes, so
                     ' nothing is left in the folder.
@@ -221,7 +221,6 @@ Partial Public Class XmlImportForm
 
                     Return
                 End Try
-            End Using
 
             Dim InterfazSql_BAL = New BusinessLayer.CLS_InterfazSql_BAL() With {
                 .ConnectionString = Me.ConnectionStringEx
@@ -460,7 +459,7 @@ Partial Public Class XmlImportForm
         ' below decides whether to continue.
         If ServerConfigId <= 0 Then
             If MessageBox.Show("No se ha configurado el servidor para la importación de los comprobantes XML. ¿Abrir configuración?", "Información", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
-                Dim frm As New CompanyProjectsForm()
+                Dim frm As New xGDC460010()
                 frm.ShowDialog()
                 frm.Dispose()
             End If

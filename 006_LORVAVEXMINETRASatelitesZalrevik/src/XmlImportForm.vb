@@ -88,7 +88,7 @@ Partial Public Class XmlImportForm
     ''' <summary>
     ''' EmpresasProjectsConfig is Nothing until assigned. Code must not enumerate it before then.
     ''' </summary>
-    Dim EmpresasProjectsConfig As List(Of CompanyProjectsForm.EmpresaProjectConfig)
+    Dim EmpresasProjectsConfig As List(Of xGDC460010.EmpresaProjectConfig)
 
     ''' <summary>
     ''' IsMisatix starts False. EstadoDeCuentaCombustibleInfo on the next line is explicitly

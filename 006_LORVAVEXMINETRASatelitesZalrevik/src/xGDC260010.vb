@@ -371,8 +371,8 @@ Public Class xGDC260010
                         End Select
 
                         If tmpDataTable.Rows.Count > 0 Then
-                            gMaestraInfo.XML = tmpDataTable(0)("XML")
-                            gMaestraInfo.XML = tmpgMaestraBal.GetGenericXML(tmpDataTable(0)("UUID"))
+                            gMaestraInfo.XML = tmpDataTable.Rows(0)("XML")
+                            gMaestraInfo.XML = tmpgMaestraBal.GetGenericXML(tmpDataTable.Rows(0)("UUID"))
                             tmpXmlForm.gMaestraInfo = gMaestraInfo
                             tmpXmlForm.ShowDialog()
                         End If
@@ -628,7 +628,7 @@ Public Class xGDC260010
                                             ' When the attachment is missing, nothing is written
                                             ' for that receipt and no message is given.
                                             If File_Attach IsNot Nothing AndAlso File_Attach.Id > 0 Then
-                                                CLS_FileAccess.WriteFile(FilePath, File_Attach.FileData)
+                                                PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(FilePath, File_Attach.FileData)
                                                 CLS_BitacoraBAL.PushBitacora("Descargas de PDF", FileName, FilePath, CInt(reciboId), "Descarga OK", "Recibos de Nómina", "")
                                             End If
                                         Else

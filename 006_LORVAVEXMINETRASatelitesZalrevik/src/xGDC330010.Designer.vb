@@ -60,7 +60,7 @@ Partial Class xGDC330010
     Me.LayoutControlItem9 = New DevExpress.XtraLayout.LayoutControlItem()
     Me.LayoutControlItem11 = New DevExpress.XtraLayout.LayoutControlItem()
     Me.LayoutControlItem12 = New DevExpress.XtraLayout.LayoutControlItem()
-    Me.MessageSplashScreenManager = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(GeneralWaitForm), True, True)
+    Me.MessageSplashScreenManager = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(WinForms.GeneralWaitForm), True, True)
     CType(Me.RibbonControl, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.ClientPanel, System.ComponentModel.ISupportInitialize).BeginInit()
     Me.ClientPanel.SuspendLayout()

@@ -4,13 +4,13 @@ Imports LORVAVEX.MINETRA.WinForms.Common.Classes
 Imports System.IO
 Imports System.Globalization
 Imports System.Xml
-Imports LORVAVEX.EVRERA.GLOBAL.CONFIG
+Imports LORVAVEX.PROCNASA.GLOBAL.CONFIG
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
-Imports LORVAVEX.EVRERA.DataAccess
-Imports LORVAVEX.EVRERA.eFacturas
+Imports LORVAVEX.PROCNASA.DataAccess
+Imports LORVAVEX.PROCNASA.eFacturas
 
 ''' <summary>
 ''' Imports invoices read from the configured Oracle views into the archive, one grid row per
@@ -417,7 +417,7 @@ Public Class xGDC410010
     ''' the current connection. The original value is put back on the last line.
     ''' </summary>
     Private Sub ImportComprobante(ByVal Row As DataRow, ByVal Counter As Integer, ByVal BitacoraInfo As CLS_BitacoraInfo)
-        Dim llvarconsistr = LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString
+        Dim llvarconsistr = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString
         ' The incoming BitacoraInfo is replaced here. One log object is shared by every Import
         ' call below, so a second call overwrites its fields and saves it again.
         BitacoraInfo = New CLS_BitacoraInfo
@@ -447,14 +447,14 @@ Public Class xGDC410010
             Import(Row, Counter, BitacoraInfo)
         End If
         If RFCEmisor <> "" Then
-            LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString = RFCEmisor
+            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = RFCEmisor
             Import(Row, Counter, BitacoraInfo)
         End If
         If RFCReceptor <> "" Then
-            LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString = RFCReceptor
+            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = RFCReceptor
             Import(Row, Counter, BitacoraInfo)
         End If
-        LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString = llvarconsistr
+        LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = llvarconsistr
     End Sub
 
     Private Sub Import(ByVal Row As DataRow, ByVal Counter As Integer, ByVal BitacoraInfo As CLS_BitacoraInfo)

@@ -30,18 +30,18 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>An attribute of the element whatever the case of its name (3.2 writes rfc, 3.3 Rfc); "" when absent.</summary>
-        Private Shared Function Attr(ByVal Element As XmlElement, ByVal Name As String) As String
+        Friend Shared Function Attr(ByVal Element As XmlElement, ByVal Name As String) As String
             If Element Is Nothing Then Return ""
             Dim a = Element.Attributes.OfType(Of XmlAttribute).FirstOrDefault(Function(x) String.Equals(x.LocalName, Name, StringComparison.OrdinalIgnoreCase))
             Return If(a Is Nothing, "", a.Value)
         End Function
 
-        Private Shared Function Child(ByVal Element As XmlElement, ByVal LocalName As String) As XmlElement
+        Friend Shared Function Child(ByVal Element As XmlElement, ByVal LocalName As String) As XmlElement
             If Element Is Nothing Then Return Nothing
             Return Element.GetElementsByTagName("*").OfType(Of XmlElement).FirstOrDefault(Function(e) e.LocalName = LocalName)
         End Function
 
-        Private Shared Function Amount(ByVal Text As String) As Double
+        Friend Shared Function Amount(ByVal Text As String) As Double
             Dim d As Double
             Return If(Double.TryParse(Text, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, d), d, 0)
         End Function
@@ -98,7 +98,7 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>The tax key of a tax name of a 3.2 / 2.2 voucher (a 3.3 voucher gives the key itself).</summary>
-        Private Shared Function ClaveImpuesto(ByVal Impuesto As String) As String
+        Friend Shared Function ClaveImpuesto(ByVal Impuesto As String) As String
             Select Case Impuesto.ToUpper
                 Case "ISR" : Return "001"
                 Case "IVA" : Return "002"
@@ -107,7 +107,7 @@ Namespace BusinessLayer
             End Select
         End Function
 
-        Private Shared Function NombreImpuesto(ByVal Clave As String) As String
+        Friend Shared Function NombreImpuesto(ByVal Clave As String) As String
             Select Case Clave
                 Case "001" : Return "ISR"
                 Case "002" : Return "IVA"

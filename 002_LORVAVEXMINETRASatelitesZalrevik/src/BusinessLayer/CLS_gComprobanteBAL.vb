@@ -22,6 +22,11 @@ Namespace BusinessLayer
             Return Info.Id
         End Function
 
+        ''' <summary>Saves the header a layout (TXT / outside table) import built, which carries no XML; returns its record number.</summary>
+        Public Function SaveLayout(ByVal Info As CLS_gComprobanteInfo) As Integer
+            Return Save(Info)
+        End Function
+
         ''' <summary>The header of the gMaestra record IdgMaestra, or Nothing.</summary>
         Public Function GetEntityObject(ByVal IdgMaestra As Integer) As CLS_gComprobanteInfo
             Return Dal().GetWhere("IdgMaestra", IdgMaestra).FirstOrDefault()

@@ -5,7 +5,7 @@ Imports LORVAVEX.PROCNASA.DataAccess
 Namespace BusinessLayer
 
     ''' <summary>The imported vouchers (gMaestra book): saving them, finding them and changing their status.</summary>
-    Public Class CLS_gMaestraBAL
+    Partial Public Class CLS_gMaestraBAL
 
         Public Property ConnectionString As String
 

@@ -19,6 +19,10 @@ Namespace DataLayer
             Return GetEntityObject(dt.Rows(0))
         End Function
 
+        Public Function GetEntityObjects() As CLS_GeneralConfigInfo
+            Return GetGeneralConfig()
+        End Function
+
         Public Function GetEntityObject(ByVal Row As DataRow) As CLS_GeneralConfigInfo
             Dim info As New CLS_GeneralConfigInfo
             With info

@@ -13,11 +13,13 @@ Namespace DataLayer
         Inherits CLS_BaseDataObject
 
         Public Const BookName As String = "gComprobante"
+        ''' <summary>The name the bulk import gives the book's detail rows (its concept lines).</summary>
+        Public Const BookDetailName As String = "gComprobanteDET"
 
         ''' <summary>The columns: every property but Id, in declaration order.</summary>
         Public Shared ReadOnly Property Columns As PropertyInfo()
             Get
-                Return GetType(CLS_gComprobanteInfo).GetProperties().Where(Function(p) p.Name <> "Id").ToArray()
+                Return GetType(CLS_gComprobanteInfo).GetProperties().Where(Function(p) p.Name <> "Id" AndAlso p.Name <> "Detalle").ToArray()
             End Get
         End Property
 

@@ -6,7 +6,7 @@ Imports LORVAVEX.PROCNASA.DataAccess
 Namespace DataLayer
 
     ''' <summary>Reads and writes the vouchers of the gMaestra book (its header table, found by book name).</summary>
-    Public Class CLS_gMaestraDAL
+    Partial Public Class CLS_gMaestraDAL
         Inherits CLS_BaseDataObject
 
         Public Const m_BookName As String = "gMaestra"
@@ -30,7 +30,7 @@ Namespace DataLayer
 
         Private Function Values(ByVal I As CLS_gMaestraInfo) As List(Of CLS_FieldValues)
             Dim t = ModEnums.FieldType.String, n = ModEnums.FieldType.Numeric
-            Return New List(Of CLS_FieldValues) From {
+            Dim list As New List(Of CLS_FieldValues) From {
                 New CLS_FieldValues(F.uuid, I.uuid, t), New CLS_FieldValues(F.Version, I.VersionCFDI, t),
                 New CLS_FieldValues(F.Serie, I.Serie, t), New CLS_FieldValues(F.Folio, I.Folio, t),
                 New CLS_FieldValues(F.FechaFacturacion, DateValue(I.FechaFacturacion), t), New CLS_FieldValues(F.FechaTimbrado, DateValue(I.FechaTimbrado), t),
@@ -50,7 +50,14 @@ Namespace DataLayer
                 New CLS_FieldValues(F.PolizaGenerada, I.PolizaGenerada, n), New CLS_FieldValues(F.ClaveNomina, I.ClaveNomina, t),
                 New CLS_FieldValues(F.TipoNomina, I.TipoNomina, t), New CLS_FieldValues(F.PeriodicidadPago, I.PeriodicidadPago, t),
                 New CLS_FieldValues(F.FechaPago, DateValue(I.FechaPago), t), New CLS_FieldValues(F.MontoPago, I.MontoPago, n),
-                New CLS_FieldValues(F.Sucursal, I.Sucursal, t)}
+                New CLS_FieldValues(F.Sucursal, I.Sucursal, t), New CLS_FieldValues(F.FechaGeneracionPoliza, DateValue(I.FechaGeneracionPoliza), t),
+                New CLS_FieldValues(F.SeConvirtioMXN, If(I.SeConvirtioMXN, 1, 0), n), New CLS_FieldValues(F.ISHImporte, I.ISHImporte, n),
+                New CLS_FieldValues(F.ISHPorcentaje, I.ISHPorcentaje, n)}
+            For k As Integer = 1 To 10
+                list.Add(New CLS_FieldValues("Observaciones" & k, CallByName(I, "Observaciones" & k, CallType.Get), t))
+                list.Add(New CLS_FieldValues("ExtraNumerico" & k, CallByName(I, "ExtraNumerico" & k, CallType.Get), n))
+            Next
+            Return list
         End Function
 
         Public Function Insert(ByVal Info As CLS_gMaestraInfo, ByVal Transaction As CLS_SqlCommandWithTransaction) As Integer
@@ -89,6 +96,13 @@ Namespace DataLayer
             I.TipoNomina = CStr(If(Col(Row, F.TipoNomina), "")) : I.PeriodicidadPago = CStr(If(Col(Row, F.PeriodicidadPago), ""))
             I.FechaPago = CDate(If(Col(Row, F.FechaPago), Date.MinValue)) : I.MontoPago = CDbl(If(Col(Row, F.MontoPago), 0))
             I.Sucursal = CStr(If(Col(Row, F.Sucursal), ""))
+            I.FechaGeneracionPoliza = CDate(If(Col(Row, F.FechaGeneracionPoliza), Date.MinValue)) : I.FechaCambioEstatus = CDate(If(Col(Row, F.FechaCambioEstatus), Date.MinValue))
+            I.SeConvirtioMXN = CDec(If(Col(Row, F.SeConvirtioMXN), 0)) <> 0
+            I.ISHImporte = CDbl(If(Col(Row, F.ISHImporte), 0)) : I.ISHPorcentaje = CDbl(If(Col(Row, F.ISHPorcentaje), 0))
+            For k As Integer = 1 To 10
+                CallByName(I, "Observaciones" & k, CallType.Set, CStr(If(Col(Row, "Observaciones" & k), "")))
+                CallByName(I, "ExtraNumerico" & k, CallType.Set, CDbl(If(Col(Row, "ExtraNumerico" & k), 0)))
+            Next
             Return I
         End Function
 

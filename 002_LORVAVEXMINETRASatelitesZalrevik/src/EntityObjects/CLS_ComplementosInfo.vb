@@ -54,6 +54,11 @@ Namespace EntityObjects.Complementos
         Public Property Incoterm As String = ""
         Public Property TipoCambioUSD As Double
         Public Property TotalUSD As Double
+        ''' <summary>The gMaestra record the complement belongs to.</summary>
+        Public Property OperacionId As Integer
+        Public Property CertificadoOrigen As String = ""
+        Public Property Subdivision As String = ""
+        Public Property Mercancias As New List(Of CLS_Mercancia)
     End Class
 
 End Namespace

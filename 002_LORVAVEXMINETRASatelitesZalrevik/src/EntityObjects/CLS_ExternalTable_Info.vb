@@ -40,6 +40,7 @@ Namespace EntityObjects
         Public Property DataBaseName As String
         Public Property TableName As String
         Public Property CustomField As String
+        Public Property CustomField2 As String
     End Class
 
     ''' <summary>The bindings of one configuration and import function.</summary>

@@ -17,6 +17,7 @@ Namespace EntityObjects
         Public Property Id As Integer
         Public Property IdProject As Integer
         Public Property RFC As String = ""
+        Public Property RazonSocial As String = ""
     End Class
 
     ''' <summary>The web service the CFDI list is downloaded from (option of CfdiImportForm2 / xGDC330010).</summary>

@@ -47,6 +47,21 @@ Namespace EntityObjects
         Public Property Cancelado As Boolean
         Public Property AcuseCancelado As String = ""
         Public Property PolizaGenerada As Boolean
+        ''' <summary>The concept lines (detail of the gComprobante book).</summary>
+        Public Property Detalle As New List(Of CLS_gComprobanteDetalleInfo)
+    End Class
+
+    ''' <summary>One concept line of a voucher (detail of the gComprobante book).</summary>
+    Public Class CLS_gComprobanteDetalleInfo
+        Public Property ClaveProdServ As String = ""
+        Public Property NoIdentificacion As String = ""
+        Public Property Cantidad As Double
+        Public Property ClaveUnidad As String = ""
+        Public Property Unidad As String = ""
+        Public Property Descripcion As String = ""
+        Public Property ValorUnitario As Double
+        Public Property Importe As Double
+        Public Property Descuento As Double
     End Class
 
 End Namespace

@@ -54,6 +54,7 @@ Namespace EntityObjects
             Public ReadOnly Property FechaIniSAT As String = "FechaIniSAT"
             Public ReadOnly Property FechaUltSAT As String = "FechaUltSAT"
             Public ReadOnly Property FechaCambioEstatus As String = "FechaCambioEstatus"
+            Public ReadOnly Property SeConvirtioMXN As String = "SeConvirtioMXN"
         End Class
 
         Public Property ID As Integer
@@ -97,6 +98,41 @@ Namespace EntityObjects
         Public Property MontoPago As Double
         Public Property Sucursal As String = ""
         Public Property SelloCFD As String = ""
+        Public Property FechaGeneracionPoliza As Date
+        Public Property FechaCambioEstatus As Date
+        ''' <summary>True once the amounts of a voucher in another currency were converted to MXN.</summary>
+        Public Property SeConvirtioMXN As Boolean
+        Public Property ISHImporte As Double
+        Public Property ISHPorcentaje As Double
+        ''' <summary>The CFDI version (the same value as VersionCFDI, the Version column).</summary>
+        Public Property Version As String
+            Get
+                Return VersionCFDI
+            End Get
+            Set(value As String)
+                VersionCFDI = value
+            End Set
+        End Property
+        Public Property Observaciones1 As String = ""
+        Public Property Observaciones2 As String = ""
+        Public Property Observaciones3 As String = ""
+        Public Property Observaciones4 As String = ""
+        Public Property Observaciones5 As String = ""
+        Public Property Observaciones6 As String = ""
+        Public Property Observaciones7 As String = ""
+        Public Property Observaciones8 As String = ""
+        Public Property Observaciones9 As String = ""
+        Public Property Observaciones10 As String = ""
+        Public Property ExtraNumerico1 As Double
+        Public Property ExtraNumerico2 As Double
+        Public Property ExtraNumerico3 As Double
+        Public Property ExtraNumerico4 As Double
+        Public Property ExtraNumerico5 As Double
+        Public Property ExtraNumerico6 As Double
+        Public Property ExtraNumerico7 As Double
+        Public Property ExtraNumerico8 As Double
+        Public Property ExtraNumerico9 As Double
+        Public Property ExtraNumerico10 As Double
 
     End Class
 

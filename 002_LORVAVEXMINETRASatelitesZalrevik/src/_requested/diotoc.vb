@@ -1,12 +1,9 @@
 ' Requested by diotoc (006 DIOT/, OC/, Digitalizador/ forms): the members those screens call.
 '
-' Also needed by OC/ (PurchaseOrderForm*, InvoiceDocumentsForm) and by the import screens, left to core (no code here, so as not to
-' collide with what core is writing):
-' - CLS_QRCodeBAL (BusinessLayer): ConnectionString; BuildAndInsertQRCode(Key, Id, Total, TipoDeCambio, Version, SelloCFD, RFCEmisor,
-'   RFCReceptor, UUID[, Tipo]) and DeleteQRCode(Key), the QR rows the voucher reports print.
-' - CLS_gTrasladosBAL / CLS_gTrasladosInfo, CLS_gRetencionesBAL / CLS_gRetencionesInfo (BusinessLayer / EntityObjects):
-'   GetEntityObjects(filter, ConnectionString) giving the tax of a voucher (IdComprobante, Clave_Impuesto, Importe …).
-' - CLS_gMaestraInfo.Version (read as the CFDI version, beside VersionCFDI); CLS_gComprobanteInfo.Detalle (PurchaseOrderForm.4).
+' For core (no code here, so as not to collide with core's class):
+' - CLS_CuentasTerceros_BAL.getCuentasTerceros: DiotThirdPartyAccountsForm adds rows of getCatalogoCuentas (Cuenta, Nivel,
+'   NumeroCuenta, Descripcion, CodigoAgrupador) to this table by ItemArray and shows it in a tree with those columns, so it needs
+'   those five columns (the chosen accounts joined to the catalog), not NUM_DOC, NumeroCuenta, Origen.
 Imports System.Data.SqlClient
 Imports System.Globalization
 Imports System.IO
@@ -58,7 +55,7 @@ End Namespace
 
 Namespace DataLayer.Digitalizador
 
-    Public Class CLS_Digitalizador_DAL
+    Partial Public Class CLS_Digitalizador_DAL
         Inherits CLS_BaseDataObject
 
         Public Const BookName As String = "gDigitalizador"
@@ -74,7 +71,7 @@ End Namespace
 Namespace BusinessLayer.Digitalizador
 
     ''' <summary>Documents attached to a voucher (DocId): the record in gDigitalizador, the file in dbFilesAttach ("@gDigitalizador", record id).</summary>
-    Public Class CLS_Digitalizador_BAL
+    Partial Public Class CLS_Digitalizador_BAL
         Public Property ConnectionString As String
 
         Private Function Dal(ByVal Cs As String) As DataLayer.Digitalizador.CLS_Digitalizador_DAL
@@ -121,7 +118,7 @@ Namespace BusinessLayer.Digitalizador
     End Class
 
     ''' <summary>Notes of a voucher (DocId), book gNotas.</summary>
-    Public Class CLS_gNotasBAL
+    Partial Public Class CLS_gNotasBAL
         Private Function Dal(ByVal Cs As String) As DataLayer.CLS_DiotocTables
             Return New DataLayer.CLS_DiotocTables With {.ConnectionString = Cs}
         End Function
@@ -152,7 +149,7 @@ End Namespace
 Namespace BusinessLayer.OC
 
     ''' <summary>Invoices received by every project (company) the user may see, and the purchase-order steps run on a project's database.</summary>
-    Public Class CLS_OCMultiempresa_BAL
+    Partial Public Class CLS_OCMultiempresa_BAL
         Private ReadOnly Dal As New DataLayer.OC.CLS_OCMultiempresa_DAL
 
         ''' <summary>The corporate database (dbPROJECTS, permits), read by LoadConfigCorp.</summary>
@@ -245,7 +242,7 @@ Namespace BusinessLayer.OC
     End Class
 
     ''' <summary>Extra documents of a purchase-order line (book COM_DocumentosExtras; the file in the detail's "Archivo" file field).</summary>
-    Public Class CLS_DocumentosExtrasBAL
+    Partial Public Class CLS_DocumentosExtrasBAL
         Public Const BookName As String = "COM_DocumentosExtras"
         Public Property ConnectionString As String
 
@@ -307,7 +304,7 @@ Namespace BusinessLayer.DIOT
     ''' their VAT bases, their payments, the imports of the customs data stage (pedimentos) and the return rows
     ''' grouped by supplier.
     ''' </summary>
-    Public Class CLS_DIOT_BAL
+    Partial Public Class CLS_DIOT_BAL
 
         ''' <summary>Where the vouchers come from: the program's own book (Facturas), its payments (Pagos) or AuditaNET.</summary>
         Public Enum Origen
@@ -406,7 +403,7 @@ Namespace BusinessLayer.DIOT
                 dt.Columns.Add(c, GetType(String))
             Next
             For Each c In {"TipoCambio", "SubTotal", "IVA", "Total", "TotalDePagos", "TotalDeNotas", "TotalPagado", "Saldo"}
-                dt.Columns.Add(c, GetType(Decimal))
+                dt.Columns.Add(c, GetType(Double))
             Next
             For Each c In {"Pagado", "Aplica", "HasError"}
                 dt.Columns.Add(c, GetType(Boolean)).DefaultValue = False

@@ -37,7 +37,7 @@ Partial Public Class DiotForm
             ' search runs on the other thread and is not caught here.
             Callback.RunMethod(New Threading.Thread(
             Sub()
-                SearchFacturas(iYear, iMonth, sTable)
+                LoadData(iYear, iMonth, sTable)
             End Sub))
 
         Catch ex As Exception
@@ -57,7 +57,7 @@ Partial Public Class DiotForm
             Period = $"{MonthsComboBoxEdit.Text} de {YearsComboBoxEdit.Text}"
             Callback.RunMethod(New Threading.Thread(
             Sub()
-                GenerarBuscarFacturas(iYear, iMonth, sTable)
+                LoadData(iYear, iMonth, sTable)
             End Sub))
 
         Catch ex As Exception
@@ -74,9 +74,8 @@ Partial Public Class DiotForm
                 If Not String.IsNullOrEmpty(sFileName) Then
                     Callback.RunMethod(New Threading.Thread(
                     Sub()
-                        ' The batch save calls SaveFiles without the third argument. The Excel
-                        ' save passes True.
-                        SaveFiles(dtDiot, sFileName)
+                        ' The batch save writes the text file; the Excel save opens the workbook.
+                        SaveBatch(sFileName)
                     End Sub))
                 End If
             Else
@@ -95,7 +94,7 @@ Partial Public Class DiotForm
                 If Not String.IsNullOrEmpty(sFileName) Then
                     Callback.RunMethod(New Threading.Thread(
                     Sub()
-                        SaveFiles(dtDiot, sFileName, True)
+                        SaveExcel(sFileName, True)
                     End Sub))
                 End If
             Else
@@ -139,6 +138,21 @@ Partial Public Class DiotForm
         Catch
 
         End Try
+    End Sub
+
+    ''' <summary>Includes or excludes the selected imports of the foreign trade grid from the return (their Aplica).</summary>
+    Private Sub IncludeCESimpleButton_Click(sender As Object, e As EventArgs) Handles IncludeCESimpleButton.Click
+        SetAplicaComercioExterior(True)
+    End Sub
+
+    Private Sub ExcludeCESimpleButton_Click(sender As Object, e As EventArgs) Handles ExcludeCESimpleButton.Click
+        SetAplicaComercioExterior(False)
+    End Sub
+
+    Private Sub SetAplicaComercioExterior(ByVal value As Boolean)
+        For Each handle As Integer In ComercioExteriorGridView.GetSelectedRows()
+            If handle >= 0 Then ComercioExteriorGridView.SetRowCellValue(handle, "Aplica", value)
+        Next
     End Sub
 
 End Class

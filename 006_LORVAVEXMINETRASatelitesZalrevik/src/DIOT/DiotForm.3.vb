@@ -47,7 +47,7 @@ Namespace DIOT
                 ElseIf Seleccionado IsNot Nothing AndAlso Seleccionado.Length = 1 Then
                     Dim UUID As String = FacturasGridView.GetRowCellValue(Seleccionado(0), "UUID").ToString
                     If Not String.IsNullOrEmpty(UUID.Trim) Then
-                        Using Detalle As New InvoiceDetailForm
+                        Using Detalle As New XmlViewForm
                             Dim gMaestraInfo As New CLS_gMaestraInfo
                             Dim gMaestraBAL As New CLS_gMaestraBAL
 
@@ -167,7 +167,7 @@ Namespace DIOT
                                     End If
 
                                     'Escribimos los archivos en el directorio seleccionado 
-                                    CLS_FileAccess.WriteFile(String.Format("{0}\{1}", seleccionDirectorio, UUID & ".xml"), xmlbytes)
+                                    PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(String.Format("{0}\{1}", seleccionDirectorio, UUID & ".xml"), xmlbytes)
                                 End If
 
                             Next
@@ -479,7 +479,7 @@ Namespace DIOT
                     ' The template is rewritten from the embedded resource whenever it is absent.
                     ' Because it is deleted after each save, every export starts from the resource
                     ' copy.
-                    CLS_FileAccess.WriteFile(TemplateSource, My.Resources.TemplateDIOT)
+                    PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(TemplateSource, My.Resources.TemplateDIOT)
                 End If
 
                 Dim ExcelDocument As IWorkbook = Factory.GetWorkbook(TemplateSource)

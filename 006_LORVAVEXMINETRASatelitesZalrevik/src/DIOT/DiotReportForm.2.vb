@@ -55,6 +55,11 @@ Namespace DIOT
                                                                        dsComercioExterior = DIOT_BAL.GetComercioExterior(year, month, type)
                                                                        dtFacturasDiot = DIOT_BAL.GetFacturasDIOT(fechaFin, Periodo, year, month)
                                                                        dtDiot = DIOT_BAL.GetData(year, month)
+                                                                       ' The results are published to the grids: the invoices (also the pivot's table), the imports and the return.
+                                                                       ds = New DataSet : ds.Tables.Add(dtFacturasDiot)
+                                                                       Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATE", .TableValue = dtFacturasDiot})
+                                                                       Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATECOMERCIO", .TableValue = dsComercioExterior.Tables(0)})
+                                                                       Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATEDIOT", .TableValue = dtDiot})
                                                                        ' AndAlso binds tighter than OrElse, so this reads
                                                                        ' as "dtDiot has rows, or dtFacturasDiot has rows".
                                                                        ' EnabledButtons then checks dtDiot again, so the
@@ -84,6 +89,7 @@ Namespace DIOT
                 Callback.RunMethod(New System.Threading.Thread(Sub()
 
                                                                    dtDiot = DIOT_BAL.GetData(year, month)
+                                                                   Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATEDIOT", .TableValue = dtDiot})
                                                                End Sub
                                     ))
 
@@ -132,7 +138,7 @@ Namespace DIOT
 
                         Callback.RunMethod(New System.Threading.Thread(Sub()
 
-                                                                           SaveExcel(FilePath)
+                                                                           SaveExcel(FilePath, True)
                                                                        End Sub
                                     ))
 
@@ -196,7 +202,7 @@ Namespace DIOT
                     UUId = FacturasGridView.GetRowCellValue(selectedRows(0), "UUID").ToString
                     If Not String.IsNullOrEmpty(UUId.Trim) Then
 
-                        Using ctrl As New InvoiceDetailForm
+                        Using ctrl As New XmlViewForm
                             FacturaInfo = New Core.EntityObjects.CLS_gMaestraInfo
                             gMaestraBAL = New Core.BusinessLayer.CLS_gMaestraBAL
 
@@ -214,7 +220,7 @@ Namespace DIOT
                             ' Both an empty XML and a whitespace-only XML count as missing. The
                             ' exception is caught below and shown as an information message.
                             If String.IsNullOrEmpty(FacturaInfo.XML) OrElse String.Compare(FacturaInfo.XML.Trim(), String.Empty, True) = 0 Then
-                                ' Throwing inside the Using block disposes InvoiceDetailForm
+                                ' Throwing inside the Using block disposes XmlViewForm
                                 ' before it is ever shown.
                                 Throw New Exception("El registro seleccionado no contiene el XML. Algunas ocaciones el SAT no regresa el XML verifique el UUID seleccionado en el portal de contribuyente del SAT.")
                             End If
@@ -346,7 +352,7 @@ Namespace DIOT
                     ' selectedRows and FolderPath are captured before the thread starts, so later
                     ' grid changes do not affect the download.
                     BackGroupThread = New Threading.Thread(Sub()
-                                                               DonwloadXML(selectedRows, FolderPath)
+                                                               DownloadXML(selectedRows, FolderPath)
                                                            End Sub)
                     Callback.RunMethod(BackGroupThread)
                 Else
@@ -369,11 +375,11 @@ Namespace DIOT
 
                 Dim selectedRows() As Integer = FacturasGridView.GetSelectedRows()
 
-                ' Every selected row is passed to DonwloadPDF. There is no single-row limit here.
+                ' Every selected row is passed to DownloadPDF. There is no single-row limit here.
                 If selectedRows.Length > 0 Then
 
                     Callback.RunMethod(New Threading.Thread(Sub()
-                                                                DonwloadPDF(selectedRows)
+                                                                DownloadPDF(selectedRows)
                                                             End Sub))
                 Else
                     MessageBox.Show("Seleccione un registro", "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -658,6 +664,21 @@ Namespace DIOT
                 ' runs on the background thread.
                 Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "ERROR", .MssgError = String.Format("SaveBatch: {0}", ex.Message)})
             End Try
+        End Sub
+
+        ''' <summary>Includes or excludes the selected imports of the foreign trade grid from the return (their Aplica).</summary>
+        Private Sub IncludeCESimpleButton_Click(sender As Object, e As EventArgs) Handles IncludeCESimpleButton.Click
+            SetAplicaComercioExterior(True)
+        End Sub
+
+        Private Sub ExcludeCESimpleButton_Click(sender As Object, e As EventArgs) Handles ExcludeCESimpleButton.Click
+            SetAplicaComercioExterior(False)
+        End Sub
+
+        Private Sub SetAplicaComercioExterior(ByVal value As Boolean)
+            For Each handle As Integer In ComercioExteriorGridView.GetSelectedRows()
+                If handle >= 0 Then ComercioExteriorGridView.SetRowCellValue(handle, "Aplica", value)
+            Next
         End Sub
 
     End Class

@@ -68,7 +68,7 @@ Namespace DIOT
                 ' File.Exists is False for a directory, so CreateDirectory runs every time. It
                 ' does nothing when the folder already exists.
                 If Not File.Exists(FilesDirectory) Then IO.Directory.CreateDirectory(FilesDirectory)
-                If Not File.Exists(FileFullPath) Then Call CLS_FileAccess.WriteFile(FileFullPath, My.Resources.TemplateDIOT)
+                If Not File.Exists(FileFullPath) Then Call PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(FileFullPath, My.Resources.TemplateDIOT)
 
                 Dim Workbook As IWorkbook = Factory.GetWorkbook(FileFullPath)
 

@@ -247,7 +247,7 @@ Public Class xGDC500010
                             Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "SHOWSPLASH", .MssgGral = "Por favor, espere un momento...", .MssgDet = "Abriendo documento"})
 
                             'Escribe el archivo en el Path Temporal
-                            CLS_FileAccess.WriteFile(sFileNameTempFinal, oFileAttachInfo.FileData)
+                            PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(sFileNameTempFinal, oFileAttachInfo.FileData)
 
                             'Abre el archivo temporal con la aplicacion que tiene asociado en WINDOWS
                             oProcESS = New ProcessStartInfo(sFileNameTempFinal)

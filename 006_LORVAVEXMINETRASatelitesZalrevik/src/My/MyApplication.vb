@@ -18,7 +18,7 @@ Namespace My
 
                 gSystemConfig = New CLS_ConfiguracionInfo With {
                     .ModuleName = "Zalrevik",
-                    .ApplicationDirectory = String.Format("{0}\", Application.StartupPath),
+                    .ApplicationDirectory = String.Format("{0}\", System.Windows.Forms.Application.StartupPath),
                     .TempDirectory = String.Format("{0}\ZalrevikTMP\", Environment.CurrentDirectory)
                 }
 

@@ -46,16 +46,16 @@ Namespace OC
                 Me.EnableButtons(Estatus)
                 ' These ribbon settings run after EnableButtons, so for these two items they
                 ' override whatever EnableButtons set.
-                If Estatus = Core.EntityObjects.OC.CLS_gControlOrdenCompra_Info.EstatusFactura.Solicitada Then
+                If Estatus = Core.EntityObjects.OC.CLS_gControlOrdenCompra_Info.EstatusFactura.En_Proceso_Autorizacion Then
                     Me.CambiarGastosBarButtonItem.Enabled = Not True
                 Else
                     Me.CambiarGastosBarButtonItem.Enabled = True
 
                 End If
 
-                ' For Validada the rejected column is hidden and rejecting is disabled. Every
+                ' For status 1 (no control row, so no Rechazado column) the rejected column is hidden and rejecting is disabled. Every
                 ' other status shows and enables both.
-                If Estatus = Core.EntityObjects.OC.CLS_gControlOrdenCompra_Info.EstatusFactura.Validada Then
+                If Estatus = Core.EntityObjects.OC.CLS_gControlOrdenCompra_Info.EstatusFactura.En_Proceso_Autorizacion Then
                     Me.RejectedGridColumn.Visible = False
                     Me.BtnRechazarFactura.Enabled = False
                 Else
@@ -64,9 +64,9 @@ Namespace OC
 
                 End If
 
-                ' The lambda captures the values read above, so LoadFacturas uses them rather than
+                ' The lambda captures the values read above, so Search uses them rather than
                 ' reading the editors from the worker thread.
-                Callback.RunMethod(New Threading.Thread(Sub() LoadFacturas(Year, Month, Iniciales, Estatus)))
+                Callback.RunMethod(New Threading.Thread(Sub() Search(Year, Month, Iniciales, Estatus)))
             Catch ex As Exception
                 MessageBox.Show(String.Format("SearchSimpleButton_Click:{0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
@@ -117,7 +117,7 @@ Namespace OC
                         Exit Sub
                     End If
 
-                    Using XML As New InvoiceDetailForm
+                    Using XML As New XmlViewForm
                         XML.gMaestraInfo = gComprobante
                         XML.ShowDialog()
                     End Using
@@ -395,9 +395,9 @@ Namespace OC
                     Exit Sub
                 End If
 
-                ' The same InvoiceDetailForm is used, given the whole entity. The Using block
+                ' CancelAckForm shows the entity's AcuseCancelado. The Using block
                 ' disposes it after the dialog closes.
-                Using Acuse As New InvoiceDetailForm() With {.gMaestraInfo = gComprobante}
+                Using Acuse As New CancelAckForm() With {.gMaestraInfo = gComprobante}
                     Acuse.ShowDialog()
                 End Using
 

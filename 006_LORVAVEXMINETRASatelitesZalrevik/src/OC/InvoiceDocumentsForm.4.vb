@@ -321,7 +321,7 @@ Namespace OC
                         Dim cfdiDetInfo As New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects.CLS_gComprobanteInfo
                         cfdiDetInfo = gComprobanteBal.GetEntityObject(maestraInfo.ID)
 
-                        cfdiDetInfo = gComprobanteBal.GetEntityObject(maestraInfo.ID, connectionString)
+                        cfdiDetInfo = gComprobanteBal.GetEntityObject(maestraInfo.ID)
 
                         If cfdiDetInfo IsNot Nothing Then
                             ' The QR code is built from the invoice's stamp data only when the
@@ -504,7 +504,7 @@ Namespace OC
                     Dim FolioPoliza As Integer = If(IsDBNull(FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), Me.FolioPolizaGridColumn)), 0, CType(FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), Me.FolioPolizaGridColumn), Integer))
                     ' The draft entry is built on a separate thread started through the callback,
                     ' so this handler returns before that work is done.
-                    Callback.RunMethod(New Threading.Thread(AddressOf PrepolizaFromFacturas))
+                    Callback.RunMethod(New Threading.Thread(Sub() ShowPrepoliza(User, Password, UUID, ProjectId, ProjectKey, SessionId, FolioPoliza, 0)))
                 Catch ex As Exception
                     MessageBox.Show(String.Format("PrepolizaBarButtonItem_ItemClick: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End Try

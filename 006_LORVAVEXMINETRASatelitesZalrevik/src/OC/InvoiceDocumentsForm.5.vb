@@ -8,8 +8,8 @@ Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects.OC
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.Digitalizador
 Imports LORVAVEX.MINETRA.WinForms
 Imports LORVAVEX.MINETRA.WinForms.Common.Classes
-Imports LORVAVEX.EVRERA.BackgroundTask
-Imports LORVAVEX.EVRERA.[GLOBAL]
+Imports LORVAVEX.PROCNASA.BackgroundTask
+Imports LORVAVEX.PROCNASA.[GLOBAL]
 Imports DevExpress.XtraEditors
 
 Namespace OC
@@ -25,12 +25,12 @@ Namespace OC
                     ' These checks test the status filter of the current search, not each row's
                     ' own status. They hold for the selection only as far as the grid lists rows
                     ' of that status.
-                    If EstatusBusqueda = CLS_gControlOrdenCompra_Info.EstatusFactura.Timbrado Then
+                    If EstatusBusqueda = CLS_gControlOrdenCompra_Info.EstatusFactura.En_Proceso_Autorizacion Then
                         MessageBox.Show($"Los comprobantes con estatus: [{EstatusBusqueda}] no se pueden contabilizar.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Return
                     End If
 
-                    If EstatusBusqueda = CLS_gControlOrdenCompra_Info.EstatusFactura.Contabilizado Then
+                    If EstatusBusqueda = CLS_gControlOrdenCompra_Info.EstatusFactura.Registrada Then
                         MessageBox.Show($"Los comprobantes con estatus: [{EstatusBusqueda}] no se pueden contabilizar mas de una vez.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Return
                     End If
@@ -81,7 +81,7 @@ Namespace OC
                             Dim oc_data = cOCBAL.GetEntityObjectOCByPart(oc, part)
                             ' Each row is marked as posted by hand, which sets both its status and
                             ' its posting type.
-                            oc_data.Estatus = CLS_gControlOrdenCompra_Info.EstatusFactura.Contabilizado
+                            oc_data.Estatus = CLS_gControlOrdenCompra_Info.EstatusFactura.Registrada
                             oc_data.TipoContabilizado = CLS_gControlOrdenCompra_Info.TipoContabilizacion.Manual
                             cOCBAL.Save(oc_data)
                         Next
@@ -110,12 +110,12 @@ Namespace OC
                 If Not ValidateRowSelected() Then
                     Exit Sub
                 End If
-                If EstatusBusqueda = CLS_gControlOrdenCompra_Info.EstatusFactura.Timbrado Then
+                If EstatusBusqueda = CLS_gControlOrdenCompra_Info.EstatusFactura.En_Proceso_Autorizacion Then
                     MessageBox.Show($"Los comprobantes con estatus: [{EstatusBusqueda}] no se pueden contabilizar.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return
                 End If
 
-                If EstatusBusqueda = CLS_gControlOrdenCompra_Info.EstatusFactura.Contabilizado Then
+                If EstatusBusqueda = CLS_gControlOrdenCompra_Info.EstatusFactura.Registrada Then
                     MessageBox.Show($"Los comprobantes con estatus: [{EstatusBusqueda}] no se pueden contabilizar mas de una vez.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return
                 End If
@@ -151,8 +151,8 @@ Namespace OC
                 ' A null voucher folio in the grid becomes 0.
                 Dim FolioPoliza As Integer = If(IsDBNull(FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), FolioPolizaGridColumn)), 0, FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), FolioPolizaGridColumn))
 
-                ' Posting itself runs in ContabilizaOC on a new thread started through Callback.
-                Callback.RunMethod(New Thread(AddressOf ContabilizaOC))
+                ' Posting itself runs in Contabilizar on a new thread started through Callback.
+                Callback.RunMethod(New Thread(Sub() Contabilizar(User, Password, UUID, ProjectId, ProjectKey, SessionId, FolioPoliza, 1, OrdenCompra, Partida)))
 
             Catch ex As Exception
                 MessageBox.Show($"ContabilizarBarButtonItem_ItemClick: {ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -168,7 +168,7 @@ Namespace OC
                 Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "SHOWSPLASH", .MssgGral = "Por favor, espere un momento...", .MssgDet = "Cargando Póliza..."})
 
                 ' Only posted invoices have a voucher to show.
-                If EstatusBusqueda <> CLS_gControlOrdenCompra_Info.EstatusFactura.Contabilizado Then
+                If EstatusBusqueda <> CLS_gControlOrdenCompra_Info.EstatusFactura.Registrada Then
                     MessageBox.Show($"Los comprobantes con estatus: [{EstatusBusqueda}] no tienen poliza.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return
                 End If
@@ -181,8 +181,8 @@ Namespace OC
                 Dim SessionId As Integer = CInt(SessionBal.getSessionId)
                 Dim FolioPoliza As Integer = If(IsDBNull(FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), FolioPolizaGridColumn)), 0, FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), FolioPolizaGridColumn))
 
-                ' Loading the voucher runs in GetPoliza on a new thread started through Callback.
-                Callback.RunMethod(New Thread(AddressOf GetPoliza))
+                ' Loading the voucher runs in ShowPoliza on a new thread started through Callback.
+                Callback.RunMethod(New Thread(Sub() ShowPoliza(User, Password, UUID, ProjectId, ProjectKey, SessionId, FolioPoliza, 0)))
 
             Catch ex As Exception
                 MessageBox.Show($"ShowPolizaBarButtonItem_ItemClick: {ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -130,7 +130,7 @@ Partial Public Class InvoiceDocumentsForm
         ' This call blocks until Sinf.exe exits, so callers show the splash first. The exit code
         ' is not read.
         Dim oProceso As New Process
-        oProceso.StartInfo.FileName = "Sinf.exe"
+        oProceso.StartInfo.FileName = Path.Combine(Application.StartupPath, "Sinf.exe")
         ' The arguments are joined with spaces and no quoting, so no value may contain a space.
         ' The order differs from the parameter list: Contabilizar is sent sixth and SessionId
         ' seventh.
@@ -248,7 +248,7 @@ Partial Public Class InvoiceDocumentsForm
                 ' CInt throws on a non-numeric folio. The outer Catch then reports ERROR, and Save
                 ' is not reached.
                 OrdenCompraInfo.CxpFolioPoliza = CInt(FolioPolizaSinf)
-                OrdenCompraInfo.TipoContabilizado = CLS_gControlOrdenCompra_Info.TipoContabilizacion.Automatic
+                OrdenCompraInfo.TipoContabilizado = CLS_gControlOrdenCompra_Info.TipoContabilizacion.Automatica
                 ' The order is saved before the export, so a failed export never undoes the
                 ' posting.
                 OrdenCompraBAL.Save(OrdenCompraInfo)

@@ -8,16 +8,6 @@ Namespace OC
 Partial Public Class PurchaseOrderForm
     Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
-    ''' <summary>
-    ''' UUID identifies the invoice read in SetOC. RFC and Total filter the order and line lookups.
-    ''' Estatus selects which query variant is used.
-    ''' </summary>
-    Public Property UUID As String
-    Public Property RFC As String
-    Public Property Total As Decimal
-    Public Property Estatus As Integer
-    Public Property FechaTimbrado As Date
-
     Private Sub AyudaContratos()
 
         Dim Dt As DataTable

@@ -238,7 +238,7 @@ Namespace OC
 
         ''' <summary>
         ''' Only the XML text is loaded into gMaestraInfo. The other properties of the object passed
-        ''' to InvoiceDetailForm keep their defaults. Unlike Save, errors here are rethrown instead
+        ''' to XmlViewForm keep their defaults. Unlike Save, errors here are rethrown instead
         ''' of shown.
         ''' </summary>
         Private Sub BarButtonItemVerXML_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemVerXML.ItemClick
@@ -253,7 +253,7 @@ Namespace OC
                     Throw New Exception("El registro seleccionado no contiene el XML. Algunas ocaciones el SAT no regresa el XML verifique el UUID seleccionado en el portal de contribuyente del SAT.")
                 End If
 
-                Dim invoiceDetail As New InvoiceDetailForm()
+                Dim invoiceDetail As New XmlViewForm()
                 invoiceDetail.gMaestraInfo = gMaestraInfo
                 invoiceDetail.ShowDialog()
             Catch ex As Exception
@@ -299,7 +299,7 @@ Namespace OC
                         End If
                         Dim FilePath As String = Path.Combine(Foldertemp, FileAttachInfo.FileName)
 
-                        CLS_FileAccess.WriteFile(FilePath, FileAttachInfo.FileData)
+                        PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(FilePath, FileAttachInfo.FileData)
 
                         Dim _Process As New Process()
                         _Process.StartInfo.FileName = FilePath

@@ -115,7 +115,7 @@ Partial Public Class PurchaseOrderForm2
     Private Sub SetOC()
         Me.TextEditOC.Text = Me.NumOCExpress
         ' The type field shows the enum member's name, not its numeric value.
-        Me.TextEditTipo.Text = Core.EntityObjects.OC.CLS_gControlOrdenCompra_Info.TipoOrdenCompra.OCExpress.ToString
+        Me.TextEditTipo.Text = Core.EntityObjects.OC.CLS_gControlOrdenCompra_Info.TipoOrdenCompra.E.ToString
         If Not Me.DatasetOC Is Nothing Then
             Dim E_SAT_gMaestraInfo As New Core.EntityObjects.CLS_gMaestraInfo
             Dim _BAL As New Core.BusinessLayer.CLS_gMaestraBAL
@@ -278,7 +278,7 @@ Partial Public Class PurchaseOrderForm2
         Me.FormNameBarStaticItem.Caption = Me.Name
         AddHandler Me.ButtonEditArchivo.LostFocus, AddressOf ButtonEditArchivo_LostFocus
 
-        Me.NumOCExpress = gControlOrdenBAL.NewOCExpress(Core.EntityObjects.OC.CLS_gControlOrdenCompra_Info.TipoOrdenCompra.OCExpress)
+        Me.NumOCExpress = gControlOrdenBAL.NewOCExpress(Core.EntityObjects.OC.CLS_gControlOrdenCompra_Info.TipoOrdenCompra.E)
         ' The line number is always the order number with "-1", matching what CargarArchivo
         ' builds.
         Me.NumPartida = String.Format("{0}-1", Me.NumOCExpress)

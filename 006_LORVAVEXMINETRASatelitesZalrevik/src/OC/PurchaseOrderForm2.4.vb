@@ -140,8 +140,8 @@ Namespace OC
                             nInfo.NoDePedido = NumPartida
                             nInfo.RFCProveedor = TextEditCveProv.Text
                             nInfo.UUID = UUID_OC
-                            ' New control entries always start in the Importado state.
-                            nInfo.Estatus = CLS_gControlOrdenCompra_Info.EstatusOrden.Importado
+                            ' New control entries always start in the En_Captura state.
+                            nInfo.Estatus = CLS_gControlOrdenCompra_Info.EstatusFactura.En_Captura
                             gControlOrdenCompraBAL.Save(nInfo)
                         End If
 
@@ -176,13 +176,13 @@ Namespace OC
             ' change to the text requests a new number. The partida is that number plus "-1", so
             ' "E100" gives "E100-1".
             If Not String.IsNullOrEmpty(TextEditContrato.Text) Then
-                TextEditTipo.Text = CLS_gControlOrdenCompra_Info.TipoOrdenCompra.Serie.ToString
-                NumOCExpress = gControlOrdenBAL.NewOCExpress(CLS_gControlOrdenCompra_Info.TipoOrdenCompra.Serie)
+                TextEditTipo.Text = CLS_gControlOrdenCompra_Info.TipoOrdenCompra.A.ToString
+                NumOCExpress = gControlOrdenBAL.NewOCExpress(CLS_gControlOrdenCompra_Info.TipoOrdenCompra.A)
                 NumPartida = $"{NumOCExpress}-1"
                 TextEditOC.Text = NumOCExpress
             Else
-                TextEditTipo.Text = CLS_gControlOrdenCompra_Info.TipoOrdenCompra.Express.ToString
-                NumOCExpress = gControlOrdenBAL.NewOCExpress(CLS_gControlOrdenCompra_Info.TipoOrdenCompra.Express)
+                TextEditTipo.Text = CLS_gControlOrdenCompra_Info.TipoOrdenCompra.E.ToString
+                NumOCExpress = gControlOrdenBAL.NewOCExpress(CLS_gControlOrdenCompra_Info.TipoOrdenCompra.E)
                 NumPartida = $"{NumOCExpress}-1"
                 TextEditOC.Text = NumOCExpress
             End If
@@ -267,7 +267,7 @@ Namespace OC
                 If String.IsNullOrWhiteSpace(_gMaestraInfo.XML) Then
                     Throw New Exception("El registro seleccionado no contiene el XML. Algunas ocaciones el SAT no regresa el XML verifique el UUID seleccionado en el portal de contribuyente del SAT.")
                 Else
-                    Dim _ViewerXML As New InvoiceDetailForm
+                    Dim _ViewerXML As New XmlViewForm
                     _ViewerXML.gMaestraInfo = _gMaestraInfo
                     _ViewerXML.ShowDialog()
                 End If
@@ -312,7 +312,7 @@ Namespace OC
                         ' The attachment's own file name is used, so an earlier file with the same
                         ' name is overwritten.
                         Dim _filePdf As String = IO.Path.Combine(_tempPath, fileAttachInfo.FileName)
-                        CLS_FileAccess.WriteFile(_filePdf, fileAttachInfo.FileData)
+                        PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(_filePdf, fileAttachInfo.FileData)
                         Dim _viewPDF As New Process()
                         _viewPDF.StartInfo.FileName = _filePdf
                         ' The .NET Framework starts the file through the shell by default, so the
@@ -392,6 +392,11 @@ Namespace OC
                 End Try
 
             End If
+        End Sub
+
+        ''' <summary>Picks the file attached to the order (enabled while several cost centres are checked).</summary>
+        Private Sub BarButtonItemAdjuntar_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemAdjuntar.ItemClick
+            ButtonEditArchivo.Text = CargarArchivo()
         End Sub
 
     End Class

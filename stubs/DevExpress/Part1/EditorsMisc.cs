@@ -176,6 +176,7 @@ namespace DevExpress.XtraEditors
         bool horizontal = true;
         int splitterPosition = -1;
         SplitPanelVisibility visibility;
+        public new Controls.BorderStyles BorderStyle { get; set; }
         public bool Horizontal { get => horizontal; set { horizontal = value; Orientation = value ? Orientation.Vertical : Orientation.Horizontal; ApplyPosition(); } }
         public int SplitterPosition { get => SplitterDistance; set { splitterPosition = value; ApplyPosition(); } }
         void ApplyPosition()

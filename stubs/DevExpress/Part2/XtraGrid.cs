@@ -280,6 +280,7 @@ namespace DevExpress.XtraGrid.Columns
         public string SummaryText { get { return Summary.Count == 0 ? "" : Summary[0].SummaryText; } }
         public Type ColumnType { get { return View == null ? typeof(object) : View.GetColumnType(this); } }
         public void BestFit() { View?.BestFitColumn(this); }
+        public void Group() { if (GroupIndex < 0 && View != null) GroupIndex = View.Columns.Count(c => c.GroupIndex >= 0); }
         public override string ToString() { return Caption; }
     }
 
@@ -293,6 +294,7 @@ namespace DevExpress.XtraGrid.Columns
         }
         public GridColumn ColumnByFieldName(string fieldName) { return this[fieldName]; }
         public GridColumn ColumnByName(string name) { return this.FirstOrDefault(c => c.Name == name); }
+        public new IEnumerable<GridColumn> Reverse() { return Enumerable.Reverse(this); }
         public new void Add(GridColumn column) { column.View = _view; base.Add(column); _view?.ColumnsChanged(); }
         public GridColumn Add() { var c = new GridColumn(); Add(c); return c; }
         public void AddRange(GridColumn[] columns) { foreach (var c in columns) { c.View = _view; base.Add(c); } _view?.ColumnsChanged(); }

@@ -185,7 +185,9 @@ namespace DevExpress.XtraGrid.Views.Grid
         public int DetailHeight { get; set; } = 350;
         public Rectangle CustomizationFormBounds { get; set; }
         public int RowHeight { get; set; } = -1;
-        public int GroupCount { get { return 0; } }
+        // Grouping is not shown by this stand-in: the rows stay flat, so no column counts as grouped.
+        public int GroupCount { get { return 0; } set { } }
+        public XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
         public string GroupPanelText { get; set; }
         public string NewItemRowText { get; set; }
         public int TopRowIndex { get { return Grid?.FirstDisplayedScrollingRowIndex ?? 0; } set { if (Grid != null && value >= 0 && value < Grid.RowCount) Grid.FirstDisplayedScrollingRowIndex = value; } }

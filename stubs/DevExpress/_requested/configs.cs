@@ -1,8 +1,7 @@
-// Requested by configs (006 GroupCreationForm, GroupsListForm, ParametersForm).
-// Nothing to compile here: these are changes to existing stand-in classes, for their owner (Part2, XtraGridGridView.cs).
+// Requested by configs (006 ImportConfigEditForm). Nothing to compile here: a change to an existing stand-in class, for its owner.
+// (GridView.GroupCount setter and GridView.BorderStyle, asked for earlier, are in place: thanks.)
 //
-// 1. GroupCreationForm.Designer.vb and GroupsListForm.Designer.vb set  Me.GridView1.GroupCount = 1  (group by the first
-//    sorted column): GridView.GroupCount needs a setter (today it is get-only and returns 0), BC30526 'ReadOnly'.
-// 2. ParametersForm.vb sets  DataView.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.Flat  on a GridView:
-//    GridView (or BaseView) needs  public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
-//    as the Part1 controls have it.
+// ComboBoxEdit.SelectedIndex (Part1/Editors.cs, the ComboBox-based editor): setting an index that does not change the
+// selection (e.g. SelectedIndex = 0 on an empty list, as ImportConfigEditForm_Load does when no virtual book exists)
+// raises SelectedIndexChanged anyway; DevExpress keeps -1 and raises nothing, so the form's handler runs on an
+// empty EditValue and shows "Object reference not set…".

@@ -31,10 +31,6 @@ Partial Public Class ZalrevikImportForm
     ''' </summary>
     Public Property OrigenesConsultados As List(Of OrigenStruct)
     ''' <summary>
-    ''' This is Nothing until assigned, the same as the list above.
-    ''' </summary>
-    Public Property CurrentSettings As GeneralSettings
-    ''' <summary>
     ''' This defaults to 0 until a caller assigns a session id.
     ''' </summary>
     Public Property SesionId As Integer

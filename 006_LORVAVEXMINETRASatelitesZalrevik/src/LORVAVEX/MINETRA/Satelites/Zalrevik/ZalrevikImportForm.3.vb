@@ -237,7 +237,7 @@ Partial Public Class ZalrevikImportForm
             ' The origin IDs 1, 2 and 3 are tied here to Clientes, Proveedores and Recibos de
             ' Nómina. An origin stays in the query list only if at least one selected grouping
             ' belongs to it, so an empty AgrupacionIdList removes all three.
-            For Each AgrupacionId In AgrupacionIdList
+            For Each AgrupacionId As Integer In AgrupacionIdList
                 If AgrupacionesList.Exists(Function(X) X.IDOrigen = 1 AndAlso X.IDAgrupacion = AgrupacionId) Then
                     contieneClientes = True
                 End If
@@ -282,9 +282,10 @@ Partial Public Class ZalrevikImportForm
                 For Each pOrigen In list_Origenes
 
 
-                    ' Only origins already registered in OrigenesConsultados are queried. The name
-                    ' is compared exactly as it comes from the split, quotes included.
-                    If (OrigenesConsultados.Exists(Function(x) x.Nombre = pOrigen)) Then
+                    ' Only origins registered in OrigenesConsultados and not consulted yet are queried,
+                    ' so the accumulated lists hold each voucher once. The name is compared without
+                    ' the quotes the list carries.
+                    If (OrigenesConsultados.Exists(Function(x) x.Nombre = pOrigen.Replace("'", String.Empty) AndAlso Not x.Consultado)) Then
 
                         UpdateOrigen(pOrigen.Replace("'", String.Empty))
 

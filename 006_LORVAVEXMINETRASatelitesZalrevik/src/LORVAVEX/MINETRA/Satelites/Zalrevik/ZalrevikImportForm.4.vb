@@ -368,7 +368,7 @@ Partial Public Class ZalrevikImportForm
             Dim Agrupaciones As List(Of CLS_AgrupacionesInfo) = Me.AgrupacionesList
 
             Call SetProgramMessage("Cargando comprobantes del mes y año seleccionado...")
-            callback2.RunMethod(New Thread(Sub() LoadInformationToComprobantes(SearchText, IdList, SearchOption, SearchFilter, Settings, OrigenList, Agrupaciones)))
+            callback2.RunMethod(New Thread(Sub() SearchData(SearchText, IdList, Agrupaciones, OrigenList, Settings, SearchOption, SearchFilter)))
 
         Catch ex As Exception
             bEnableEvents = True
@@ -419,7 +419,7 @@ Partial Public Class ZalrevikImportForm
 
                 Me.FormCtrL_GeneralAgrupaciones.PivotGridControl1.Enabled = False
                 Me.SetProgramMessage("Cargando resumen mensual...")
-                callback.RunMethod(New Thread(Sub() LoadDataGridView(Year, Month, Key)))
+                callback.RunMethod(New Thread(Sub() SearchMonthlySummary(CurrentSettings.m_gMaestraBAL, Year, Month, Key)))
 
             Catch ex As Exception
                 bEnableEvents = True
@@ -544,7 +544,7 @@ Partial Public Class ZalrevikImportForm
                                 rowList.Add(TryCast(TempGridCheckMarkSelection.GetSelectedRow(i), CLS_gMaestraInfo))
                             Next
                             If rowList.Count > 0 Then
-                                Using ChangeDate As New xGDC190010
+                                Using ChangeDate As New ChangeYearForm
                                     ChangeDate.gMaestraList = rowList
                                     ChangeDate.ShowDialog()
                                 End Using

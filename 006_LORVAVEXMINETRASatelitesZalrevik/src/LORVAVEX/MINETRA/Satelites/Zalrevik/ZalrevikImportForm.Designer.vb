@@ -94,7 +94,7 @@ Partial Class ZalrevikImportForm
         Me.SearchSimpleButton = New DevExpress.XtraEditors.SimpleButton()
         Me.AnioSpinEdit = New DevExpress.XtraEditors.SpinEdit()
         Me.OrigenLabelControl = New DevExpress.XtraEditors.LabelControl()
-        Me.SplashScreenManager1 = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(LORVAVEX.MINETRA.Satelites.Zalrevik.GeneralWaitForm), True, True)
+        Me.SplashScreenManager1 = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(LORVAVEX.MINETRA.WinForms.GeneralWaitForm), True, True)
         CType(Me.RibbonControl, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ClientPanel, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ClientPanel.SuspendLayout()

@@ -87,7 +87,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                         Me.ConfigImportFromViewTH()
                     Case "GAW"
                         Dim ps As New Process()
-                        ps.StartInfo.FileName = System.Windows.Forms.Application.StartupPath + "\\AuditaNET.exe"
+                        ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
                         ps.StartInfo.Arguments = LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login + " " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password + " ANFD 0"
                         ps.StartInfo.WorkingDirectory = Environment.CurrentDirectory
                         ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
@@ -301,7 +301,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                         Dim frm As New Forms.DIOT.DiotThirdPartyAccountsForm
                         frm.ShowDialog()
                     Case "GJS"
-                        Dim frm As New Forms.Utilerias.xGDU100010
+                        Dim frm As New Forms.xGDC220010
                         frm.ShowDialog()
                     Case "GJR"
                         Dim frm As New Forms.DIOT.DiotForm
@@ -313,7 +313,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                         Dim frm As New Forms.DIOT.xGDP110010
                         frm.ShowDialog()
                     Case "GJV"
-                        Dim frm As New Forms.DIOT.xGDC470010
+                        Dim frm As New Forms.DIOT.DiotSettingsForm
                         frm.ShowDialog()
                     Case "GJW"
                         LayoutImportTXTBrinoTix()
@@ -348,7 +348,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                         Dim frm As New Forms.ExternalTableConfigForm
                         frm.ShowDialog()
                     Case "GKB"
-                        Dim frm As New Forms.xGDC470010
+                        Dim frm As New Forms.DIOT.DiotSettingsForm
                         frm.ShowDialog()
                     Case "GKC"
                         ImportarArchivoCSV()
@@ -423,7 +423,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
         End Sub
 
         Private Sub PerformMenuRestricciones()
-            Dim AppPath As String = Application.StartupPath + "\AuditaNET.exe " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login + " " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password + " xANC220010 "
+            Dim AppPath As String = Path.Combine(Application.StartupPath, "AuditaNET.exe") + " " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login + " " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password + " xANC220010 "
             Shell(AppPath, vbHide, True, -1)
         End Sub
 
@@ -730,7 +730,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
         Private Sub PerformComprobantesImportados_Misatix()
 
             Dim ps As New Process()
-            ps.StartInfo.FileName = System.Windows.Forms.Application.StartupPath + "\\AuditaNET.exe"
+            ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
             ps.StartInfo.Arguments = LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login + " " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password + " COMP_IMP_MISATIX 0"
             ps.StartInfo.WorkingDirectory = Environment.CurrentDirectory
             ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
@@ -1402,7 +1402,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
 
             Try
 
-                Dim oFrmImport As New LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.xGDC320110
+                Dim oFrmImport As New LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.xGDC460010
                 oFrmImport.ShowDialog()
             Catch ex As Exception
                 MessageBox.Show(String.Format(String.Format("PerformServerConfigXml: {0}", ex.Message)), "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1528,7 +1528,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
 
         Private Sub PerformVerPDFfactura(ByVal UUID As String, ByVal satellite As Integer)
             Dim ps As New Process()
-            ps.StartInfo.FileName = "AuditaNET.exe"
+            ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
             ps.StartInfo.Arguments = String.Format("{0} {1} VERFACTURA {2} {3}", LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password, UUID, satellite)
             ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ps.Start()
@@ -1552,7 +1552,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
 
             Try
 
-                Dim oFrmconfigMultiEmpresa As New LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.MultiCompanyConfigLoader
+                Dim oFrmconfigMultiEmpresa As New LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.WebServiceCredentialsForm
                 oFrmconfigMultiEmpresa.ShowDialog()
             Catch ex As Exception
                 MessageBox.Show(String.Format(String.Format("PerformServerConfigXml: {0}", ex.Message)), "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1561,7 +1561,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
 
         Private Sub performExportarXML(ByVal UUID As String)
             Dim ps As New Process()
-            ps.StartInfo.FileName = "AuditaNET.exe"
+            ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
             ps.StartInfo.Arguments = String.Format("{0} {1} EXPORTARXMLPAGOS {2}", LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password, UUID)
             ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ps.Start()
@@ -1570,7 +1570,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
 
         Private Sub performExportarPDF(ByVal UUID As String)
             Dim ps As New Process()
-            ps.StartInfo.FileName = "AuditaNET.exe"
+            ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
             ps.StartInfo.Arguments = String.Format("{0} {1} EXPORTARPDFPAGOS {2}", LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password, UUID)
             ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ps.Start()

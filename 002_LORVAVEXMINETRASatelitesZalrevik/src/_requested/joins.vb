@@ -1,0 +1,13 @@
+' Requested by joins (006 CLS_MenuOption, option EXPORTARPDFPAGOS): members the menu options call.
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
+
+Namespace BusinessLayer
+
+    Partial Public Class CLS_gMaestraBAL
+        ''' <summary>The voucher's output file name in the default format ([RFCRECEPTOR]_[SERIE][FOLIO]).</summary>
+        Public Function GetMaestraOutputFileName(ByVal Info As CLS_gMaestraInfo) As String
+            Return GetMaestraOutputFileName(Info, String.Empty)
+        End Function
+    End Class
+
+End Namespace
