@@ -487,10 +487,12 @@ Public Class CLS_ImportarCFDIv2
                         curentFolioBitacora -= 1
                         For Each row As DataRow In dataToImport.Tables("gBitacora").Rows
                             row("NUM_DOC") = curentFolioBitacora + Convert.ToInt64(row("NUM_DOC").ToString())
-                            ' A blank IdgMaestra is left blank instead of shifted, because
-                            ' Convert would throw on an empty string.
+                            ' A blank IdgMaestra (a file that was not imported) is left blank,
+                            ' as NULL, instead of shifted: Convert would throw on an empty string.
                             If (Not String.IsNullOrWhiteSpace(row("IdgMaestra").ToString)) Then
                                 row("IdgMaestra") = curentFolioGMaster + Convert.ToInt32(row("IdgMaestra").ToString())
+                            Else
+                                row("IdgMaestra") = DBNull.Value
                             End If
                         Next
                     Case "FailImportXml"

@@ -11,14 +11,6 @@ Public Class AnnualSummaryForm
 
 #Region "Eventos"
     Private Sub ShowBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ShowBarButtonItem.ItemClick
-        ' The chart draws the pivot's cells: a series for each column, the rows as its arguments.
-        chartControl1.DataSource = ResultpivotGridControl
-        Using chartForm As New Form With {.Text = ShowBarButtonItem.Caption, .Size = New Size(800, 500), .StartPosition = FormStartPosition.CenterParent}
-            chartControl1.Dock = DockStyle.Fill
-            chartForm.Controls.Add(chartControl1)
-            chartForm.ShowDialog(Me)
-            chartForm.Controls.Remove(chartControl1)
-        End Using
     End Sub
     Private Sub PrintPreviewBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles PrintPreviewBarButtonItem.ItemClick
         ResultpivotGridControl.ShowPrintPreview()

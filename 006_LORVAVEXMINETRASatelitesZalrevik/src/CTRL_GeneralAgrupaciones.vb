@@ -6,9 +6,8 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik
     ''' The month's summary of the imported vouchers by group (origin, voucher type, group against status).
     ''' Clicking a cell selects the groups and statuses under it and raises FocuserRowChanged, so the
     ''' screen that holds the control lists those vouchers.
-    ''' The data is the table of CLS_gMaestraBAL.GetResumenMensual (Origen, TipoComprobante, Agrupacion,
-    ''' Comprobantes, Total, and AgrupacionId and Estatus ("Vigente"/"Cancelado") where it gives them). Without
-    ''' AgrupacionId a row's group is found by its name, origin and voucher type.
+    ''' The data is the table of CLS_gMaestraBAL.GetResumenMensual: Origen, TipoComprobante, Agrupacion,
+    ''' AgrupacionId, Estatus ("Vigente"/"Cancelado"), Comprobantes, Total.
     ''' </summary>
     Public Class CTRL_GeneralAgrupaciones
         Inherits System.Windows.Forms.UserControl
@@ -27,7 +26,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik
         Public Property EstatusList As List(Of String)
         ''' <summary>When False the cancelled vouchers are left out of the summary.</summary>
         Public Property IsCancelledVisible As Boolean
-        ''' <summary>A yearly summary shows the months as columns instead of the status.</summary>
+        ''' <summary>A yearly summary does not split the columns by status.</summary>
         Public Property IsResumenAnual As Boolean
 
         Private m_Data As DataTable
@@ -55,15 +54,6 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik
                     kept.ImportRow(r)
                 Next
                 Data = kept
-            End If
-            If Data IsNot Nothing AndAlso Not Data.Columns.Contains("AgrupacionId") Then
-                Data = Data.Copy()
-                Data.Columns.Add("AgrupacionId", GetType(Integer))
-                Dim groups = New Core.BusinessLayer.CLS_AgrupacionesBAL().GetEntityObjects()
-                For Each r As DataRow In Data.Rows
-                    Dim g = groups.Find(Function(x) x.Nombre = r("Agrupacion").ToString AndAlso x.Origen = r("Origen").ToString AndAlso x.TipoComprobante = r("TipoComprobante").ToString)
-                    If g IsNot Nothing Then r("AgrupacionId") = g.Id
-                Next
             End If
             m_Data = Data
             PivotGridControl1.Fields("EstatusField").Area = If(IsResumenAnual, PivotArea.FilterArea, PivotArea.ColumnArea)

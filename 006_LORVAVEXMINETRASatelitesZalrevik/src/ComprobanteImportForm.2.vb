@@ -49,6 +49,7 @@ Partial Public Class ComprobanteImportForm
                     ' lands in the Catch and skips all remaining setup, including the automatic
                     ' search.
                     OriginalConnectionString = [GLOBAL].CONFIG.SystemConnectionString
+                    SelectedConnectionString = OriginalConnectionString
                     OriginalProjectId = CInt([GLOBAL].CONFIG.ProjectCode)
 
                     OrganizeFiles = New CLS_OrganizeFiles()

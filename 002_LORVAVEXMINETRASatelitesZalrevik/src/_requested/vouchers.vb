@@ -1,8 +1,7 @@
 ' Requested by vouchers (006 CfdiImportForm, ZalrevikImportForm, AnnualSummaryForm): the members those screens call.
-' Asked of core: GetResumenMensual's rows (CLS_gMaestraBAL.Resumen.vb) with the group's AgrupacionId too, so that
-' CTRL_GeneralAgrupaciones (006) selects groups by id; until then the control finds the id by name, origin and type.
-' Left to core (named by diotoc too): CLS_QRCodeBAL.BuildAndInsertQRCode(Key, Id, Total, TipoDeCambio, Version, SelloCFD,
-' RFCEmisor, RFCReceptor, UUID, Tipo) and DeleteQRCode(Key, Id) (CfdiImportForm.3, ZalrevikImportForm.5/.6).
+' Asked of core (no code here): on a new database CLS_GeneralConfigBAL.GetGeneralConfig gives Nothing (no gConfiguracionGeneral
+' record yet), and ZalrevikImportForm.3 LoadSettingsSatellite (option GAD), CfdiImportForm.3 SearchSimpleButton_Click and
+' xGDC260010 read its fields straight away ("Object reference not set" when GAD opens before GAI saved a configuration).
 Imports System.Configuration
 Imports System.Data.SqlClient
 Imports System.Net

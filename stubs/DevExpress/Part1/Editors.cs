@@ -353,7 +353,7 @@ namespace DevExpress.XtraEditors
         public int SelectedIndex
         {
             get => Combo.SelectedIndex;
-            set { EditValue = value >= 0 && value < Properties.Items.Count ? Properties.Items[value] : null; RaiseSelectedIndexChanged(); }
+            set { int old = Combo.SelectedIndex; EditValue = value >= 0 && value < Properties.Items.Count ? Properties.Items[value] : null; if (Combo.SelectedIndex != old) RaiseSelectedIndexChanged(); }
         }
         public object SelectedItem { get => Combo.SelectedItem; set => EditValue = value; }
         public override void ShowPopup() { Combo.DroppedDown = true; }

@@ -30,7 +30,7 @@ namespace DevExpress.XtraCharts
         public NumericOptions NumericOptions { get; } = new NumericOptions();
         public string VisibleInPanesSerializable { get; set; }
     }
-    public class Diagram { }
+    public class Diagram : ISupportInitialize { public void BeginInit() { } public void EndInit() { } }
     public class XYDiagram : Diagram { public Axis AxisX { get; } = new Axis(); public Axis AxisY { get; } = new Axis(); public bool Rotated { get; set; } }
     public class Legend { public double MaxHorizontalPercentage { get; set; } = 100; public double MaxVerticalPercentage { get; set; } = 100; public bool Visible { get; set; } = true; }
 

@@ -80,7 +80,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public virtual void SaveLayoutToStream(Stream stream) { }
         public virtual void RestoreLayoutFromStream(Stream stream) { }
         public void SaveLayoutToXml(string xmlFile) { using (var s = File.Create(xmlFile)) SaveLayoutToStream(s); }
-        public void RestoreLayoutFromXml(string xmlFile) { if (File.Exists(xmlFile)) using (var s = File.OpenRead(xmlFile)) RestoreLayoutFromStream(s); }
+        public void RestoreLayoutFromXml(string xmlFile) { if (File.Exists(xmlFile)) using (var s = new MemoryStream(File.ReadAllBytes(xmlFile))) RestoreLayoutFromStream(s); }
     }
 
     public class ColumnViewOptionsBehavior

@@ -1,0 +1,224 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Forms
+Imports LORVAVEX.PROCNASA
+Imports Xunit
+
+' The tests share LORVAVEX.PROCNASA.GLOBAL and open modal screens on one thread, so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Friend Module TestSupport
+
+    Private ReadOnly Prepared As New HashSet(Of String)
+    Private ReadOnly Verified As New HashSet(Of String)
+
+    ''' <summary>
+    ''' Starts the program as My.Application's Startup does, against the SQL Server stand-in (env var ZALREVIK_TEST_SQL):
+    ''' writes a lorvavex.sys whose system database is Catalog (the eBook tables of database/20_corefoundation.sql are
+    ''' loaded into it the first time), reads it through CLS_Config99 from the working folder, and signs in the demo user.
+    ''' With Verify the table verification (option GAA's work) has run on that database, so Zalrevik's books exist.
+    ''' </summary>
+    Public Sub StartProgram(ByVal Catalog As String, Optional ByVal Verify As Boolean = True)
+        Dim cs As String = Environment.GetEnvironmentVariable("ZALREVIK_TEST_SQL")
+        If String.IsNullOrWhiteSpace(cs) Then
+            Assert.Fail("ZALREVIK_TEST_SQL is not set: start the SQL Server stand-in loaded with database/*.sql and set ZALREVIK_TEST_SQL to its connection string (tools/build-and-test.sh does both).")
+        End If
+        Dim sys As String = Db(cs, Catalog)
+        If Prepared.Add(Catalog) Then LoadSystemTables(sys)
+
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "zalrevik-forms-tests", Catalog)
+        IO.Directory.CreateDirectory(dir)
+        IO.File.WriteAllLines(IO.Path.Combine(dir, "lorvavex.sys"), {
+            "SystemConnectionString=" & sys, "EstuderConnectionString=" & Db(cs, "Estuder"),
+            "PassConnectionString=" & Db(cs, "Pass"), "DbMinetraConnectionString=" & Db(cs, "Minetra"),
+            "DbSystem=" & Catalog, "ProjectName=Forms tests", "ProjectCode=1", "LicenseSerial="})
+        Environment.CurrentDirectory = dir
+        gSystemConfig = New CLS_ConfiguracionInfo With {
+            .ModuleName = "Zalrevik", .ApplicationDirectory = AppDomain.CurrentDomain.BaseDirectory,
+            .TempDirectory = IO.Path.Combine(dir, "ZalrevikTMP") & IO.Path.DirectorySeparatorChar}
+        [GLOBAL].SateliteProductName = "Zalrevik"
+        [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99("Lorvavex", Environment.CurrentDirectory)
+        With [GLOBAL].CONFIG
+            .Read()
+            .CONN_STRING_PASS = .PassConnectionString
+            .CONN_STRING_BOOK = .SystemConnectionString
+            .CONN_STRING_SIST = .EstuderConnectionString
+            .CLAVE_SISTEMA = "Zalrevik"
+        End With
+        Assert.True(DataAccess.SqlHelper.VerifyDatabaseConnection([GLOBAL].CONFIG.SystemConnectionString))
+        [GLOBAL].gUsuario = Nothing
+        If Classes.CLS_USUARIO.ExistUsuario_("demo", "demo") Then [GLOBAL].gUsuario = Classes.CLS_USUARIO.GetUsuaurioByLogin_("demo")
+        Assert.NotNull([GLOBAL].gUsuario)
+        If Verify AndAlso Verified.Add(Catalog) Then
+            Call New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.CLS_Zalrevik().ExecuteAssemblyBookStructure()
+        End If
+    End Sub
+
+    Private Function Db(ByVal cs As String, ByVal Catalog As String) As String
+        Return New SqlConnectionStringBuilder(cs) With {.InitialCatalog = Catalog}.ConnectionString
+    End Function
+
+    ''' <summary>Runs the system-database part of database/20_corefoundation.sql (eBook tables and default books) in a new database.</summary>
+    Private Sub LoadSystemTables(ByVal Connection As String)
+        Using cn As New SqlConnection(Connection)
+            cn.Open()
+            Using probe As New SqlCommand("SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = 'dbCONF_BLOQ'", cn)
+                If CInt(probe.ExecuteScalar()) > 0 Then Return
+            End Using
+            Dim script As String = IO.File.ReadAllText(IO.Path.Combine(RepositoryRoot(), "database", "20_corefoundation.sql"))
+            Dim start As Integer = script.IndexOf("USE ZalrevikSys;") + "USE ZalrevikSys;".Length
+            Using cmd As New SqlCommand(script.Substring(start, script.IndexOf("USE Estuder;") - start), cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Public Function RepositoryRoot() As String
+        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While dir IsNot Nothing AndAlso Not IO.File.Exists(IO.Path.Combine(dir.FullName, "Zalrevik.sln"))
+            dir = dir.Parent
+        End While
+        If dir Is Nothing Then Assert.Fail("Zalrevik.sln not found above " & AppDomain.CurrentDomain.BaseDirectory)
+        Return dir.FullName
+    End Function
+
+    ''' <summary>Runs an option as the ribbon and the command line do, with its screens answered by a DialogWatcher.</summary>
+    Public Function RunOption(ByVal Code As String, Optional ByVal Act As Func(Of Form, Boolean) = Nothing, Optional ByVal Parameters As String() = Nothing) As DialogWatcher
+        Dim watcher As New DialogWatcher(Act)
+        Using watcher
+            Dim opt As New CLS_MenuOption(Code)
+            If Parameters IsNot Nothing Then
+                For Each p In Parameters
+                    opt.ParameterList.Add(p)
+                Next
+            End If
+            opt.PerformOption()
+        End Using
+        Return watcher
+    End Function
+
+    ''' <summary>A private or friend field of a form (the designer's controls), by name.</summary>
+    Public Function Field(Of T)(ByVal Owner As Object, ByVal Name As String) As T
+        Dim type As Type = Owner.GetType()
+        While type IsNot Nothing
+            Dim f = type.GetField(Name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+            If f IsNot Nothing Then Return CType(f.GetValue(Owner), T)
+            Dim p = type.GetProperty(Name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+            If p IsNot Nothing AndAlso p.GetIndexParameters().Length = 0 Then Return CType(p.GetValue(Owner), T)
+            type = type.BaseType
+        End While
+        Throw New MissingMemberException(Owner.GetType().Name, Name)
+    End Function
+
+End Module
+
+''' <summary>
+''' Stands in for the person in front of the screens: on a WinForms timer (it ticks inside ShowDialog's and MessageBox's
+''' loops) it looks at Application.OpenForms, records each new window (type, title and, for a message box, its text),
+''' lets the test act on it once (Act returns True to keep it open: Act then closes it itself), and closes the rest,
+''' the newest first. A message box is answered Yes/OK unless Act set its DialogResult.
+''' </summary>
+Public Class DialogWatcher
+    Implements IDisposable
+
+    Public ReadOnly Seen As New List(Of String)
+    Private ReadOnly Act As Func(Of Form, Boolean)
+    Private ReadOnly Handled As New HashSet(Of Form)
+    Private ReadOnly Kept As New Dictionary(Of Form, Date)
+    Private WithEvents Tick As New Timer With {.Interval = 150}
+
+    Public Sub New(Optional ByVal Act As Func(Of Form, Boolean) = Nothing)
+        Me.Act = Act
+        Tick.Start()
+    End Sub
+
+    ''' <summary>The text of a message box (Mono's MessageBoxForm keeps it in a private field), else the window's title.</summary>
+    Public Shared Function MessageText(ByVal f As Form) As String
+        For Each fi In f.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
+            If fi.FieldType Is GetType(String) AndAlso fi.Name.ToLower.Contains("text") Then Return CStr(fi.GetValue(f))
+        Next
+        Return Nothing
+    End Function
+
+    Public Shared Function IsMessageBox(ByVal f As Form) As Boolean
+        Return f.GetType().Name.Contains("MessageBox")
+    End Function
+
+    Private Sub OnTick(sender As Object, e As EventArgs) Handles Tick.Tick
+        Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso Not f.IsDisposed).ToList()
+        If open.Count = 0 Then Return
+        Dim top As Form = open.Last()
+        If Handled.Add(top) Then
+            Seen.Add(top.GetType().Name & "|" & top.Text & If(IsMessageBox(top), "|" & MessageText(top), ""))
+            If Act IsNot Nothing AndAlso Act(top) Then
+                Kept(top) = Date.Now
+                Return
+            End If
+        ElseIf Kept.ContainsKey(top) AndAlso (Date.Now - Kept(top)).TotalSeconds < 60 Then
+            Return
+        End If
+        If IsMessageBox(top) Then
+            If top.DialogResult = DialogResult.None Then top.DialogResult = If(top.Controls.Cast(Of Control).Any(Function(c) c.Text.Contains("Yes") OrElse c.Text.Contains("Sí")), DialogResult.Yes, DialogResult.OK)
+        Else
+            top.Close()
+        End If
+    End Sub
+
+    ''' <summary>True when a window of that type was seen, or a message box whose text holds that text.</summary>
+    Public Function Saw(ByVal Text As String) As Boolean
+        Return Seen.Any(Function(s) s.Contains(Text))
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Tick.Stop()
+        Tick.Dispose()
+    End Sub
+
+End Class
+
+Friend Module ImportSupport
+
+    ''' <summary>
+    ''' The general configuration (what option GAI saves) with its folders under the test's working folder, the XML folder
+    ''' being Xml when given; and the company (what option GAC saves) as the receiver of the CFDI that WriteCfdi writes.
+    ''' </summary>
+    Public Function ConfigureImports(Optional ByVal Xml As String = "") As LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects.CLS_GeneralConfigInfo
+        Dim dir As String = Environment.CurrentDirectory
+        Dim bal As New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.CLS_GeneralConfigBAL
+        Dim info = If(bal.GetGeneralConfig(), New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects.CLS_GeneralConfigInfo)
+        info.ImportErrorPath = IO.Path.Combine(dir, "Errores")
+        info.ImportProcesedPath = IO.Path.Combine(dir, "Procesados")
+        info.ImportXmlPath = Xml & ",,"
+        bal.Save(info)
+        Using cn As New SqlClient.SqlConnection(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+            cn.Open()
+            Using cmd As New SqlClient.SqlCommand("IF NOT EXISTS (SELECT 1 FROM dbENC1 WHERE NUM_DOC = 1) INSERT INTO dbENC1 (NUM_DOC, Rfc, RazonSocial) VALUES (1, @rfc, @name)", cn)
+                cmd.Parameters.AddWithValue("@rfc", "BBB010101BBB")
+                cmd.Parameters.AddWithValue("@name", "Empresa Receptora")
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Return info
+    End Function
+
+    ''' <summary>A CFDI 3.3 invoice (1,000 + 160 VAT, from AAA010101AAA to the company BBB010101BBB) written into Folder.</summary>
+    Public Function WriteCfdi(ByVal Folder As String, ByVal Uuid As String, Optional ByVal Folio As String = "101") As String
+        Dim xml As String =
+            "<?xml version=""1.0"" encoding=""utf-8""?>" &
+            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" " &
+            "Version=""3.3"" Serie=""A"" Folio=""" & Folio & """ Fecha=""2026-03-15T10:00:00"" SubTotal=""1000.00"" Moneda=""MXN"" Total=""1160.00"" " &
+            "TipoDeComprobante=""I"" MetodoPago=""PUE"" FormaPago=""03"" LugarExpedicion=""64000"">" &
+            "<cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""Proveedor Uno"" RegimenFiscal=""601""/>" &
+            "<cfdi:Receptor Rfc=""BBB010101BBB"" Nombre=""Empresa Receptora"" UsoCFDI=""G03""/>" &
+            "<cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""01010101"" Cantidad=""2"" ClaveUnidad=""H87"" Descripcion=""Pieza"" ValorUnitario=""500"" Importe=""1000""/></cfdi:Conceptos>" &
+            "<cfdi:Impuestos TotalImpuestosTrasladados=""160""><cfdi:Traslados><cfdi:Traslado Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""160""/></cfdi:Traslados></cfdi:Impuestos>" &
+            "<cfdi:Complemento><tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & Uuid & """ FechaTimbrado=""2026-03-15T10:05:00""/></cfdi:Complemento>" &
+            "</cfdi:Comprobante>"
+        IO.Directory.CreateDirectory(Folder)
+        Dim path As String = IO.Path.Combine(Folder, Uuid & ".xml")
+        IO.File.WriteAllText(path, xml)
+        Return path
+    End Function
+
+End Module
