@@ -1,5 +1,6 @@
 -- Saved reports, the OLAP cube and the dashboard that Zalrevik's options run by name (CLS_MenuOption: GAX, GAY,
--- GBG, GBH, GJ, GJA, GJC, GJD, GJE, GJF through PerformReport; GJG the cube; GJH the dashboard).
+-- GBG, GBH, GJ, GJA, GJC, GJD, GJE, GJF through PerformReport; GJG the cube; GJH the dashboard; the printed
+-- vouchers GetComprobantes / GetRecibos / GetRecibosSAT of SINF_VISORRPT, VERPAGO, the voucher screens and groups).
 -- They query the book gMaestra (imported vouchers). Its header table is dbENC9: the program's table verification
 -- (option GAA) creates the module books after the eight default books of 20_corefoundation.sql, gMaestra first.
 -- Origen: 'Clientes' (issued: sales), 'Proveedores' (received: purchases), 'Recibos de Nómina' (payroll receipts).
@@ -41,6 +42,16 @@ INSERT INTO dbREPORTS (NAME, DESCRIPTION, SQLSTATEMENT, REPORTTYPE, ACTUALIZARPO
 
 INSERT INTO dbREPORTS (NAME, DESCRIPTION, SQLSTATEMENT, REPORTTYPE, ACTUALIZARPORCHK) VALUES ('EmpresaVsSATAnual_Zalrevik', 'Comprobantes de la empresa contra su estatus en el SAT',
 'SELECT MONTH(FechaFacturacion) AS Mes, COUNT(*) AS Empresa, SUM(CASE WHEN EstatusSAT = ''VIGENTE'' THEN 1 ELSE 0 END) AS SAT FROM dbENC9 WHERE Anio = @Anio AND CHARINDEX(Origen, @Tipos) > 0 AND ISNULL(Cancelado, 0) = 0 GROUP BY MONTH(FechaFacturacion) ORDER BY Mes', 0, 0);
+
+-- The printed vouchers: @gMaestraIds is the list of gMaestra ids (NUM_DOC) separated by commas.
+INSERT INTO dbREPORTS (NAME, DESCRIPTION, SQLSTATEMENT, REPORTTYPE, ACTUALIZARPORCHK) VALUES ('GetComprobantes', 'Comprobantes',
+'SELECT NUM_DOC AS ID, uuid, Serie, Folio, FechaFacturacion, FechaTimbrado, Origen, TipoComprobante, RFCEmisor, RazonSocialEmisor, RFCReceptor, RazonSocialReceptor, Subtotal, Descuento, Iva, Total, Moneda, TipoDeCambio, FormaDePago, MetodoDePago, LugarExpedicion, EstatusSAT FROM dbENC9 WHERE CHARINDEX('','' + CAST(NUM_DOC AS nvarchar(20)) + '','', '','' + @gMaestraIds + '','') > 0 ORDER BY NUM_DOC', 0, 0);
+
+INSERT INTO dbREPORTS (NAME, DESCRIPTION, SQLSTATEMENT, REPORTTYPE, ACTUALIZARPORCHK) VALUES ('GetRecibos', 'Recibos de nómina',
+'SELECT NUM_DOC AS ID, uuid, Serie, Folio, FechaFacturacion, FechaTimbrado, RFCEmisor, RazonSocialEmisor, RFCReceptor, RazonSocialReceptor, ClaveNomina, TipoNomina, PeriodicidadPago, FechaPago, MontoPago, Subtotal, Descuento, Total FROM dbENC9 WHERE CHARINDEX('','' + CAST(NUM_DOC AS nvarchar(20)) + '','', '','' + @gMaestraIds + '','') > 0 ORDER BY NUM_DOC', 0, 0);
+
+INSERT INTO dbREPORTS (NAME, DESCRIPTION, SQLSTATEMENT, REPORTTYPE, ACTUALIZARPORCHK) VALUES ('GetRecibosSAT', 'Recibos de nómina con su estatus en el SAT',
+'SELECT NUM_DOC AS ID, uuid, FechaTimbrado, RFCEmisor, RFCReceptor, RazonSocialReceptor, FechaPago, Total, EstatusSAT, FechaIniSAT, FechaUltSAT, FechaCambioEstatus FROM dbENC9 WHERE CHARINDEX('','' + CAST(NUM_DOC AS nvarchar(20)) + '','', '','' + @gMaestraIds + '','') > 0 ORDER BY NUM_DOC', 0, 0);
 
 INSERT INTO dbOLAPCUBES (NAME, DESCRIPTION, REPORTID, ROWFIELDS, COLUMNFIELDS, DATAFIELDS)
 SELECT 'ResumenAnualClientSupplier_Zalrevik', 'Resumen anual de clientes y proveedores', ID, 'Origen,RazonSocial', 'Anio', 'Total' FROM dbREPORTS WHERE NAME = 'ResumenAnualClientSupplier_Zalrevik';

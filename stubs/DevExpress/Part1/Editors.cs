@@ -473,6 +473,7 @@ namespace DevExpress.XtraEditors
             {
                 OnKeyDown(e);
                 if (e.KeyCode == Keys.Delete && !Properties.ReadOnly) { EditValue = null; e.Handled = true; }
+                else if (editValue == null && !Properties.ReadOnly && (e.KeyCode == Keys.Up || e.KeyCode == Keys.Down)) { ChangeEditValue(Picker.Value.Date, false); UpdateDisplay(); e.Handled = true; }
             };
             Picker.DropDown += (s, e) => RaisePopup();
             Picker.CloseUp += (s, e) =>

@@ -94,7 +94,7 @@ namespace DevExpress.XtraCharts
         /// <summary>The series drawn: the fixed ones, then those built from the data source.</summary>
         public List<Series> GetSeries()
         {
-            var res = Series.ToList();
+            var res = Series.Select(s => s.Points.Count > 0 || string.IsNullOrEmpty(s.ArgumentDataMember) ? s : Bound(s, s.DataSource ?? _dataSource)).ToList();
             if (_dataSource is XtraPivotGrid.PivotGridControl pivot)
             {
                 foreach (var g in pivot.ChartCells.GroupBy(c => pivot.ChartSeries(c)))
@@ -119,6 +119,17 @@ namespace DevExpress.XtraCharts
                         res.Add(s);
                     }
             }
+            return res;
+        }
+        /// <summary>A series bound by its argument and value members: its points read from the data source's rows.</summary>
+        static Series Bound(Series s, object source)
+        {
+            var res = new Series(s.Name, ViewType.Line);
+            var list = source == null ? null : DevExpress.Data.DataBinding.GetList(source, null);
+            var props = list == null ? null : DevExpress.Data.DataBinding.GetProperties(list);
+            var arg = props?.Find(s.ArgumentDataMember, true);
+            var val = props?.Find(s.ValueDataMembers.FirstOrDefault() ?? "", true);
+            if (arg != null && val != null) foreach (var it in list) res.Points.Add(new SeriesPoint(arg.GetValue(it), ToDouble(val.GetValue(it))));
             return res;
         }
         static double ToDouble(object v)
