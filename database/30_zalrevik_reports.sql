@@ -53,6 +53,12 @@ INSERT INTO dbREPORTS (NAME, DESCRIPTION, SQLSTATEMENT, REPORTTYPE, ACTUALIZARPO
 INSERT INTO dbREPORTS (NAME, DESCRIPTION, SQLSTATEMENT, REPORTTYPE, ACTUALIZARPORCHK) VALUES ('GetRecibosSAT', 'Recibos de nómina con su estatus en el SAT',
 'SELECT NUM_DOC AS ID, uuid, FechaTimbrado, RFCEmisor, RFCReceptor, RazonSocialReceptor, FechaPago, Total, EstatusSAT, FechaIniSAT, FechaUltSAT, FechaCambioEstatus FROM dbENC9 WHERE CHARINDEX('','' + CAST(NUM_DOC AS nvarchar(20)) + '','', '','' + @gMaestraIds + '','') > 0 ORDER BY NUM_DOC', 0, 0);
 
+-- Their layouts, stored with each report (attachment REPORT of the report's id) and written as RPT\{name}.rpt when a
+-- voucher is printed or exported to PDF: a layout without design of its own, the export writes the report's data.
+INSERT INTO dbFilesAttach (ProgramSec, IdSec, FileName, ContentType, FileSize, AttachDate, FileData)
+SELECT 'REPORT', ID, NAME + '.rpt', 'application/octet-stream', DATALENGTH('Formato sin diseno propio: la exportacion del reporte escribe sus datos.'), GETDATE(),
+    CAST('Formato sin diseno propio: la exportacion del reporte escribe sus datos.' AS varbinary(max)) FROM dbREPORTS WHERE NAME IN ('GetComprobantes', 'GetRecibos', 'GetRecibosSAT');
+
 INSERT INTO dbOLAPCUBES (NAME, DESCRIPTION, REPORTID, ROWFIELDS, COLUMNFIELDS, DATAFIELDS)
 SELECT 'ResumenAnualClientSupplier_Zalrevik', 'Resumen anual de clientes y proveedores', ID, 'Origen,RazonSocial', 'Anio', 'Total' FROM dbREPORTS WHERE NAME = 'ResumenAnualClientSupplier_Zalrevik';
 

@@ -19,6 +19,10 @@
 //   /rallanix  Rallanix CFDI service (006 RallanixServiceReference, SI_Get_CFDI with MT_Get_CFDI)
 //              -> MT_Get_CFDI_Response with ID_MSG/MSG and one T_DOC (Fecha, CFDI text) per CFDI in
 //              DATAFOLDER/rallanix/*.xml with that RFC and Fecha between Fecha_I and Fecha_F.
+//   /sat       the SAT's voucher-status service (ConsultaCFDIService.Consulta, 002 CLS_ComprobanteBAL.EstatusAnteSAT)
+//              -> ConsultaResult with Estado: "Cancelado" when the UUID (id= of expresionImpresa) is in
+//              DATAFOLDER/facturak/cancelaciones.log, "Vigente" when a CFDI with that UUID is in DATAFOLDER/sat/*.xml
+//              (and its issuer/receiver RFCs match re=/rr=), else "No Encontrado".
 //   /license   license service: ALWAYS refuses (HTTP 500 with a SOAP fault), whatever is posted to it (SOAP, or the
 //              form posts of CoreFoundation's CLS_LicenseServiceProxy to /license/OPERATION).
 //
@@ -61,6 +65,7 @@ static class Program
     static void Handle(HttpListenerContext ctx)
     {
         var rawPath = ctx.Request.Url.AbsolutePath.Trim('/');
+        Console.WriteLine($"{DateTime.Now:HH:mm:ss} {ctx.Request.HttpMethod} /{rawPath}");
         var path = rawPath.ToLowerInvariant();
         var service = path.Split('/')[0];
         if (ctx.Request.HttpMethod == "GET")
@@ -92,6 +97,7 @@ static class Program
         var ns = op.Name.Namespace;
         string P(string name) => op.Descendants().FirstOrDefault(e => e.Name.LocalName.Equals(name, StringComparison.OrdinalIgnoreCase))?.Value;
 
+        Console.WriteLine($"{DateTime.Now:HH:mm:ss}   {service}.{op.Name.LocalName}");
         XElement result;
         switch (service)
         {
@@ -106,6 +112,9 @@ static class Program
                 break;
             case "rallanix":
                 result = Rallanix(op, ns, P);
+                break;
+            case "sat":
+                result = Sat(op, ns, P);
                 break;
             default:
                 ctx.Response.StatusCode = 404; ctx.Response.Close();
@@ -302,6 +311,26 @@ static class Program
             found.Select(c => new XElement("T_DOC",
                 new XElement("Fecha", DateTime.Parse(Att(c.root, "Fecha"), CultureInfo.InvariantCulture).ToString("yyyy-MM-dd")),
                 new XElement("CFDI", c.text))));
+    }
+
+    static XElement Sat(XElement op, XNamespace ns, Func<string, string> p)
+    {
+        // expresionImpresa: ?re=RFC&rr=RFC&tt=TOTAL&id=UUID
+        var query = (p("expresionImpresa") ?? "").TrimStart('?').Split('&').Select(kv => kv.Split(new[] { '=' }, 2))
+            .Where(kv => kv.Length == 2).GroupBy(kv => kv[0].ToLowerInvariant()).ToDictionary(g => g.Key, g => g.First()[1]);
+        string Q(string k) => query.TryGetValue(k, out var v) ? v : "";
+        var uuid = Q("id");
+        var log = Path.Combine(dataFolder, "facturak", "cancelaciones.log");
+        string estado;
+        if (uuid != "" && File.Exists(log) && File.ReadLines(log).Any(l => l.Split('\t').Last().Equals(uuid, StringComparison.OrdinalIgnoreCase)))
+            estado = "Cancelado";
+        else if (uuid != "" && Cfdis("sat").Any(c => uuid.Equals(Att(c.root.Descendants().FirstOrDefault(e => e.Name.LocalName == "TimbreFiscalDigital"), "UUID"), StringComparison.OrdinalIgnoreCase)
+                     && (Q("re") == "" || Q("re").Equals(Att(Child(c.root, "Emisor"), "Rfc"), StringComparison.OrdinalIgnoreCase))
+                     && (Q("rr") == "" || Q("rr").Equals(Att(Child(c.root, "Receptor"), "Rfc"), StringComparison.OrdinalIgnoreCase))))
+            estado = "Vigente";
+        else
+            estado = "No Encontrado";
+        return new XElement(ns + "ConsultaResponse", new XElement(ns + "ConsultaResult", new XElement("Estado", estado)));
     }
 
     // ---- SOAP plumbing ------------------------------------------------------------------------------------

@@ -1,7 +1,7 @@
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
 Imports Xunit
 
-''' <summary>Option GAI: the general configuration screen saves what is typed in it.</summary>
+''' <summary>Options GAI and GAC: the configuration screens save what is typed in them and show it again.</summary>
 Public Class ConfigTests
 
     <Fact>
@@ -39,6 +39,42 @@ Public Class ConfigTests
         Assert.Equal(saved.Id, again.Id)
         Assert.Equal(IO.Path.Combine(dir, "E2"), again.ImportErrorPath)
         Assert.Equal(IO.Path.Combine(dir, "P"), again.ImportProcesedPath)
+    End Sub
+
+    Private Shared Function Find(ByVal Parent As Control, ByVal Name As String) As Control
+        For Each c As Control In Parent.Controls
+            If c.Name = Name Then Return c
+            Dim inner = Find(c, Name)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub GAC_SavesTheCompany_AndOpensItAgainAsTheLastDocument()
+        StartProgram("FormsCompany" & Date.Now.Ticks, Verify:=False)
+        Assert.Equal(0, New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo().Id)
+        OptionTests.RunClean("GAC", Function(f)
+                                        If f.GetType().Name <> "CompanyInfoForm" Then Return False
+                                        Find(f, "RfcTextEdit").Text = "CCC010101CCC"
+                                        Find(f, "RazonSocialTextEdit").Text = "Compañía de prueba"
+                                        f.BeginInvoke(New Action(Sub()
+                                                                     Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SaveBarButtonItem").PerformClick()
+                                                                     f.Close()
+                                                                 End Sub))
+                                        Return True
+                                    End Function)
+        Dim company = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
+        Assert.True(company.Id > 0)
+        Assert.Equal("CCC010101CCC", company.Rfc)
+        Assert.Equal("Compañía de prueba", company.RazonSocial)
+
+        Dim shown As String = Nothing
+        OptionTests.RunClean("GAC", Function(f)
+                                        If f.GetType().Name = "CompanyInfoForm" Then shown = Find(f, "RfcTextEdit").Text
+                                        Return False
+                                    End Function)
+        Assert.Equal("CCC010101CCC", shown)
     End Sub
 
 End Class

@@ -39,13 +39,40 @@ Public Class ImportTests
         Assert.True(IO.File.Exists(IO.Path.Combine(Environment.CurrentDirectory, "Errores", "roto.xml")))
         Assert.True(IO.File.Exists(IO.Path.Combine(Environment.CurrentDirectory, "Procesados", a & ".xml")))
         Assert.Empty(IO.Directory.GetFiles(folder))
+
+        ' The log (option GAJ) has an entry for each file, the bad one too.
+        Dim log As DataTable = Nothing
+        OptionTests.RunClean("GAJ", Function(f)
+                                        If f.GetType().Name = "xEBC560013" Then log = TryCast(Field(Of Object)(f, "SubsetGridControl").DataSource, DataTable)
+                                        Return False
+                                    End Function)
+        Assert.NotNull(log)
+        Dim mentions = Function(text As String) log.Rows.Cast(Of DataRow).Any(Function(r) r.ItemArray.Any(Function(v) v.ToString().IndexOf(text, StringComparison.OrdinalIgnoreCase) >= 0))
+        Assert.True(mentions(a), "log: " & String.Join(" / ", log.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName)))
+        Assert.True(mentions(b))
+        Assert.True(mentions("roto.xml"))
     End Sub
 
+    ''' <summary>The purchases of March 2026 in the annual purchases report (option GBH): vouchers and total.</summary>
+    Private Shared Function MarchPurchases() As Tuple(Of Integer, Decimal)
+        Dim data As DataTable = Nothing
+        RunOption("GBH", Function(f)
+                             If f.GetType().Name = "ReportGridForm" Then data = CType(Field(Of Object)(f, "Grid").DataSource, DataTable)
+                             Return False
+                         End Function)
+        Assert.NotNull(data)
+        Dim row = data.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) CInt(r("Anio")) = 2026 AndAlso CInt(r("Mes")) = 3)
+        If row Is Nothing Then Return Tuple.Create(0, 0D)
+        Return Tuple.Create(CInt(row("Comprobantes")), CDec(row("Total")))
+    End Function
+
     <Fact>
-    Public Sub GBD_BulkImportsTheConfiguredFolder_OnSearch()
+    Public Sub GBD_BulkImportsTheConfiguredFolder_AndThePurchasesReportCountsThem()
+        Dim before = MarchPurchases()
         Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Bulk" & Date.Now.Ticks)
-        Dim a = Guid.NewGuid().ToString().ToUpper
+        Dim a = Guid.NewGuid().ToString().ToUpper, b = Guid.NewGuid().ToString().ToUpper
         WriteCfdi(folder, a, "7")
+        WriteCfdi(folder, b, "8")
         ConfigureImports(folder)
         Dim run = OptionTests.RunClean("GBD", Function(f)
                                                    If f.GetType().Name <> "BulkXmlImportForm" Then Return False
@@ -57,6 +84,9 @@ Public Class ImportTests
                                                End Function)
         Dim maestra As New CLS_gMaestraBAL
         Assert.True(maestra.ExistComprobante(a.ToLower) OrElse maestra.ExistComprobante(a), String.Join(" || ", run.Seen))
+        Dim after = MarchPurchases()
+        Assert.Equal(before.Item1 + 2, after.Item1)
+        Assert.Equal(before.Item2 + 2320D, after.Item2)
     End Sub
 
     <Fact>

@@ -1,6 +1,7 @@
 Imports Xunit
 
-''' <summary>One test a job: each option, run through CLS_MenuOption as the ribbon and the command line run it, reaches its screen without an error.</summary>
+''' <summary>One test a job: each option, run through CLS_MenuOption as the ribbon and the command line run it, reaches its screen without an error
+''' (GAA, GAB, GAC, GAI, GAJ, GBD, GBH and GKC have tests of their own; GAZ, IMPORTTH and the permission and parameter checks are below).</summary>
 Public Class OptionTests
 
     Public Sub New()
@@ -17,12 +18,9 @@ Public Class OptionTests
     End Function
 
     <Theory>
-    <InlineData("GAC", "CompanyInfoForm")>
     <InlineData("GAD", "ZalrevikImportForm")>
     <InlineData("GAE", "xGDC120010")>
     <InlineData("GAG", "xGDC130010")>
-    <InlineData("GAI", "xGDC140010")>
-    <InlineData("GAJ", "xEBC560013")>
     <InlineData("GAK", "AnnualSummaryForm")>
     <InlineData("GAL", "xEBC560013")>
     <InlineData("GAM", "xEBC560013")>
@@ -34,11 +32,9 @@ Public Class OptionTests
     <InlineData("GAU", "xGDC250010")>
     <InlineData("GAV", "InvoiceImportForm")>
     <InlineData("GAV2", "xGDC110113")>
-    <InlineData("GAZ", "ParametersForm")>
     <InlineData("GBA", "xEBC560013")>
     <InlineData("GBB", "xEBC560013")>
     <InlineData("GBC", "PayrollTxtExportForm")>
-    <InlineData("GBD", "BulkXmlImportForm")>
     <InlineData("GBI", "LayoutImportConfigForm")>
     <InlineData("GBK", "xGDC460010")>
     <InlineData("GBM", "xGDC360010")>
@@ -61,9 +57,61 @@ Public Class OptionTests
     <InlineData("GJZ", "xGDC450011")>
     <InlineData("GKA", "ExternalTableConfigForm")>
     <InlineData("CONFIGIMPORTTH", "ImportConfigurationForm")>
+    <InlineData("GJW", "ImportInvoicesForm")>
+    <InlineData("GAX", "ReportGridForm|Recibos de nómina duplicados")>
+    <InlineData("GAY", "ReportGridForm|Recibos de nómina")>
+    <InlineData("GBG", "ReportGridForm|Ventas anuales por mes")>
+    <InlineData("GJ", "ReportGridForm|Ventas por cliente 80-20")>
+    <InlineData("GJA", "ReportGridForm|Compras por proveedor 80-20")>
+    <InlineData("GJC", "ReportGridForm|Compras por producto 80-20")>
+    <InlineData("GJD", "ReportGridForm|Ingresos contra egresos por mes")>
+    <InlineData("GJE", "ReportGridForm|Ventas por producto 80-20")>
+    <InlineData("GJF", "ReportGridForm|Productos por año")>
+    <InlineData("GJG", "XtraForm|Resumen anual de clientes y proveedores")>
     Public Sub Option_OpensItsScreen(ByVal Code As String, ByVal Screen As String)
         Dim run = RunClean(Code)
-        Assert.True(run.Seen.Any(Function(s) s.StartsWith(Screen & "|")), Code & ": " & String.Join(" || ", run.Seen))
+        Assert.True(run.Seen.Any(Function(s) s.StartsWith(If(Screen.Contains("|"), Screen, Screen & "|"))), Code & ": " & String.Join(" || ", run.Seen))
+    End Sub
+
+    <Fact>
+    Public Sub PermissionChecks_RefuseTheOptionsToAUserWithoutThem()
+        Dim demo = LORVAVEX.PROCNASA.GLOBAL.gUsuario
+        Try
+            ' A user with no permissions over Zalrevik, outside the groups and posts that may add users.
+            LORVAVEX.PROCNASA.GLOBAL.gUsuario = New LORVAVEX.PROCNASA.Classes.CLS_USUARIO With {.Login = "nobody", .GroupId = 1, .Puesto = 1}
+            Dim payroll = RunClean("GAX")
+            Assert.Equal({"MessageBoxForm|Reportes|No posee permisos para Nóminas"}, payroll.Seen.ToArray())
+            Assert.Contains("No posee permisos para Proveedores", RunClean("GBA").Seen.Single())
+            Assert.Contains("No posee permisos para Clientes", RunClean("GBB").Seen.Single())
+            Assert.Contains("no posee permisos para agregar usuarios", RunClean("GJI").Seen.Single())
+        Finally
+            LORVAVEX.PROCNASA.GLOBAL.gUsuario = demo
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OptionsThatNeedParameters_SayWhichWhenTheyLackThem()
+        Assert.Contains("0-Normal, 1-Automático", RunClean("GBJ").Seen.Single())
+        Assert.Contains("<ServerConfigId>", RunClean("GBL").Seen.Single())
+        Assert.Contains("[SINF_ZALREVIK], no recibí parámetros completos", RunClean("SINF_ZALREVIK").Seen.Single())
+    End Sub
+
+    <Fact>
+    Public Sub GAZ_ListsTheOptionCodes_AndTellsAKnownOneFromAnUnknownOne()
+        Dim list As DataTable = Nothing
+        RunClean("GAZ", Function(f)
+                            If f.GetType().Name = "ParametersForm" Then list = TryCast(Field(Of Object)(f, "ParamGridControl").DataSource, DataTable)
+                            Return False
+                        End Function)
+        Assert.NotNull(list)
+        Dim codes = list.Rows.Cast(Of DataRow).Select(Function(r) r("Parameter").ToString().Trim()).ToList()
+        Assert.Contains("GAA", codes)
+        Assert.Contains("GAZ", codes)
+        Dim exist As Boolean
+        LORVAVEX.MINETRA.Satelites.Zalrevik.Classes.CLS_MenuOption.GetParametrosZalrevik("GAB", exist)
+        Assert.True(exist)
+        LORVAVEX.MINETRA.Satelites.Zalrevik.Classes.CLS_MenuOption.GetParametrosZalrevik("NOEXISTE", exist)
+        Assert.False(exist)
     End Sub
 
     <Fact>

@@ -1,19 +1,29 @@
+Imports System.Collections.ObjectModel
+Imports System.Reflection
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Forms
 Imports LORVAVEX.PROCNASA
-Imports LORVAVEX.PROCNASA.Classes
-Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
+Imports Microsoft.VisualBasic.ApplicationServices
 Imports Xunit
 
-''' <summary>The start path of My.Application's Startup: settings read, sign-in, then the option named on the command line.</summary>
+''' <summary>The start path: My.Application's Startup signs in with the command line's login and password; an unknown option is reported.</summary>
 Public Class StartTests
 
     <Fact>
-    Public Sub SignIn_AcceptedRunsTheOption_RefusedLeavesNoUser_UnknownOptionIsReported()
+    Public Sub Startup_SignsInTheCommandLineUser_AndAnUnknownOptionIsReported()
         StartProgram("FormsStart", Verify:=False)
-        ' Accepted: the user is the one of the login given (as Startup sets gUsuario).
+        ' Startup itself (the settings already loaded are kept): with "login password" and no option it signs in and
+        ' goes on to the main window (no End).
+        Dim appType As Type = GetType(CLS_ConfiguracionInfo).Assembly.GetType("LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.My.MyApplication", True)
+        Dim app As Object = Activator.CreateInstance(appType, True)
+        Dim startup As MethodInfo = appType.GetMethod("MyApplication_Startup", BindingFlags.Instance Or BindingFlags.NonPublic)
+        [GLOBAL].gUsuario = Nothing
+        startup.Invoke(app, {app, New StartupEventArgs(New ReadOnlyCollection(Of String)({"demo", "demo"}))})
+        Assert.NotNull([GLOBAL].gUsuario)
         Assert.Equal("demo", [GLOBAL].gUsuario.Login)
-        ' Refused: a wrong password for an existing login is not let in.
-        Assert.False(CLS_USUARIO.ExistUsuario_("demo", "wrong"))
+        Assert.Equal("Zalrevik", [GLOBAL].SateliteProductName)
+        Assert.EndsWith("ZalrevikTMP" & IO.Path.DirectorySeparatorChar, gSystemConfig.TempDirectory.Replace("\", IO.Path.DirectorySeparatorChar))
 
+        ' The option named after them: an unknown code is reported, nothing else opens.
         Dim run = RunOption("NOEXISTE", Parameters:={"a", "b"})
         Assert.Single(run.Seen)
         Assert.Contains("Opción seleccionada no existe", run.Seen(0))

@@ -15,7 +15,7 @@ Friend Module TestSupport
 
     ''' <summary>
     ''' Starts the program as My.Application's Startup does, against the SQL Server stand-in (env var ZALREVIK_TEST_SQL):
-    ''' writes a lorvavex.sys whose system database is Catalog (the eBook tables of database/20_corefoundation.sql are
+    ''' writes a lorvavex.sys whose system database is Catalog (the ZalrevikSys sections of database/*.sql are
     ''' loaded into it the first time), reads it through CLS_Config99 from the working folder, and signs in the demo user.
     ''' With Verify the table verification (option GAA's work) has run on that database, so Zalrevik's books exist.
     ''' </summary>
@@ -59,18 +59,21 @@ Friend Module TestSupport
         Return New SqlConnectionStringBuilder(cs) With {.InitialCatalog = Catalog}.ConnectionString
     End Function
 
-    ''' <summary>Runs the system-database part of database/20_corefoundation.sql (eBook tables and default books) in a new database.</summary>
+    ''' <summary>Runs the system-database (USE ZalrevikSys) sections of database/*.sql (eBook tables, default books, saved reports) in a new database.</summary>
     Private Sub LoadSystemTables(ByVal Connection As String)
         Using cn As New SqlConnection(Connection)
             cn.Open()
             Using probe As New SqlCommand("SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = 'dbCONF_BLOQ'", cn)
                 If CInt(probe.ExecuteScalar()) > 0 Then Return
             End Using
-            Dim script As String = IO.File.ReadAllText(IO.Path.Combine(RepositoryRoot(), "database", "20_corefoundation.sql"))
-            Dim start As Integer = script.IndexOf("USE ZalrevikSys;") + "USE ZalrevikSys;".Length
-            Using cmd As New SqlCommand(script.Substring(start, script.IndexOf("USE Estuder;") - start), cn)
-                cmd.ExecuteNonQuery()
-            End Using
+            For Each file In IO.Directory.GetFiles(IO.Path.Combine(RepositoryRoot(), "database"), "*.sql").OrderBy(Function(f) f, StringComparer.Ordinal)
+                For Each section In Text.RegularExpressions.Regex.Split(IO.File.ReadAllText(file), "^\s*USE\s+", Text.RegularExpressions.RegexOptions.Multiline).Skip(1)
+                    If Not section.StartsWith("ZalrevikSys;") OrElse section.Trim().Length <= "ZalrevikSys;".Length Then Continue For
+                    Using cmd As New SqlCommand(section.Substring("ZalrevikSys;".Length), cn)
+                        cmd.ExecuteNonQuery()
+                    End Using
+                Next
+            Next
         End Using
     End Sub
 
