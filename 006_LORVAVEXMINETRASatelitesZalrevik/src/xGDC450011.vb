@@ -49,7 +49,7 @@ Public Class xGDC450011
         Fields = ExternalTableConfigForm.LoadFieldsConfig()
 
         'Si no se encontro la configuracion mandamos un mensaje 
-        If ServerConfig Is Nothing Then
+        If ServerInfo Is Nothing Then
             MessageBox.Show("No se encontró la configuración de conexión", "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
 
@@ -172,7 +172,7 @@ Public Class xGDC450011
                 Fields = ExternalTableConfigForm.LoadFieldsConfig()
 
                 'Si no se encontro la configuracion mandamos un mensaje 
-                If ServerConfig Is Nothing Then
+                If ServerInfo Is Nothing Then
                     MessageBox.Show("No se encontró la configuración de conexión", "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                     'Si no existe configuracion de las columnas no continuamos
