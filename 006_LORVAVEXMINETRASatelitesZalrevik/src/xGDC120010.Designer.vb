@@ -120,7 +120,7 @@ Partial Class xGDC120010
         '
         Me.OrigenComboBoxEdit.Location = New System.Drawing.Point(130, 36)
         Me.OrigenComboBoxEdit.Size = New System.Drawing.Size(200, 20)
-        Me.OrigenComboBoxEdit.Properties.Items.AddRange(New Object() {"Clientes", "Proveedores", "Recibos de Nómina"})
+        Me.OrigenComboBoxEdit.Properties.Items.AddRange(New Object() {"Clientes", "Proveedores", "Pagos", "Recibos de Nómina"})
         Me.OrigenComboBoxEdit.TabIndex = 1
         Me.OrigenComboBoxEdit.Name = "OrigenComboBoxEdit"
         '

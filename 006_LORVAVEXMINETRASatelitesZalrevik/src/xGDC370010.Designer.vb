@@ -194,7 +194,7 @@ Partial Class xGDC370010
         Me.OrigenComboBoxEdit.Location = New System.Drawing.Point(130, 222)
         Me.OrigenComboBoxEdit.Size = New System.Drawing.Size(210, 20)
         Me.OrigenComboBoxEdit.TabIndex = 7
-        Me.OrigenComboBoxEdit.Properties.Items.AddRange(New Object() {"Clientes", "Proveedores", "Recibos de Nómina"})
+        Me.OrigenComboBoxEdit.Properties.Items.AddRange(New Object() {"Clientes", "Proveedores", "Pagos", "Recibos de Nómina"})
         Me.OrigenComboBoxEdit.Name = "OrigenComboBoxEdit"
         '
         'TextEditFuncionLabel

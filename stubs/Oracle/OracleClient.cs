@@ -4,6 +4,23 @@
 // User Id=u;Password=w" is opened as the SQL Server connection "Data Source=h,p;Initial Catalog=s;User ID=u;Password=w"
 // (so the view settings point HOST/PORT at the stand-in, e.g. 127.0.0.1 / 1433, and SERVICE_NAME names the database
 // that holds the views' rows). Oracle's TO_DATE('text', 'format') in a command is sent as the ISO date text.
+//
+// Setting up option IMPORTTH (xGDC410010) on the stand-in:
+//  1. CONFIGIMPORTTH writes THImportFromViewConfig.xml in the program's working folder: HOST 127.0.0.1, PORT the SQL
+//     Server stand-in's port, SERVICE_NAME a database of your own (e.g. THVistas; the stand-in creates it on first
+//     connection), any user/password; the views: e.g. Recibidos = VW_TH_RECIBIDOS.
+//  2. In that database, create a table with the view's name and the columns CLS_ImportTHFromView_DAL.GetEntityObject
+//     reads, and put your rows in it, e.g. through the stand-in (sqlcmd or any SqlClient):
+//       CREATE TABLE VW_TH_RECIBIDOS (Num_Doc int, VERSION nvarchar(10), TIPO_COMPROBANTE nvarchar(5), FACTURA nvarchar(40),
+//         SERIE nvarchar(25), UUID nvarchar(40), ORIGEN nvarchar(20), FECHA_TIMBRADO datetime, NOMBRE_EMISOR nvarchar(200),
+//         NOMBRE_RECEPTOR nvarchar(200), RFC_EMISOR nvarchar(13), RFC_RECEPTOR nvarchar(13), FECHA_FACTURACION datetime,
+//         FORMA_PAGO nvarchar(10), METODO_PAGO nvarchar(10), MONEDA nvarchar(5), TIPO_CAMBIO decimal(18,6),
+//         SUBTOTAL decimal(18,2), IVA decimal(18,2), TOTAL decimal(18,2), CANCELADO nvarchar(2), CLAVE_NOMINA nvarchar(20),
+//         TIPO_NOMINA nvarchar(5), PERIODICIDAD_PAGO nvarchar(5), PERIODICIDAD_NOMINA nvarchar(5), USO_CFDI nvarchar(5),
+//         XML_CADENA nvarchar(max), XML_VALUE nvarchar(max), APLICADO nvarchar(2));
+//     A row is read when ORIGEN is 'Proveedor' and RFC_RECEPTOR is the company's RFC (or 'Cliente' and RFC_EMISOR) and
+//     its FECHA_TIMBRADO / FECHA_FACTURACION (per the general configuration) lies in the dates chosen on the screen.
+//  3. The company (GAC) must be configured; IMPORTTH then imports each row into gMaestra / gComprobante.
 using System;
 using System.Data;
 using System.Data.Common;

@@ -294,9 +294,14 @@ static class Program
             && parts.Any(x => e.Name.LocalName.IndexOf(x, StringComparison.OrdinalIgnoreCase) >= 0))?.Value;
         var rfc = Leaf("RFC", "STCD");
         var tipo = Leaf("TYPE", "TIPO");
+        // A client that sends its dates as data contracts (WCF's DataContractSerializer, as Mono's WCF does) reads the
+        // items back in that same namespace; an XmlSerializer client sends them unqualified and reads them so.
+        var dataNs = op.Descendants().FirstOrDefault(e => e.Name.LocalName == "RSDSSELOPT")?.Name.Namespace;
+        var contract = dataNs != null && dataNs.NamespaceName.StartsWith("http://schemas.datacontract.org/");
+        XNamespace itemNs = contract ? dataNs : ns, xmlNs = contract ? dataNs : XNamespace.None;
         var items = Cfdis("sap").Where(c => Matches(c.root, rfc, from, to)
                 && (string.IsNullOrEmpty(tipo) || tipo == "ALL" || string.Equals(Att(c.root, "TipoDeComprobante"), tipo, StringComparison.OrdinalIgnoreCase)))
-            .Select(c => new XElement(ns + "ZW08_ST_LIST_XML", new XElement("XML", Convert.ToBase64String(Encoding.UTF8.GetBytes(c.text))))).ToArray();
+            .Select(c => new XElement(itemNs + "ZW08_ST_LIST_XML", new XElement(xmlNs + "XML", Convert.ToBase64String(Encoding.UTF8.GetBytes(c.text))))).ToArray();
         return Wrap(op, ns, items);
     }
 
