@@ -17,7 +17,7 @@
 //              (yyyyMMdd) and, when a type is sent (parameter whose name holds TYPE or TIPO; ALL = any), whose
 //              TipoDeComprobante is that type.
 //   /rallanix  Rallanix CFDI service (006 RallanixServiceReference, SI_Get_CFDI with MT_Get_CFDI)
-//              -> MT_Get_CFDI_Response with ID_MSG/MSG and one T_DOC (Fecha, CFDI text) per CFDI in
+//              -> MT_Get_CFDI_Response with ID_MSG/MSG and T_DOC holding one item (Fecha, CFDI text) per CFDI in
 //              DATAFOLDER/rallanix/*.xml with that RFC and Fecha between Fecha_I and Fecha_F.
 //   /sat       the SAT's voucher-status service (ConsultaCFDIService.Consulta, 002 CLS_ComprobanteBAL.EstatusAnteSAT)
 //              -> ConsultaResult with Estado: "Cancelado" when the UUID (id= of expresionImpresa) is in
@@ -313,9 +313,9 @@ static class Program
         return new XElement(ns + "MT_Get_CFDI_Response",
             new XElement("ID_MSG", found.Count > 0 ? "0" : "1"),
             new XElement("MSG", found.Count > 0 ? $"{found.Count} CFDI encontrados" : "No se encontraron CFDI"),
-            found.Select(c => new XElement("T_DOC",
+            new XElement("T_DOC", found.Select(c => new XElement("item",
                 new XElement("Fecha", DateTime.Parse(Att(c.root, "Fecha"), CultureInfo.InvariantCulture).ToString("yyyy-MM-dd")),
-                new XElement("CFDI", c.text))));
+                new XElement("CFDI", c.text)))));
     }
 
     static XElement Sat(XElement op, XNamespace ns, Func<string, string> p)
