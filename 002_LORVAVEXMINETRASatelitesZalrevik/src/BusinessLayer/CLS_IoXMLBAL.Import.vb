@@ -54,14 +54,18 @@ Namespace BusinessLayer
             End Try
         End Function
 
-        ''' <summary>Takes the Complemento element out of the voucher's XML; True when there was one.</summary>
+        ''' <summary>Takes the complements other than the payroll one (Nomina) out of the voucher's XML, and a Complemento
+        ''' element left empty; True when there was one. The callers read the payroll receipt from what remains.</summary>
         Public Function RemoveComplementosNode(ByVal Comprobante As CLS_ComprobanteInfo) As Boolean
             If String.IsNullOrEmpty(Comprobante.CFDXML) Then Return False
             Dim doc As New XmlDocument With {.PreserveWhitespace = True, .XmlResolver = Nothing}
             doc.LoadXml(Comprobante.CFDXML)
             Dim nodes = doc.DocumentElement.ChildNodes.OfType(Of XmlElement).Where(Function(e) e.LocalName = "Complemento").ToList()
             If nodes.Count = 0 Then Return False
-            nodes.ForEach(Sub(n) doc.DocumentElement.RemoveChild(n))
+            For Each n In nodes
+                n.ChildNodes.OfType(Of XmlElement).Where(Function(e) e.LocalName <> "Nomina").ToList().ForEach(Sub(e) n.RemoveChild(e))
+                If Not n.ChildNodes.OfType(Of XmlElement).Any() Then doc.DocumentElement.RemoveChild(n)
+            Next
             Comprobante.CFDXML = doc.OuterXml
             Return True
         End Function
@@ -125,7 +129,7 @@ Namespace BusinessLayer
             Return FillFromFile(Info, FullFileName)
         End Function
 
-        ''' <summary>The header fields of the voucher (issuer, receiver, seals, stamp) read from its file, keeping its detail.</summary>
+        ''' <summary>The header fields of the voucher (issuer, receiver, seals, stamp) read from its file, keeping its detail (and the origin and VAT given).</summary>
         Private Shared Function FillFromFile(ByVal Info As CLS_gComprobanteInfo, ByVal FullFileName As String) As CLS_gComprobanteInfo
             If String.IsNullOrEmpty(FullFileName) OrElse Not IO.File.Exists(FullFileName) Then Return Info
             Dim t As New DataTable
@@ -136,6 +140,7 @@ Namespace BusinessLayer
             full.Id = Info.Id
             full.Detalle = Info.Detalle
             If Not String.IsNullOrEmpty(Info.Origen) Then full.Origen = Info.Origen
+            If Info.Iva <> 0 Then full.Iva = Info.Iva
             Return full
         End Function
 
