@@ -20,7 +20,7 @@ Public Class CoreTests
         Next
         Dim fecha = CDate(c.Fecha)
         t.Rows.Add("2026-03-15T10:05:00", c.Fecha, c.Folio, c.Serie, c.Impuestos.TotalImpuestosTrasladados, c.SubTotal, c.Total, "proveedor", c.Emisor.Nombre, c.Receptor.Nombre,
-                   c.Emisor.Rfc, c.Receptor.Rfc, Uuid.ToLower, IO.File.ReadAllText(Path), c.Version, DBNull.Value, DBNull.Value, c.TipoDeComprobante.ToString, fecha.Year, fecha.Month,
+                   c.Emisor.Rfc, c.Receptor.Rfc, Uuid.ToLower, IO.File.ReadAllText(Path), c.Version, DBNull.Value, DBNull.Value, c.TipoDeComprobante.ToString, fecha.Year, {"Enero", "Febrero", "Marzo", "Abril", "Mayo", "Junio", "Julio", "Agosto", "Septiembre", "Octubre", "Noviembre", "Diciembre"}(fecha.Month - 1),
                    c.Moneda, "", c.FormaPago, c.MetodoPago)
         Return t.Rows(0)
     End Function

@@ -89,6 +89,49 @@ Public Class ImportTests
         Assert.Equal(before.Item2 + 2320D, after.Item2)
     End Sub
 
+    ''' <summary>The same invoice through GAB (ImportCore's loader) and through GBD (Core's bulk import) is stored alike.</summary>
+    <Fact>
+    Public Sub GAB_And_GBD_StoreTheSameVoucherTheSameWay()
+        Dim stamp = Date.Now.Ticks
+        Dim a = Guid.NewGuid().ToString().ToUpper, b = Guid.NewGuid().ToString().ToUpper
+        WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Gab" & stamp), a, "11")
+        ConfigureImports(IO.Path.Combine(Environment.CurrentDirectory, "Gab" & stamp))
+        OptionTests.RunClean("GAB", Function(f) False)
+        WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Gbd" & stamp), b, "11")
+        ConfigureImports(IO.Path.Combine(Environment.CurrentDirectory, "Gbd" & stamp))
+        OptionTests.RunClean("GBD", Function(f)
+                                        If f.GetType().Name <> "BulkXmlImportForm" Then Return False
+                                        f.BeginInvoke(New Action(Sub()
+                                                                     Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SearchBarButtonItem").PerformClick()
+                                                                     f.Close()
+                                                                 End Sub))
+                                        Return True
+                                    End Function)
+        Dim maestra As New CLS_gMaestraBAL
+        Dim ga = maestra.GetEntityObjectsByUUID(a), gb = maestra.GetEntityObjectsByUUID(b)
+        Assert.NotNull(ga)
+        Assert.NotNull(gb)
+        Assert.Equal("ingreso", gb.TipoComprobante)
+        Assert.Equal("Marzo", gb.Mes)
+        For Each v In {Tuple.Create(ga.TipoComprobante, gb.TipoComprobante), Tuple.Create(ga.Mes, gb.Mes), Tuple.Create(CStr(ga.Año), CStr(gb.Año)),
+                       Tuple.Create(ga.Origen, gb.Origen), Tuple.Create(CStr(ga.Total), CStr(gb.Total)), Tuple.Create(CStr(ga.AgrupacionId), CStr(gb.AgrupacionId)),
+                       Tuple.Create(CStr(ga.IsValid), CStr(gb.IsValid)), Tuple.Create(ga.Informacion, gb.Informacion)}
+            Assert.Equal(v.Item2, v.Item1)
+        Next
+        ' Both write the voucher's header (gComprobante) for their gMaestra record.
+        Dim ca = New CLS_gComprobanteBAL().GetEntityObject(ga.ID), cb = New CLS_gComprobanteBAL().GetEntityObject(gb.ID)
+        Assert.NotNull(cb)
+        Assert.NotNull(ca)
+        Assert.Equal(a, ca.UUID.ToUpper)
+        Assert.Equal(cb.Total, ca.Total)
+        Assert.Equal(cb.Iva, ca.Iva)
+        Assert.Equal(cb.EmisorRFC, ca.EmisorRFC)
+        ' And its taxes (gTraslados), keyed to the gMaestra record.
+        Dim tax = Function(id As Integer) New CLS_gTrasladosBAL().GetEntityObjects(String.Format("IdComprobante={0} and Clave_Impuesto='002'", id), Nothing)
+        Assert.Equal(CDec(tax(gb.ID).importe), CDec(tax(ga.ID).importe))
+        Assert.Equal(tax(gb.ID).impuesto, tax(ga.ID).impuesto)
+    End Sub
+
     <Fact>
     Public Sub GKC_WithoutAFileChosen_ReportsIt()
         Dim run = RunOption("GKC", Function(f)

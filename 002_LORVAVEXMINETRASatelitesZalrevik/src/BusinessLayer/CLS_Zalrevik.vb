@@ -76,7 +76,8 @@ Namespace BusinessLayer
                 "identificador:T:50:D", "fecha:F:0:D", "rfc:T:20:D", "curp:T:20:D", "nombre:T:300:D", "numSeguridadSocial:T:20:D", "importe:N:0:D"}},
             {CLS_gImpuestosDAL.TrasladosBook, {"IdComprobante:N", "OperacionId:N", "Clave_Impuesto:T:10", "impuesto:T:20", CLS_gImpuestosDAL.TipoFactorColumn & ":T:20", "tasa:N", "importe:N"}},
             {CLS_gImpuestosDAL.RetencionesBook, {"IdComprobante:N", "OperacionId:N", "Clave_Impuesto:T:10", "impuesto:T:20", "importe:N"}},
-            {CLS_ComConBAL.BookName, {"RFC:T:20", "Conn:T:1000"}}}
+            {CLS_ComConBAL.BookName, {"RFC:T:20", "Conn:T:1000"}},
+            {CLS_gTipoDocumentoBAL.BookName, {"TypeDocument:T:50", "Description:T:200"}}}
 
         ''' <summary>Origins and voucher types that each get an unclassified group.</summary>
         Private Shared ReadOnly Origenes As String() = {"Clientes", "Proveedores", "Pagos", "Recibos de Nómina"}

@@ -224,12 +224,13 @@ namespace ImportCore.Loader
             var timbre = Elements(complemento, "TimbreFiscalDigital").FirstOrDefault();
             bool nomina = Elements(complemento, "Nomina").Any();
             string company = LoaderSettings.RFCCompany ?? "";
-            string origen = nomina ? TypesEnums.OrigenDatos.ReciboNET
+            string tipo = TipoComprobante(c.TipoDeComprobante);
+            string origen = nomina ? TypesEnums.OrigenDatos.ReciboNET : tipo == "pago" ? "Pagos"
                 : string.Equals(emisor?.Rfc, company, StringComparison.OrdinalIgnoreCase) ? TypesEnums.OrigenDatos.Facturak : TypesEnums.OrigenDatos.ValidaNET;
             var fechaFacturacion = Date(c.Fecha);
             var fechaTimbrado = timbre != null ? Date(timbre.GetAttribute("FechaTimbrado")) : fechaFacturacion;
             var fechaPeriodo = LoaderSettings.TipoFecha == "Fecha de Timbrado" ? fechaTimbrado : fechaFacturacion;
-            var grouping = LoaderSettings.Aroupings?.FirstOrDefault(a => a.Source == origen && a.TypeCFDI == c.TipoDeComprobante)
+            var grouping = LoaderSettings.Aroupings?.FirstOrDefault(a => a.Source == origen && a.TypeCFDI == tipo)
                 ?? LoaderSettings.Aroupings?.FirstOrDefault(a => a.Source == origen);
             decimal Sum(ComprobanteImpuesto[] list, string impuesto) => list?.Where(i => i.Impuesto == impuesto).Sum(i => i.Importe) ?? 0m;
 
@@ -240,8 +241,8 @@ namespace ImportCore.Loader
             row["FechaFacturacion"] = fechaFacturacion;
             row["FechaTimbrado"] = fechaTimbrado;
             row["Anio"] = fechaPeriodo.Year;
-            row["Mes"] = fechaPeriodo.Month;
-            row["TipoComprobante"] = c.TipoDeComprobante;
+            row["Mes"] = Meses[fechaPeriodo.Month - 1];
+            row["TipoComprobante"] = tipo;
             row["Origen"] = origen;
             row["AgrupacionId"] = grouping != null ? (object)grouping.Id : DBNull.Value;
             row["RFCEmisor"] = emisor?.Rfc;
@@ -260,7 +261,9 @@ namespace ImportCore.Loader
             row["IvaRetenido"] = Sum(impuestos?.Retenciones, "002");
             row["IsrRetenido"] = Sum(impuestos?.Retenciones, "001");
             row["Total"] = c.Total;
-            row["IsValid"] = true;
+            // Not yet checked against the SAT: the validation marks it valid later, as for the other imports.
+            row["IsValid"] = false;
+            row["Informacion"] = "No se ha validado este documento.";
             row["Cancelado"] = false;
             row["Xml"] = xml;
             row["FileName"] = Path.GetFileName(currentFile);
@@ -269,17 +272,40 @@ namespace ImportCore.Loader
             return id;
         }
 
+        /// <summary>The month names gMaestra keeps in Mes (the screens and queries filter by "Marzo").</summary>
+        static readonly string[] Meses = { "Enero", "Febrero", "Marzo", "Abril", "Mayo", "Junio", "Julio", "Agosto", "Septiembre", "Octubre", "Noviembre", "Diciembre" };
+
+        /// <summary>The name of a tax code (001 ISR, 002 IVA, 003 IEPS) as the tax books keep it.</summary>
+        static string NombreImpuesto(string clave) => clave == "001" ? "ISR" : clave == "002" ? "IVA" : clave == "003" ? "IEPS" : clave;
+
+        /// <summary>The voucher type name gMaestra keeps for the CFDI letter (I ingreso, E egreso …), as the screens and groupings read it.</summary>
+        static string TipoComprobante(string letra)
+        {
+            switch (letra)
+            {
+                case "I": return "ingreso";
+                case "E": return "egreso";
+                case "T": return "traslado";
+                case "N": return "nomina";
+                case "P": return "pago";
+                default: return (letra ?? "").ToLower();
+            }
+        }
+
         int Load_gComprobanteEnc(ComprobanteBase c, ComprobanteEmisor emisor, ComprobanteReceptor receptor, ComprobanteImpuestos impuestos, int IdgMaestra)
         {
             var row = NewRow("gComprobanteENC");
             int id = Convert.ToInt32(row["NUM_DOC"]);
+            var maestra = data.Tables["gMaestra"].Rows[IdgMaestra - 1];
             row["IdgMaestra"] = IdgMaestra;
-            row["UUID"] = data.Tables["gMaestra"].Rows[IdgMaestra - 1]["UUID"];
+            row["UUID"] = maestra["UUID"];
+            foreach (var col in new[] { "FechaTimbrado", "Iva", "RazonSocialEmisor", "RazonSocialReceptor", "Origen", "Xml", "IsValid", "Cancelado" })
+                row[col] = maestra[col];
             row["Version"] = c.Version;
             row["Serie"] = c.Serie;
             row["Folio"] = c.Folio;
             row["Fecha"] = Date(c.Fecha);
-            row["TipoComprobante"] = c.TipoDeComprobante;
+            row["TipoComprobante"] = maestra["TipoComprobante"];
             row["RFCEmisor"] = emisor?.Rfc;
             row["RFCReceptor"] = receptor?.Rfc;
             row["LugarExpedicion"] = c.LugarExpedicion;
@@ -348,6 +374,7 @@ namespace ImportCore.Loader
                 row["IdComprobante"] = IdMaestra;
                 row["UUIDMaestra"] = uuid;
                 row["Impuesto"] = imp.Impuesto;
+                row["NombreImpuesto"] = NombreImpuesto(imp.Impuesto);
                 row["TipoFactor"] = imp.TipoFactor;
                 row["TasaOCuota"] = imp.TasaOCuota;
                 row["Base"] = imp.Base;
@@ -360,6 +387,7 @@ namespace ImportCore.Loader
                 row["IdComprobante"] = IdMaestra;
                 row["UUIDMaestra"] = uuid;
                 row["Impuesto"] = imp.Impuesto;
+                row["NombreImpuesto"] = NombreImpuesto(imp.Impuesto);
                 row["Importe"] = imp.Importe;
                 row.Table.Rows.Add(row);
             }

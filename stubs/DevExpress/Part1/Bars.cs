@@ -705,6 +705,7 @@ namespace DevExpress.XtraBars.Ribbon
             tabs.SelectedIndexChanged += (s, e) =>
             {
                 if (building) return;
+                FitHeight();
                 selectedPage = tabs.SelectedTab?.Tag as RibbonPage;
                 SelectedPageChanged?.Invoke(this, EventArgs.Empty);
             };
@@ -799,7 +800,7 @@ namespace DevExpress.XtraBars.Ribbon
                 {
                     if (!page.Visible) continue;
                     var tp = new TabPage(page.Text) { Tag = page, Name = page.Name, UseVisualStyleBackColor = true };
-                    var flow = new FlowLayoutPanel { Dock = DockStyle.Fill, WrapContents = false, AutoScroll = true, FlowDirection = FlowDirection.LeftToRight };
+                    var flow = new FlowLayoutPanel { Dock = DockStyle.Fill, WrapContents = true, AutoScroll = true, FlowDirection = FlowDirection.LeftToRight };
                     foreach (RibbonPageGroup g in page.Groups)
                     {
                         if (!g.Visible) continue;
@@ -810,11 +811,13 @@ namespace DevExpress.XtraBars.Ribbon
                         strip.ResumeLayout();
                         box.Controls.Add(strip);
                         int captionWidth = TextRenderer.MeasureText(g.Text, box.Font).Width + 12;
-                        Action fit = () => { var ps = strip.PreferredSize; box.Size = new Size(Math.Max(ps.Width + 8, captionWidth), Math.Max(ps.Height + 22, Height - 30)); };
+                        Action fit = () => { var ps = strip.PreferredSize; box.Size = new Size(Math.Max(ps.Width + 8, captionWidth), ps.Height + 22); };
                         fit();
                         strip.SizeChanged += (s, e) => fit();
+                        box.LocationChanged += (s, e) => FitHeight(); box.SizeChanged += (s, e) => FitHeight();
                         flow.Controls.Add(box);
                     }
+                    flow.SizeChanged += (s, e) => FitHeight();
                     tp.Controls.Add(flow);
                     tabs.TabPages.Add(tp);
                 }
@@ -825,6 +828,17 @@ namespace DevExpress.XtraBars.Ribbon
                 else if (Height == 0) Height = shownHeight > 0 ? shownHeight : 120;
             }
             finally { building = false; }
+            FitHeight();
+        }
+        /// <summary>The groups wrap into rows; the ribbon takes the height of the shown page's rows, so every group can be reached.</summary>
+        void FitHeight()
+        {
+            var flow = tabs.SelectedTab != null && tabs.SelectedTab.Controls.Count > 0 ? tabs.SelectedTab.Controls[0] as ScrollableControl : null;
+            if (building || flow == null || flow.Controls.Count == 0) return;
+            int bottom = 0, right = 0;
+            foreach (Control c in flow.Controls) { bottom = Math.Max(bottom, c.Bottom + c.Margin.Bottom - flow.AutoScrollPosition.Y); right = Math.Max(right, c.Right + c.Margin.Right - flow.AutoScrollPosition.X); }
+            int h = bottom + Math.Max(tabs.GetTabRect(tabs.SelectedIndex).Bottom, tabs.Font.Height + 8) + 8 + (right > flow.Width ? SystemInformation.HorizontalScrollBarHeight : 0);
+            if (h != Height) Height = h;
         }
     }
 

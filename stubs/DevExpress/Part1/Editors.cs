@@ -352,10 +352,11 @@ namespace DevExpress.XtraEditors
         }
         public int SelectedIndex
         {
-            get => Combo.SelectedIndex;
-            set { int old = Combo.SelectedIndex; EditValue = value >= 0 && value < Properties.Items.Count ? Properties.Items[value] : null; if (Combo.SelectedIndex != old) RaiseSelectedIndexChanged(); }
+            // From EditValue, not from the ComboBox: Mono's ComboBox drops its index when Return closes the list.
+            get => editValue == null ? -1 : Properties.Items.IndexOf(editValue);
+            set { int old = SelectedIndex; EditValue = value >= 0 && value < Properties.Items.Count ? Properties.Items[value] : null; if (SelectedIndex != old) RaiseSelectedIndexChanged(); }
         }
-        public object SelectedItem { get => Combo.SelectedItem; set => EditValue = value; }
+        public object SelectedItem { get => SelectedIndex >= 0 ? Properties.Items[SelectedIndex] : null; set => EditValue = value; }
         public override void ShowPopup() { Combo.DroppedDown = true; }
         public override void ClosePopup() { Combo.DroppedDown = false; }
         public override void SelectAll() { Combo.SelectAll(); }
@@ -458,17 +459,18 @@ namespace DevExpress.XtraEditors
         public new RepositoryItemLookUpEdit Properties => (RepositoryItemLookUpEdit)base.Properties;
     }
 
-    /// <summary>A date editor on a DateTimePicker; EditValue is a DateTime, or null when empty.</summary>
+    /// <summary>A date editor: the date is typed in the text box (parsed by the display format) or chosen in a
+    /// DateTimePicker's drop-down beside it; EditValue is a DateTime, or null when empty.</summary>
     public class DateEdit : PopupBaseEdit
     {
         protected DateTimePicker Picker;
         public event EventHandler DateTimeChanged;
         public DateEdit()
         {
-            Box.Visible = false;
-            Picker = new DateTimePicker { Dock = DockStyle.Fill, Format = DateTimePickerFormat.Custom };
+            Picker = new DateTimePicker { Dock = DockStyle.Right, Width = 20, Format = DateTimePickerFormat.Custom, TabStop = false };
             Controls.Add(Picker);
-            Picker.BringToFront();
+            Box.KeyDown += (s, e) => { if (e.KeyCode == Keys.Return) CommitText(); };
+            Box.Leave += (s, e) => CommitText();
             Picker.KeyDown += (s, e) =>
             {
                 OnKeyDown(e);
@@ -517,9 +519,27 @@ namespace DevExpress.XtraEditors
             Picker.Enabled = !Properties.ReadOnly;
             updating++; try { UpdateDisplay(); } finally { updating--; }
         }
+        /// <summary>A typed date in the display format counts at once; other text is left as typed until committed.</summary>
+        protected override object ParseText(string text)
+        {
+            DateTime d;
+            if (string.IsNullOrWhiteSpace(text)) return null;
+            if (!DateTime.TryParseExact(text.Trim(), FormatString, System.Globalization.CultureInfo.CurrentCulture, System.Globalization.DateTimeStyles.None, out d)) return editValue;
+            updating++; try { if (d >= Picker.MinDate && d <= Picker.MaxDate) Picker.Value = d; } finally { updating--; }
+            return ShowsTime ? d : d.Date;
+        }
+        /// <summary>Return or leaving the box: any date the text stands for becomes the value; the box shows it formatted.</summary>
+        void CommitText()
+        {
+            DateTime d;
+            if (!Properties.ReadOnly && DateTime.TryParse(Box.Text, out d)) ChangeEditValue(ShowsTime ? d : d.Date, false);
+            RefreshEditValue();
+        }
         protected override void UpdateDisplay()
         {
             if (Picker == null) return;
+            var t = editValue is DateTime v ? v.ToString(FormatString) : "";
+            if (Box.Text != t) { updating++; try { Box.Text = t; } finally { updating--; } }
             if (editValue is DateTime d && d >= Picker.MinDate && d <= Picker.MaxDate)
             {
                 Picker.CustomFormat = FormatString;
