@@ -162,10 +162,14 @@ Partial Public Class CfdiImportForm
 
                         Else
                             Dim newDataTable = New DataTable
+                            newDataTable.Columns.AddRange({New DataColumn("CFDXMLstring"), New DataColumn("FileName")})
                             Dim nr = newDataTable.NewRow
                             nr("CFDXMLstring") = gMaestra.XML
                             nr("FileName") = String.Format("{0}{1}.xml", gMaestra.Serie, gMaestra.Folio)
                             newDataTable.Rows.Add(nr)
+                            ' The service answers the same rows with IsValid and ResultMessage added.
+                            Dim Direction = If(gMaestra.Origen = "Proveedores", CLS_ComprobanteInfo.eCFDDirection.FacturasRecibidas, If(gMaestra.Origen.StartsWith("Recibos"), CLS_ComprobanteInfo.eCFDDirection.RecibosEmitidos, CLS_ComprobanteInfo.eCFDDirection.FacturasEmitidas))
+                            newDataTable = serviceProxy.ValidateSATRequirementsWebService(Direction, "", Core.FacturakService.eImportStatusCFD.Todos, newDataTable)
                             gMaestra.Informacion = newDataTable.Rows(0)("ResultMessage").ToString.Trim
                             gMaestra.IsValid = CBool(newDataTable.Rows(0)("IsValid"))
 
