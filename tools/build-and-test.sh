@@ -12,7 +12,8 @@ trap cleanup EXIT
 dotnet build stubs/SqlServer/SqlServerStandIn.csproj -c Release -nologo -v q
 dotnet build stubs/Services/Services.csproj -c Release -nologo -v q
 if [ -z "$DISPLAY" ]; then
-  export DISPLAY=:97
+  n=97; while [ -e /tmp/.X$n-lock ]; do n=$((n+1)); done
+  export DISPLAY=:$n
   Xvfb $DISPLAY -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 & pids+=($!)
   sleep 1
 fi
