@@ -12,9 +12,17 @@ Namespace BusinessLayer.DIOT
             Return New CLS_CuentasTerceros_DAL With {.ConnectionString = ConnectionString}
         End Function
 
-        ''' <summary>The accounts chosen for the chart of that origin (NumeroCuenta, Origen).</summary>
+        ''' <summary>The accounts chosen for the chart of that origin, as the chart lists them (the columns of
+        ''' CLS_DIOT_BAL.getCatalogoCuentas: Cuenta, Nivel, NumeroCuenta, Descripcion, CodigoAgrupador), so that the
+        ''' screen can move rows between the two.</summary>
         Public Function getCuentasTerceros(ByVal Origen As String) As DataTable
-            Return Dal().GetByOrigen(Origen)
+            Dim Elegidas = Dal().GetByOrigen(Origen).Rows.Cast(Of DataRow).Select(Function(r) Convert.ToString(r("NumeroCuenta"))).ToList()
+            Dim Catalogo = New CLS_DIOT_BAL With {.ConnectionString = ConnectionString}.getCatalogoCuentas(Origen)
+            Dim dt = Catalogo.Clone()
+            For Each r As DataRow In Catalogo.Rows
+                If Elegidas.Contains(Convert.ToString(r("NumeroCuenta"))) Then dt.ImportRow(r)
+            Next
+            Return dt
         End Function
 
         ''' <summary>Forgets every account chosen for the chart of that origin.</summary>

@@ -1,4 +1,4 @@
-' Requested by joins (006 CLS_MenuOption, option EXPORTARPDFPAGOS): members the menu options call.
+' What 006's CLS_MenuOption (option EXPORTARPDFPAGOS) calls on Core.
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
 
 Namespace BusinessLayer

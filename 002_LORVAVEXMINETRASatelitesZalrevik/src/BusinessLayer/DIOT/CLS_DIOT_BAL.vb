@@ -1,9 +1,5 @@
-' Requested by diotoc (006 DIOT/, OC/, Digitalizador/ forms): the members those screens call.
-'
-' For core (no code here, so as not to collide with core's class):
-' - CLS_CuentasTerceros_BAL.getCuentasTerceros: DiotThirdPartyAccountsForm adds rows of getCatalogoCuentas (Cuenta, Nivel,
-'   NumeroCuenta, Descripcion, CodigoAgrupador) to this table by ItemArray and shows it in a tree with those columns, so it needs
-'   those five columns (the chosen accounts joined to the catalog), not NUM_DOC, NumeroCuenta, Origen.
+' What the DIOT, purchase-order (OC) and digitalizer screens of 006 call on Core: the DIOT declaration, documents and notes.
+
 Imports System.Data.SqlClient
 Imports System.Globalization
 Imports System.IO

@@ -1,4 +1,4 @@
-' Requested by configs (006 GroupReportForm; also called by 006 xGDC250010): runs the process a button stands for.
+' Runs the process a button stands for (006 GroupReportForm and xGDC250010).
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
 
 Namespace eBOOK

@@ -1,4 +1,4 @@
-' Requested by importer (004 CLS_ImportarCFDIv2, 006 import screens): members the CFDI import calls.
+' What the CFDI import (004 CLS_ImportarCFDIv2 and 006's import screens) calls on Core.
 Imports System.Data.SqlClient
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
 

@@ -1,4 +1,4 @@
-' Requested by configs (006 configuration screens): the members those screens call.
+' What 006's configuration screens call on Core.
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects

@@ -1,4 +1,4 @@
-' Requested by vouchers (006 CfdiImportForm, ZalrevikImportForm, AnnualSummaryForm): the members those screens call.
+' What the imported-vouchers screens of 006 (CfdiImportForm, ZalrevikImportForm, AnnualSummaryForm) call on Core.
 ' Asked of core (no code here): on a new database CLS_GeneralConfigBAL.GetGeneralConfig gives Nothing (no gConfiguracionGeneral
 ' record yet), and ZalrevikImportForm.3 LoadSettingsSatellite (option GAD), CfdiImportForm.3 SearchSimpleButton_Click and
 ' xGDC260010 read its fields straight away ("Object reference not set" when GAD opens before GAI saved a configuration).

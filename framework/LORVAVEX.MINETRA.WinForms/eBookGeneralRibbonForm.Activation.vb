@@ -1,4 +1,4 @@
-' Requested by vouchers (006 xGDC260010.vb, xGDC250010.vb, CfdiImportForm): the output of a saved report, as
+' For 006 xGDC260010.vb, xGDC250010.vb, CfdiImportForm: the output of a saved report, as
 ' CLS_Report.PerformReport's Mode takes it; and the Activated the screens build their grid selectors in (checked under
 ' Mono and Xvfb: without it option GAU and SINF_GRUPOS fail with "Object reference not set" on their first search).
 ''' <summary>How eBOOK.CLS_Report.PerformReport shows a report: ODefault (0) is its usual viewer.</summary>

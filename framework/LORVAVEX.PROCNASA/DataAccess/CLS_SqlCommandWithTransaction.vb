@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-' Requested by core (Core's DALs, 006's InvoiceImportForm2 / xGDC220010 and CoreFoundation's default books take it).
+' A command that runs on one connection and transaction (Core's DALs, 006's InvoiceImportForm2 / xGDC220010 and CoreFoundation's default books take it).
 Namespace DataAccess
 
     ''' <summary>
@@ -67,8 +67,7 @@ Namespace DataAccess
 
     End Class
 
-    ' Requested by core (002's CLS_OCMultiempresa_DAL runs its batches on a connection it keeps open,
-    ' because they share #temp tables).
+    ' 002's CLS_OCMultiempresa_DAL runs its batches on a connection it keeps open, because they share #temp tables.
     Partial Public Class SqlHelper
 
         Public Shared Function ExecuteDatatable(ByVal sql As String, ByVal connection As SqlConnection) As DataTable

@@ -1,4 +1,4 @@
-' Requested by winforms: the dashboard's definition that WinForms.eBOOK.CLS_DashboardReal reads
+' The dashboard's definition that WinForms.eBOOK.CLS_DashboardReal reads
 ' (dbDASHBOARDS: ID, NAME, DESCRIPTION, REPORTID — the report whose rows the dashboard charts).
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
 
