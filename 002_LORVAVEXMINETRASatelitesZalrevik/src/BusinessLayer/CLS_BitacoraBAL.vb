@@ -29,17 +29,9 @@ Namespace BusinessLayer
 
         ''' <summary>The saved view (subset) of the bitácora that option GAJ shows, created the first time it is asked for.</summary>
         Public Function GetOrCreateBitacoraSubset(ByVal Id As Integer) As CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_SubsetInfo
-            Const code As String = "ZALREVIK_BITACORA"
-            Dim subsets As New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet
-            Dim info = subsets.GetSubSetConfiguration(code)
-            If info IsNot Nothing Then Return info
             Dim book = New CoreFoundation.eBook.BusinessLayer.CLS_Book With {.ConnectionString = ConnectionString}.GetBook(CLS_BitacoraDAL.BookName)
             If book Is Nothing Then Throw New Exception(String.Format("No existe el book {0}", CLS_BitacoraDAL.BookName))
-            info = New CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_SubsetInfo With {.Code = code, .Title = "Bitácora",
-                .SourceType = CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_SubsetInfo.eSubSetSourceType.Book, .SourceId = book.TemplateId,
-                .TemplateId = book.TemplateId, .DisplayExcelButton = True}
-            subsets.Save(info)
-            Return info
+            Return GetOrCreateBookSubset("ZALREVIK_BITACORA", "Bitácora", book)
         End Function
 
     End Class

@@ -189,18 +189,11 @@ Namespace BusinessLayer.Complementos
         ''' for: the payments whose gMaestra voucher has that origin.
         ''' </summary>
         Public Function GetOrCreateSubsetGenericPagosProveedoresClientes(ByVal Id As Integer, ByVal Origen As String) As CLS_SubsetInfo
-            Dim code As String = "ZALREVIK_PAGOS_" & Origen.ToUpper
-            Dim subsets As New CLS_SubSet
-            Dim info = subsets.GetSubSetConfiguration(code)
-            If info IsNot Nothing Then Return info
             Dim book = New CLS_Book().GetBook("ComplementosPagosPago")
             If book Is Nothing Then Throw New Exception("No existe el book ComplementosPagosPago")
             Dim maestra As String = New CLS_gMaestraDAL().HeaderTableName()
-            info = New CLS_SubsetInfo With {.Code = code, .Title = "Pagos " & Origen, .SourceType = CLS_SubsetInfo.eSubSetSourceType.Book, .SourceId = book.TemplateId,
-                .TemplateId = book.TemplateId, .DisplayExcelButton = True,
-                .Filter = String.Format("OperacionId IN (SELECT NUM_DOC FROM {0} WHERE Origen = '{1}')", maestra, If(Origen = "Clientes", "Clientes", "Proveedores"))}
-            subsets.Save(info)
-            Return info
+            Return GetOrCreateBookSubset("ZALREVIK_PAGOS_" & Origen.ToUpper, "Pagos " & Origen, book,
+                String.Format("OperacionId IN (SELECT NUM_DOC FROM {0} WHERE Origen = '{1}')", maestra, If(Origen = "Clientes", "Clientes", "Proveedores")))
         End Function
 
     End Class

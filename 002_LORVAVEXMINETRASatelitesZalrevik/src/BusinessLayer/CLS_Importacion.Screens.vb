@@ -223,15 +223,7 @@ Namespace BusinessLayer.Multiempresa
 
         ''' <summary>The subset that lists the log (created with the book when missing).</summary>
         Public Function GetOrCreateSubsetGenericBitacoraMultiempresa() As CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_SubsetInfo
-            Dim subsets As New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet
-            Dim info = subsets.GetSubSetConfiguration(SubsetCode)
-            If info IsNot Nothing Then Return info
-            Dim book = VerifyBook()
-            info = New CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_SubsetInfo With {.Code = SubsetCode, .Title = "Bitácora Multiempresa",
-                .SourceType = CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_SubsetInfo.eSubSetSourceType.Book, .SourceId = book.Id,
-                .TemplateId = book.TemplateId, .DisplayExcelButton = True}
-            subsets.Save(info)
-            Return info
+            Return GetOrCreateBookSubset(SubsetCode, "Bitácora Multiempresa", VerifyBook())
         End Function
     End Class
 
