@@ -1,7 +1,4 @@
 ' What the imported-vouchers screens of 006 (CfdiImportForm, ZalrevikImportForm, AnnualSummaryForm) call on Core.
-' Asked of core (no code here): on a new database CLS_GeneralConfigBAL.GetGeneralConfig gives Nothing (no gConfiguracionGeneral
-' record yet), and ZalrevikImportForm.3 LoadSettingsSatellite (option GAD), CfdiImportForm.3 SearchSimpleButton_Click and
-' xGDC260010 read its fields straight away ("Object reference not set" when GAD opens before GAI saved a configuration).
 Imports System.Configuration
 Imports System.Data.SqlClient
 Imports System.Net

@@ -163,8 +163,6 @@ Namespace BusinessLayer
         Public Const BookName As String = "gTipoDocumentos"
     End Class
 
-    ' CLS_gConfiguracionWS_BAL: merged by core into BusinessLayer/CLS_gConfiguracionWS_BAL.vb (with Save).
-
 End Namespace
 
 Namespace BusinessLayer.Multiempresa
