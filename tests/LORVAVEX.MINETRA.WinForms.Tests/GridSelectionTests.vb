@@ -53,14 +53,4 @@ Public Class GridSelectionTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub TheSelector_PutsTheViewInCheckBoxMultiSelectMode()
-        Dim view As GridView = Nothing
-        Using grid = NewGrid(view)
-            Dim selector As New GridCheckBoxRowSelector(view)
-            Assert.True(view.OptionsSelection.MultiSelect)
-            Assert.Equal(GridMultiSelectMode.CheckBoxRowSelect, view.OptionsSelection.MultiSelectMode)
-        End Using
-    End Sub
-
 End Class

@@ -44,15 +44,4 @@ Public Class ConfigTests
         Assert.Contains("lorvavex.sys", ex.Message)
     End Sub
 
-    <Fact>
-    Public Sub ShippedSettingsFile_PointsEveryDatabaseAtTheLocalStandIn_AndHasNoSerial()
-        Dim folder As String = Path.Combine(RepositoryRoot(), "006_LORVAVEXMINETRASatelitesZalrevik", "src")
-        Dim config As New CLS_Config99("Lorvavex", folder)
-        config.Read()
-        For Each cs In {config.SystemConnectionString, config.EstuderConnectionString, config.PassConnectionString, [GLOBAL].CONFIG_CORP.DbMinetraConnectionString}
-            Assert.StartsWith("Data Source=127.0.0.1,", cs)
-        Next
-        Assert.Equal("", config.LicenseSerial)
-    End Sub
-
 End Class

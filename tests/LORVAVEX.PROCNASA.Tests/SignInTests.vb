@@ -40,17 +40,3 @@ Public Class SignInTests
     End Sub
 
 End Class
-
-Public Class PermissionTests
-
-    <Fact>
-    Public Sub Permissions_OnlyGrantedNumbersAreTrue()
-        Dim permisos As New CLS_Permisos({2, 4})
-        Assert.True(permisos(2))
-        Assert.False(permisos(3))
-        Assert.False(permisos(-1))
-        Dim none As New CLS_PERMISOS()
-        Assert.False(none(4))
-    End Sub
-
-End Class

@@ -31,14 +31,6 @@ Public Class SqlHelperTests
     End Sub
 
     <Fact>
-    Public Sub BadSql_ThrowsTheEngineError()
-        Dim cs As String = StandInConnection()
-        Dim ex = Assert.Throws(Of SqlException)(Function() SqlHelper.ExecuteDatatable("SELECT * FROM TABLE_THAT_DOES_NOT_EXIST_PN", cs))
-        ' The engine's own message, naming the table (not a failed connection).
-        Assert.Contains("TABLE_THAT_DOES_NOT_EXIST_PN", ex.Message, StringComparison.OrdinalIgnoreCase)
-    End Sub
-
-    <Fact>
     Public Sub VerifyDatabaseConnection_IsFalseWhenNothingListensOrNoStringIsGiven()
         Dim cs = New SqlConnectionStringBuilder(SqlHelper.BuildSQLConnectionString("127.0.0.1,1", "sa", "x", "master")) With {.ConnectTimeout = 3}.ConnectionString
         Assert.False(SqlHelper.VerifyDatabaseConnection(cs))

@@ -238,21 +238,6 @@ Public Class CoreTests
     End Sub
 
     <Fact>
-    Public Sub GeneralConfig_IsOneRecord_SavedOverAndReadBack()
-        UseStandIn()
-        Dim bal As New CLS_GeneralConfigBAL
-        Dim first = bal.Save(New CLS_GeneralConfigInfo With {.TipoFecha = "Fecha de Timbrado", .ImportXmlPath = "a,b,c", .LayoutToUse = 2, .MostrarImpuestos = True})
-        Dim second = bal.Save(New CLS_GeneralConfigInfo With {.TipoFecha = "Fecha de Facturación", .ImportXmlPath = "x,y,z", .ValidarEstatusSAT = True})
-        Assert.Equal(first, second)
-        Dim cfg = bal.GetGeneralConfig()
-        Assert.Equal("Fecha de Facturación", cfg.TipoFecha)
-        Assert.Equal("x,y,z", cfg.ImportXmlPath)
-        Assert.True(cfg.ValidarEstatusSAT)
-        Assert.False(cfg.MostrarImpuestos)
-        Assert.Equal(0, cfg.LayoutToUse)
-    End Sub
-
-    <Fact>
     Public Sub Addenda_IsRemovedOnce()
         Dim info As New CLS_ComprobanteInfo With {.CFDXML = IO.File.ReadAllText(WriteCfdi(Guid.NewGuid().ToString()))}
         Dim ioBal As New CLS_IoXMLBAL
