@@ -1,0 +1,70 @@
+Imports LORVAVEX.PROCNASA.BackgroundTask
+Imports Xunit
+
+''' <summary>Option GJR: the DIOT of a month from the supplier vouchers imported, saved as its workbook.</summary>
+Public Class DiotWorkbookTests
+
+    Public Sub New()
+        StartProgram("FormsResults")
+        Call New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.Importacion.CLS_FieldsImport_BAL(
+            IO.Path.Combine(RepositoryRoot(), "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")).ImportarCSV()
+    End Sub
+
+    ''' <summary>Lets the screen's background work run to its end (its steps come back on this thread).</summary>
+    Private Shared Sub WaitFor(ByVal Callback As CLS_BackgroundCallBack)
+        Dim until = Date.Now.AddSeconds(60)
+        While Callback.ThreadToRun IsNot Nothing AndAlso Callback.ThreadToRun.IsAlive AndAlso Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+    ''' <summary>As the user does it: March 2026, Buscar, Generar DIOT, Generar Excel DIOT (its save dialog answered apart).</summary>
+    Private Shared Sub SaveWorkbook(ByVal Screen As Form)
+        Dim callback = Field(Of CLS_BackgroundCallBack)(Screen, "Callback")
+        Field(Of DevExpress.XtraEditors.ComboBoxEdit)(Screen, "YearsComboBoxEdit").EditValue = 2026
+        Field(Of DevExpress.XtraEditors.ComboBoxEdit)(Screen, "MonthsComboBoxEdit").SelectedIndex = 2
+        Field(Of DevExpress.XtraEditors.SimpleButton)(Screen, "SearchSimpleButton").PerformClick()
+        WaitFor(callback)
+        Field(Of DevExpress.XtraBars.BarButtonItem)(Screen, "GenerateDIOTButtonItem").PerformClick()
+        WaitFor(callback)
+        Field(Of DevExpress.XtraBars.BarButtonItem)(Screen, "SaveExcelBarButtonItem").PerformClick()
+        WaitFor(callback)
+        Screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GJR_SumsEachSuppliersVouchersInOneRowOfTheWorkbook()
+        Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Diot" & Date.Now.Ticks)
+        Dim rfc = "D" & Guid.NewGuid().ToString("N").Substring(0, 11).ToUpper
+        For Each folio In {"31", "32"}
+            Dim path = WriteCfdi(folder, Guid.NewGuid().ToString().ToUpper, folio)
+            IO.File.WriteAllText(path, IO.File.ReadAllText(path).Replace("AAA010101AAA", rfc))
+        Next
+        ConfigureImports(folder)
+        OptionTests.RunClean("GAB")
+
+        Dim book = IO.Path.Combine(Environment.CurrentDirectory, "DIOT" & Date.Now.Ticks & ".xls")
+        Dim run = OptionTests.RunClean("GJR", Function(f)
+                                                  If f.GetType().Name = "DiotForm" Then
+                                                      f.BeginInvoke(New Action(Sub() SaveWorkbook(f)))
+                                                  ElseIf f.GetType().Name = "DialogForm" Then
+                                                      f.BeginInvoke(New Action(Sub() FieldEquivalencesTests.ChooseFile(f, book)))
+                                                  Else
+                                                      Return False
+                                                  End If
+                                                  Return True
+                                              End Function)
+        Assert.True(IO.File.Exists(book), String.Join(" || ", run.Seen))
+
+        ' The period in C3; from row 6 one row a supplier: type 04, operation 85, RFC, and its 16% base in column H.
+        Dim sheet = SpreadsheetGear.Factory.GetWorkbook(book).Worksheets(0)
+        Dim text = Function(cell As String) Convert.ToString(sheet.Cells(cell).Value)
+        Assert.Equal("Marzo de 2026", text("C3"))
+        Dim rows = Enumerable.Range(6, 1000).TakeWhile(Function(r) text("A" & r) <> "")
+        Dim row = Assert.Single(rows, Function(r) text("C" & r) = rfc)
+        Assert.Equal({4, 85}, {CInt(text("A" & row)), CInt(text("B" & row))})
+        Assert.Equal(2000D, CDec(text("H" & row)))
+    End Sub
+
+End Class
