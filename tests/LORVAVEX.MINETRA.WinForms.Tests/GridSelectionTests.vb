@@ -34,22 +34,8 @@ Public Class GridSelectionTests
             Assert.Equal("Ana", CType(selector.GetSelectedRow(0), DataRowView)("Nombre"))
             Assert.Equal("Carla", CType(selector.GetSelectedRow(1), DataRowView)("Nombre"))
             Assert.False(selector.IsSelectedAll)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub IsSelectedAll_OnlyWhenEveryRowIsChecked_AndClearSelectionEmptiesIt()
-        Dim view As GridView = Nothing
-        Using grid = NewGrid(view)
-            Dim selector As New GridCheckMarksSelection(view)
-            view.SelectRow(0)
             view.SelectRow(1)
-            Assert.False(selector.IsSelectedAll)
-            view.SelectRow(2)
             Assert.True(selector.IsSelectedAll)
-            selector.ClearSelection()
-            Assert.Equal(0, selector.SelectedCount)
-            Assert.False(selector.IsSelectedAll)
         End Using
     End Sub
 

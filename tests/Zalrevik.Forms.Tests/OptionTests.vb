@@ -1,7 +1,7 @@
 Imports Xunit
 
 ''' <summary>One test a job: each option, run through CLS_MenuOption as the ribbon and the command line run it, reaches its screen without an error
-''' (GAA, GAB, GAC, GAI, GAJ, GBD, GBH and GKC have tests of their own; GAZ, IMPORTTH and the permission and parameter checks are below).</summary>
+''' (GAA, GAB, GAC, GAI, GAJ, GBD, GBG, GBH, GJR and GKC have tests of their own; GAZ, IMPORTTH and the permission and parameter checks are below).</summary>
 Public Class OptionTests
 
     Public Sub New()
@@ -49,7 +49,6 @@ Public Class OptionTests
     <InlineData("GJL", "xGDC460010")>
     <InlineData("GJM", "DatabaseMigrationForm")>
     <InlineData("GJP", "DiotThirdPartyAccountsForm")>
-    <InlineData("GJR", "DiotForm")>
     <InlineData("GJR2", "DiotReportForm")>
     <InlineData("GJS", "xGDC220010")>
     <InlineData("GJT", "xGDP110010")>
@@ -60,7 +59,6 @@ Public Class OptionTests
     <InlineData("GJW", "ImportInvoicesForm")>
     <InlineData("GAX", "ReportGridForm|Recibos de nómina duplicados")>
     <InlineData("GAY", "ReportGridForm|Recibos de nómina")>
-    <InlineData("GBG", "ReportGridForm|Ventas anuales por mes")>
     <InlineData("GJ", "ReportGridForm|Ventas por cliente 80-20")>
     <InlineData("GJA", "ReportGridForm|Compras por proveedor 80-20")>
     <InlineData("GJC", "ReportGridForm|Compras por producto 80-20")>
