@@ -6,9 +6,10 @@
 //              with IsValid/ResultMessage per row (the XML reads, is a CFDI, is stamped); UploadRPTFile stores the file
 //              in DATAFOLDER/facturak and numbers the request; ExistRequest, GetStatusForRequest (1 received, 0 unknown),
 //              GetReportInfo answer from those requests; GetCFDIsXFechas lists DATAFOLDER/facturak/*.xml of that issuer
-//              and dates; CancelaCFDI records the request in cancelaciones.log (the SAT can't be reached).
+//              and dates; CancelaCFDI takes (and records in cancelaciones.log) only a UUID of those CFDIs of that
+//              issuer, and refuses any other (the SAT can't be reached).
 //   /products  products service (001 ProductsService.Service)
-//              GetProductos(serial, projectId) -> one CLS_ProductoInfo per DATAFOLDER/products/NAME_VERSION.zip;
+//              GetProductos(serial, projectId) -> no products, as for an installation without a valid licence;
 //              GetInstalacion(satellite, version) -> CLS_InstalacionInfo of that zip (URLDescarga), or nothing;
 //              GET /products/files/NAME_VERSION.zip serves the zip itself.
 //   /sap       SAP XML list service (006 ServiceReference1_LANTERO.SI_ListaXML_OB)
@@ -170,10 +171,18 @@ static class Program
                 return Wrap(op, ns, TableContent(t));
             }
             case "CancelaCFDI":
-                // The stand-in can't reach the SAT: it records the request and answers that it was taken.
-                Directory.CreateDirectory(dir);
-                File.AppendAllText(Path.Combine(dir, "cancelaciones.log"), $"{DateTime.Now:s}\t{p("EmisorRFC")}\t{p("UUID")}{Environment.NewLine}");
-                return Wrap(op, ns, string.IsNullOrEmpty(p("UUID")) ? "false" : "true");
+            {
+                // The stand-in can't reach the SAT: it takes the cancellation of one of its stored CFDIs of that issuer
+                // and records it; any other UUID is refused.
+                bool known = !string.IsNullOrEmpty(p("UUID")) && Cfdis("facturak").Any(c => Att(Child(c.root, "Emisor"), "Rfc") == p("EmisorRFC")
+                    && p("UUID").Equals(Att(c.root.Descendants().FirstOrDefault(e => e.Name.LocalName == "TimbreFiscalDigital"), "UUID"), StringComparison.OrdinalIgnoreCase));
+                if (known)
+                {
+                    Directory.CreateDirectory(dir);
+                    File.AppendAllText(Path.Combine(dir, "cancelaciones.log"), $"{DateTime.Now:s}\t{p("EmisorRFC")}\t{p("UUID")}{Environment.NewLine}");
+                }
+                return Wrap(op, ns, known ? "true" : "false");
+            }
             default: throw new InvalidOperationException("Operación desconocida: " + op.Name.LocalName);
         }
     }
@@ -246,9 +255,8 @@ static class Program
         switch (op.Name.LocalName)
         {
             case "GetProductos":
-                return Wrap(op, ns, Zips().Select(z => new XElement(ns + "CLS_ProductoInfo",
-                    new XElement(ns + "Nombre", z.name), new XElement(ns + "Version", z.version),
-                    new XElement(ns + "URL", FileUrl(z.file)), new XElement(ns + "Descripcion", z.name + " " + z.version))).ToArray());
+                // The products a licence offers; no licence ships or is made, so every installation is offered none.
+                return Wrap(op, ns);
             case "GetInstalacion":
                 string sat = p("Satellite") ?? op.Elements().ElementAtOrDefault(0)?.Value, ver = p("Version") ?? op.Elements().ElementAtOrDefault(1)?.Value;
                 var zip = Zips().FirstOrDefault(z => z.name.Equals(sat, StringComparison.OrdinalIgnoreCase) && z.version == ver);

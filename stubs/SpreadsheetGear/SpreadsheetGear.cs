@@ -89,7 +89,7 @@ namespace SpreadsheetGear
             set
             {
                 var cell = (range ?? ws.Range("A1")).FirstCell();
-                if (value == null || value is DBNull) cell.Value = string.Empty; else cell.Value = value;
+                if (value == null || value is DBNull) cell.Value = string.Empty; else cell.SetValue(value);
             }
         }
 
@@ -117,7 +117,7 @@ namespace SpreadsheetGear
                 for (int c = 0; c < dataTable.Columns.Count; c++)
                 {
                     var v = r[c];
-                    ws.Cell(row, col + c).Value = v is DBNull ? (object)string.Empty : v;
+                    ws.Cell(row, col + c).SetValue(v is DBNull ? (object)string.Empty : v);
                 }
                 row++;
             }

@@ -356,7 +356,7 @@ namespace DevExpress.XtraEditors
             get => editValue == null ? -1 : Properties.Items.IndexOf(editValue);
             set { int old = SelectedIndex; EditValue = value >= 0 && value < Properties.Items.Count ? Properties.Items[value] : null; if (SelectedIndex != old) RaiseSelectedIndexChanged(); }
         }
-        public object SelectedItem { get => SelectedIndex >= 0 ? Properties.Items[SelectedIndex] : null; set => EditValue = value; }
+        public object SelectedItem { get => SelectedIndex >= 0 ? Properties.Items[SelectedIndex] : null; set { int old = SelectedIndex; EditValue = value; if (SelectedIndex != old) RaiseSelectedIndexChanged(); } }
         public override void ShowPopup() { Combo.DroppedDown = true; }
         public override void ClosePopup() { Combo.DroppedDown = false; }
         public override void SelectAll() { Combo.SelectAll(); }
@@ -598,6 +598,8 @@ namespace DevExpress.XtraEditors
             SetInner(num);
             editValue = 0m;
             num.ValueChanged += (s, e) => { if (updating == 0) ChangeEditValue(num.Value, false); };
+            // Mono's NumericUpDown takes typed text into Value only when it loses focus.
+            num.TextChanged += (s, e) => { if (updating == 0 && decimal.TryParse(num.Text, out decimal d) && d >= num.Minimum && d <= num.Maximum) ChangeEditValue(d, false); };
             OnPropertiesChanged();
         }
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemSpinEdit();

@@ -6,6 +6,7 @@ using System.Collections;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
 using DevExpress.Utils;
 using DevExpress.XtraLayout.Utils;
@@ -85,6 +86,8 @@ namespace DevExpress.XtraLayout
         {
             if (!IsHidden && design.Height > 40) spans.Add(new KeyValuePair<int, int>(design.Top, design.Bottom));
         }
+        /// <summary>Adds the items that need more height than designed (a group control whose items lie below its designed bottom).</summary>
+        internal virtual void CollectGrowth(Rectangle design, List<Tuple<int, int, int>> grows) { }
     }
 
     /// <summary>An item that holds one control, with its caption label before or above it.</summary>
@@ -101,6 +104,13 @@ namespace DevExpress.XtraLayout
         public bool FillControlToClientArea { get; set; } = true;
 
         internal override void CollectStretch(Rectangle design, List<KeyValuePair<int, int>> spans) { if (control != null) base.CollectStretch(design, spans); }
+        internal override void CollectGrowth(Rectangle design, List<Tuple<int, int, int>> grows)
+        {
+            if (IsHidden || !(control is XtraEditors.GroupControl)) return;
+            int need = 0;
+            foreach (Control c in control.Controls) if (c.Dock == DockStyle.None) need = Math.Max(need, c.Bottom + 4);
+            if (need + Padding.Height > design.Height) grows.Add(Tuple.Create(design.Top, design.Bottom, need + Padding.Height - design.Height));
+        }
         internal override void Arrange(Rectangle design, Func<Rectangle, Rectangle> map, bool visible)
         {
             var owner = Owner;
@@ -224,6 +234,13 @@ namespace DevExpress.XtraLayout
             foreach (BaseLayoutItem item in Items)
                 item.CollectStretch(new Rectangle(design.X + o.X + item.Location.X, design.Y + o.Y + item.Location.Y, item.Size.Width, item.Size.Height), spans);
         }
+        internal override void CollectGrowth(Rectangle design, List<Tuple<int, int, int>> grows)
+        {
+            if (IsHidden) return;
+            var o = ClientOffset;
+            foreach (BaseLayoutItem item in Items)
+                item.CollectGrowth(new Rectangle(design.X + o.X + item.Location.X, design.Y + o.Y + item.Location.Y, item.Size.Width, item.Size.Height), grows);
+        }
         internal override void Arrange(Rectangle design, Func<Rectangle, Rectangle> map, bool visible)
         {
             bool show = visible && !IsHidden;
@@ -326,7 +343,9 @@ namespace DevExpress.XtraLayout
                 var design = new Rectangle(Point.Empty, root.Size);
                 var client = ClientSize;
                 float sx = design.Width > 0 && client.Width > design.Width ? (float)client.Width / design.Width : 1f;
-                int extra = Math.Max(0, client.Height - design.Height);
+                var grows = new List<Tuple<int, int, int>>();
+                root.CollectGrowth(design, grows);
+                int extra = Math.Max(0, client.Height - design.Height - grows.Sum(g => g.Item3));
                 var spans = new List<KeyValuePair<int, int>>();
                 root.CollectStretch(design, spans);
                 spans.Sort((a, b) => a.Key.CompareTo(b.Key));
@@ -340,10 +359,12 @@ namespace DevExpress.XtraLayout
                 int total = 0; foreach (var m in merged) total += m.Value - m.Key;
                 Func<int, int> mapY = y =>
                 {
-                    if (total == 0 || extra == 0) return y;
+                    int grown = 0;
+                    foreach (var g in grows) grown += (int)((long)g.Item3 * Math.Max(0, Math.Min(y, g.Item2) - g.Item1) / Math.Max(1, g.Item2 - g.Item1));
+                    if (total == 0 || extra == 0) return y + grown;
                     int covered = 0;
                     foreach (var m in merged) covered += Math.Max(0, Math.Min(y, m.Value) - m.Key);
-                    return y + (int)((long)extra * covered / total);
+                    return y + grown + (int)((long)extra * covered / total);
                 };
                 Func<Rectangle, Rectangle> map = d =>
                 {

@@ -306,6 +306,7 @@ namespace DevExpress.XtraGrid.Views.Base
             g.CellBeginEdit += Grid_CellBeginEdit;
             g.CellEndEdit += Grid_CellEndEdit;
             g.CellClick += Grid_CellClick;
+            g.CellContentClick += Grid_CellContentClick;
             g.CellMouseClick += Grid_CellMouseClick;
             g.DoubleClick += Grid_DoubleClick;
             g.Click += Grid_Click;
@@ -334,6 +335,7 @@ namespace DevExpress.XtraGrid.Views.Base
             g.CellBeginEdit -= Grid_CellBeginEdit;
             g.CellEndEdit -= Grid_CellEndEdit;
             g.CellClick -= Grid_CellClick;
+            g.CellContentClick -= Grid_CellContentClick;
             g.CellMouseClick -= Grid_CellMouseClick;
             g.DoubleClick -= Grid_DoubleClick;
             g.Click -= Grid_Click;
@@ -459,7 +461,7 @@ namespace DevExpress.XtraGrid.Views.Base
         {
             var item = ItemAt(sourceIndex);
             if (item == null || col == null) return null;
-            if (col.UnboundType != UnboundColumnType.Bound || Prop(col.FieldName) == null)
+            if (Prop(col.FieldName) == null)
             {
                 object stored = null;
                 Dictionary<object, object> d;
@@ -680,7 +682,7 @@ namespace DevExpress.XtraGrid.Views.Base
             int src = _visible[rowHandle];
             var item = ItemAt(src);
             var p = Prop(column.FieldName);
-            if (column.UnboundType != UnboundColumnType.Bound || p == null)
+            if (p == null)
             {
                 Dictionary<object, object> d;
                 if (!_unbound.TryGetValue(column, out d)) _unbound[column] = d = new Dictionary<object, object>();
@@ -899,7 +901,7 @@ namespace DevExpress.XtraGrid.Views.Base
         bool ColumnEditable(GridColumn c)
         {
             return OptionsBehavior.Editable && !OptionsBehavior.ReadOnly && c.OptionsColumn.AllowEdit && !c.OptionsColumn.ReadOnly
-                   && (c.UnboundType != UnboundColumnType.Bound || Prop(c.FieldName) == null || !Prop(c.FieldName).IsReadOnly);
+                   && (Prop(c.FieldName) == null || !Prop(c.FieldName).IsReadOnly);
         }
 
         internal void BuildGridColumns()
@@ -1019,6 +1021,12 @@ namespace DevExpress.XtraGrid.Views.Base
         {
             var g = Grid;
             if (g.IsCurrentCellDirty && g.CurrentCell is DataGridViewCheckBoxCell) g.CommitEdit(DataGridViewDataErrorContexts.Commit);
+        }
+        void Grid_CellContentClick(object sender, DataGridViewCellEventArgs e)
+        {
+            // Mono's check-box cell toggles without making the cell dirty: the tick is pushed here, at once.
+            var g = Grid;
+            if (g.CurrentCell is DataGridViewCheckBoxCell c && c.EditingCellValueChanged) { g.EndEdit(); c.EditingCellValueChanged = false; }
         }
         internal virtual void OnCellClick(int rowHandle, GridColumn column, MouseEventArgs mouse) { }
         void Grid_CellClick(object sender, DataGridViewCellEventArgs e) { }

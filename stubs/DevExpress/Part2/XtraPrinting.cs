@@ -91,7 +91,7 @@ namespace DevExpress.XtraPrinting
                         else if (v is bool b) { cell.Value = b; }
                         else if (v is decimal || v is double || v is float || v is int || v is long || v is short || v is byte)
                             cell.Value = Convert.ToDouble(v, CultureInfo.InvariantCulture);
-                        else cell.Value = t.Texts[r][c];
+                        else cell.SetValue(t.Texts[r][c]);
                     }
                 if (t.Headers.Count > 0) ws.Columns(1, t.Headers.Count).AdjustToContents();
                 wb.SaveAs(path);
