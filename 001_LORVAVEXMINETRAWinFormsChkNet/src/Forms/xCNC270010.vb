@@ -189,7 +189,7 @@ Public Class xCNC270010
 
             'CREAS EL PROCESSO DEL CHK
             Using CHKproceso As New Process
-                Dim ExeFile As New System.IO.FileInfo(String.Format("{0}\{1}.exe", CLS_Process.PathFiles.MainPath, SatelliteName))
+                Dim ExeFile As New System.IO.FileInfo(Path.Combine(CLS_Process.PathFiles.MainPath, SatelliteName & ".exe"))
 
                 startinfo.FileName = ExeFile.ToString
                 startinfo.WorkingDirectory = ExeFile.DirectoryName
