@@ -7,8 +7,8 @@ ROOT=$PWD
 PORT=1433
 DATA=${ZALREVIK_DATA:-$HOME/.zalrevik-db}
 APP=006_LORVAVEXMINETRASatelitesZalrevik/src/bin/Debug/net48
-[ -f stubs/SqlServer/bin/Release/net10.0/SqlServerStandIn.dll ] || dotnet build stubs/SqlServer/SqlServerStandIn.csproj -c Release -nologo -v q
-[ -f stubs/Services/bin/Release/net10.0/Services.dll ] || dotnet build stubs/Services/Services.csproj -c Release -nologo -v q
+dotnet build stubs/SqlServer/SqlServerStandIn.csproj -c Release -nologo -v q
+dotnet build stubs/Services/Services.csproj -c Release -nologo -v q
 [ -f $APP/Zalrevik.exe ] || dotnet build Zalrevik.sln -nologo -v q
 if ! (echo > /dev/tcp/127.0.0.1/$PORT) 2>/dev/null; then
   LOAD=""; [ -d "$DATA" ] || LOAD="--load-dir $ROOT/database"
