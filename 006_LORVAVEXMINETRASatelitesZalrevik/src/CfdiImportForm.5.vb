@@ -161,7 +161,7 @@ Partial Public Class CfdiImportForm
                             Continue For
 
                         Else
-                            Dim newDataTable = New DataTable
+                            Dim newDataTable = New DataTable("dtCFDIn")
                             newDataTable.Columns.AddRange({New DataColumn("CFDXMLstring"), New DataColumn("FileName")})
                             Dim nr = newDataTable.NewRow
                             nr("CFDXMLstring") = gMaestra.XML

@@ -185,7 +185,7 @@ Public Class DatabaseMigrationForm
                                     ' source row afterwards.
                                     Dim FileName As String = IIf(Not InfoXMLName Is Nothing, fila.Item(InfoXMLName.BindingFieldName),
                                      String.Format("{0}{1}.xml", DateTime.Now.ToString("yyyyMMddhhmmss"), CurrentImport))
-                                    ' GetFile writes under the relative "temp" folder, which
+                                    ' GetFile writes under the relative "Temp" folder, which
                                     ' resolves against the current directory, the same folder
                                     ' CFDIDirectory points to. GetFullPath makes the FileInfo path
                                     ' absolute.
@@ -401,11 +401,11 @@ Public Class DatabaseMigrationForm
 
     Private Function GetFile(XML As String, FileName As String) As String
         Try
-            Dim FilePath As String = String.Format("temp/{0}", FileName, Date.Now.ToString("yyyyMMddHHmmss"))
+            Dim FilePath As String = String.Format("Temp/{0}", FileName, Date.Now.ToString("yyyyMMddHHmmss"))
 
             ' Rejects names that resolve outside the temp folder. For example "..\a.xml" resolves
-            ' to the parent of temp and raises an error for that row.
-            If Not IsInsideFolder(FilePath, "temp") Then
+            ' to the parent of Temp and raises an error for that row.
+            If Not IsInsideFolder(FilePath, "Temp") Then
                 Throw New Exception(String.Format("Nombre de archivo no válido: {0}", FileName))
             End If
 
@@ -429,8 +429,8 @@ Public Class DatabaseMigrationForm
 
                 ' The PDF takes the XML name in lower case with ".xml" replaced. For example
                 ' "ABC.XML" becomes "abc.pdf".
-                Dim FilePath As String = String.Format("temp/{0}", FileName.ToLower.Replace(".xml", ".pdf"), Date.Now.ToString("yyyyMMddHHmmss"))
-                If Not IsInsideFolder(FilePath, "temp") Then
+                Dim FilePath As String = String.Format("Temp/{0}", FileName.ToLower.Replace(".xml", ".pdf"), Date.Now.ToString("yyyyMMddHHmmss"))
+                If Not IsInsideFolder(FilePath, "Temp") Then
                     Return String.Empty
                 End If
                 If PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(FilePath, PDF) Then
@@ -450,8 +450,8 @@ Public Class DatabaseMigrationForm
     End Function
 
     Private Function IsInsideFolder(FilePath As String, Folder As String) As Boolean
-        ' The trailing separator makes "temp2\a.xml" fail the prefix test against "temp\". Without
-        ' it, any sibling folder whose name starts with "temp" would pass.
+        ' The trailing separator makes "Temp2\a.xml" fail the prefix test against "Temp\". Without
+        ' it, any sibling folder whose name starts with "Temp" would pass.
         Dim BasePath As String = IO.Path.GetFullPath(Folder).TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar) & IO.Path.DirectorySeparatorChar
         Return IO.Path.GetFullPath(FilePath).StartsWith(BasePath, StringComparison.OrdinalIgnoreCase)
     End Function

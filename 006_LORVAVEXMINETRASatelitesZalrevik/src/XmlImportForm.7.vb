@@ -4,8 +4,9 @@ Partial Public Class XmlImportForm
 
     ''' <summary>
     ''' Imports every *.xml of the folder (subfolders too) created within the form's dates through the import
-    ''' engine, filed under the branch Sucursal (0: none), and lists each file with its result. With MoveXML each
-    ''' file then goes to the processed folder, or to the error folder when it was not imported.
+    ''' engine, filed under the branch Sucursal (0: none), and lists each file with its result; with "Valida Estatus en SAT"
+    ''' each imported voucher's status is asked of the SAT. With MoveXML each file then goes to the processed folder, or to
+    ''' the error folder when it was not imported.
     ''' </summary>
     Private Sub GetDirectoryFiles(ByVal Directory As String, ByVal MoveXML As Boolean, ByVal Sucursal As Integer)
         SetProgramMessage("Obteniendo información del directorio...")
@@ -32,6 +33,7 @@ Partial Public Class XmlImportForm
                 NewRow("IdBitacora") = Bitacora("NUM_DOC")
                 NewRow("IdgMaestra") = Bitacora("IdgMaestra")
                 Me.m_DataSource.Rows.Add(NewRow)
+                If Maestra IsNot Nothing AndAlso ChkEValidaEstatusSAT.Checked Then ValidarDocumento(NewRow)
                 Dim Target As String = If(Maestra IsNot Nothing, ImportProcesedPathButtonEdit.Text, ImportErrorPathButtonEdit.Text)
                 If MoveXML AndAlso Not String.IsNullOrWhiteSpace(Target) AndAlso File.Exists(NewRow("FullFileName").ToString()) Then
                     IO.Directory.CreateDirectory(Target)

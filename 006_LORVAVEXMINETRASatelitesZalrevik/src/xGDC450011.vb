@@ -295,7 +295,7 @@ Public Class xGDC450011
                                 Try
                                     Dim FullFileName As String
                                     Dim FullFileNamePDF As String
-                                    If Not IO.Directory.Exists("/Temp") Then IO.Directory.CreateDirectory("Temp")
+                                    If Not IO.Directory.Exists("Temp") Then IO.Directory.CreateDirectory("Temp")
                                     CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "MESSAGESPLASH", .MssgGral = String.Format("Obteniendo {0} de {1}", i + 1, maximo)})
 
                                     ' When the XMLName field is configured, the file is named
@@ -453,7 +453,7 @@ Public Class xGDC450011
                                 Try
                                     Dim FullFileName As String
                                     Dim FullFileNamePDF As String
-                                    If Not IO.Directory.Exists("/Temp") Then IO.Directory.CreateDirectory("Temp")
+                                    If Not IO.Directory.Exists("Temp") Then IO.Directory.CreateDirectory("Temp")
                                     CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "MESSAGESPLASH", .MssgGral = String.Format("Obteniendo {0} de {1}", i + 1, maximo)})
 
                                     Dim FileName As String = IIf(XMLFieldName IsNot Nothing, row(XMLFieldName.BindingFieldName), String.Format("{0}{1}.xml", Date.Now.ToString("yyyyMMddhhmmss"), i))
@@ -524,16 +524,16 @@ Public Class xGDC450011
 
     End Sub
     ''' <summary>
-    ''' Writes the XML text under temp relative to the current directory. It returns that relative
+    ''' Writes the XML text under Temp relative to the current directory. It returns that relative
     ''' path, or an empty string when the write fails.
     ''' </summary>
     Private Function GetFile(XML As String, FileName As String) As String
         Try
-            Dim FullFileName As String = String.Format("temp/{0}", FileName, Date.Now.ToString("yyyyMMddHHmmss"))
+            Dim FullFileName As String = String.Format("Temp/{0}", FileName, Date.Now.ToString("yyyyMMddHHmmss"))
             ' A file name from the external table that leaves the temp folder (for example with
             ' ".." segments) raises an exception. The row's Catch then skips it and no file is
             ' imported for it.
-            If Not IsInsideFolder(FullFileName, "temp") Then
+            If Not IsInsideFolder(FullFileName, "Temp") Then
                 Throw New Exception(String.Format("Nombre de archivo no válido: {0}", FileName))
             End If
             If PROCNASA.BusinessLayer.CLS_FileAccess.WriteTextFile(FullFileName, XML) Then
@@ -562,11 +562,11 @@ Public Class xGDC450011
             ' must stay ahead of it.
             If Not IsDBNull(PDF) AndAlso PDF IsNot Nothing AndAlso PDF.Length > 0 Then
                 ' The PDF name is derived from the XML name by lowercasing it and swapping the
-                ' extension. Example: "ABC.XML" becomes "temp/abc.pdf".
-                FullFileName = String.Format("temp/{0}", FileName.ToLower.Replace(".xml", ".pdf"), Date.Now.ToString("yyyyMMddHHmmss"))
+                ' extension. Example: "ABC.XML" becomes "Temp/abc.pdf".
+                FullFileName = String.Format("Temp/{0}", FileName.ToLower.Replace(".xml", ".pdf"), Date.Now.ToString("yyyyMMddHHmmss"))
                 ' An unusable PDF name returns an empty string instead of throwing, so the XML of
                 ' the same row is still queued.
-                If Not IsInsideFolder(FullFileName, "temp") Then
+                If Not IsInsideFolder(FullFileName, "Temp") Then
                     Return String.Empty
                 End If
                 If PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(FullFileName, CType(PDF, Byte())) Then
@@ -586,8 +586,8 @@ Public Class xGDC450011
 
     ''' <summary>
     ''' Both paths are made absolute against the current directory before comparing. A separator is
-    ''' appended to the base, so a sibling such as "temp2" cannot pass as "temp". Example: with
-    ''' current directory C:\App the base is "C:\App\temp\", and "temp/../x.xml" resolves to
+    ''' appended to the base, so a sibling such as "Temp2" cannot pass as "Temp". Example: with
+    ''' current directory C:\App the base is "C:\App\Temp\", and "Temp/../x.xml" resolves to
     ''' "C:\App\x.xml", which is rejected. The comparison ignores case, as Windows paths do.
     ''' </summary>
     Private Function IsInsideFolder(path As String, folder As String) As Boolean

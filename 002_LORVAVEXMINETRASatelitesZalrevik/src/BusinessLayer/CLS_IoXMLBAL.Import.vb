@@ -184,10 +184,11 @@ Namespace BusinessLayer
         ''' (uuid, Version, dates, parties, amounts, Origen, TipoComprobante letter, Anio and Mes of the date TipoFecha names,
         ''' XML …), IsValid 1 and ResultMessage "" when it can be imported, IsValid 0 and the reason otherwise (then the file is
         ''' moved to ErrorPath when MoverError). The log entry gets the file's data; ComplementoComercioExteriorInfoFile its
-        ''' foreign-trade complement.
+        ''' foreign-trade complement. The screens import CFD/CFDI 2.2, 3.2 and 3.3; with Importa40 (an import that reads
+        ''' CFDI 4.0) a 4.0 file can be imported too.
         ''' </summary>
         Public Function GetXmlFileInfo(ByVal TipoFecha As String, ByVal FilePath As String, ByVal ErrorPath As String, ByVal Table As DataTable,
-                                       ByRef Bitacora As CLS_BitacoraInfo, Optional ByVal MoverError As Boolean = False) As DataRow
+                                       ByRef Bitacora As CLS_BitacoraInfo, Optional ByVal MoverError As Boolean = False, Optional ByVal Importa40 As Boolean = False) As DataRow
             Dim row As DataRow = Table.NewRow
             Dim setv = Sub(c As String, v As Object)
                            If Table.Columns.Contains(c) Then row(c) = If(v, DBNull.Value)
@@ -203,9 +204,11 @@ Namespace BusinessLayer
                 Dim tfd = Timbre(doc)
                 If tfd Is Nothing Then Throw New Exception("El comprobante no está timbrado.")
                 Dim version = Attr(c, "version")
+                If Not ({"2.2", "3.2", "3.3"}.Contains(version) OrElse (Importa40 AndAlso version = "4.0")) Then Throw New Exception(String.Format("Versión de CFDI no soportada: {0}.", version))
+                Dim v33 As Boolean = version = "3.3" OrElse version = "4.0"
                 Dim emisor = Child(c, "Emisor"), receptor = Child(c, "Receptor")
                 Dim tipo = Attr(c, "TipoDeComprobante")
-                If version <> "3.3" Then
+                If Not v33 Then
                     Select Case tipo.ToLower
                         Case "ingreso" : tipo = "I"
                         Case "egreso" : tipo = "E"
@@ -240,7 +243,7 @@ Namespace BusinessLayer
                 setv("RFCReceptor", Attr(receptor, "rfc").ToUpper) : setv("RazonSocialReceptor", Attr(receptor, "nombre"))
                 setv("Subtotal", Amount(Attr(c, "subTotal"))) : setv("Descuento", Amount(Attr(c, "descuento"))) : setv("Iva", iva) : setv("Total", Amount(Attr(c, "total")))
                 setv("Moneda", Attr(c, "Moneda")) : setv("TipoCambio", If(Attr(c, "TipoCambio") = "", "1", Attr(c, "TipoCambio")))
-                setv("FormaDePago", If(version = "3.3", Attr(c, "FormaPago"), Attr(c, "formaDePago"))) : setv("MetodoDePago", If(version = "3.3", Attr(c, "MetodoPago"), Attr(c, "metodoDePago")))
+                setv("FormaDePago", If(v33, Attr(c, "FormaPago"), Attr(c, "formaDePago"))) : setv("MetodoDePago", If(v33, Attr(c, "MetodoPago"), Attr(c, "metodoDePago")))
                 setv("TipoComprobante", tipo) : setv("Origen", origen) : setv("XML", xml) : setv("LugarExpedicion", Attr(c, "LugarExpedicion"))
                 Bitacora.XML = xml : Bitacora.Origen = origen
                 ComplementoComercioExteriorInfoFile = CLS_gComercioExteriorBAL.FromXml(xml)

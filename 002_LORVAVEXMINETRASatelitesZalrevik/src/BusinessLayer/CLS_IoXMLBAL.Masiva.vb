@@ -17,7 +17,7 @@ Namespace BusinessLayer
                                     ByVal Table As DataTable, ByVal Sucursal As String, ByRef Id As Integer) As String
             If Table Is Nothing Then Table = CreateValidationTable()
             Dim bitacora As New CLS_BitacoraInfo With {.Evento = "Importación", .FechaDeEvento = Now, .FechaImportacion = Now.Date}
-            Dim row = GetXmlFileInfo(TipoFecha, FileName, "", Table, bitacora, False)
+            Dim row = GetXmlFileInfo(TipoFecha, FileName, "", Table, bitacora, False, True)
             Dim message As String = row("ResultMessage").ToString
             Dim maestraBal As New CLS_gMaestraBAL With {.ConnectionString = ConnectionString}
             Try
@@ -28,18 +28,28 @@ Namespace BusinessLayer
                     If Table.Columns.Contains("Sucursal") AndAlso Not String.IsNullOrEmpty(Sucursal) Then row("Sucursal") = Sucursal
                     maestra.Sucursal = If(Sucursal, "")
                     If Table.Columns.Contains("LugarExpedicion") Then maestra.LugarExpedicion = row("LugarExpedicion").ToString
-                    Id = maestraBal.Save(maestra, FileName)
-                    Dim comprobante = CreategComprobanteObject(row, Id, version, ConnectionString)
-                    If version = "3.3" Then
+                    ' The file is read whole before anything is saved. A CFDI 4.0 is read as the import engine (004) reads it;
+                    ' its attributes have the 3.3 names.
+                    Dim detalle As List(Of CLS_gComprobanteDetalleInfo)
+                    If version = "4.0" Then
+                        Dim c40 = CFDlibSerializer.Entities.Cfd40.Comprobante.Load(FileName)
+                        detalle = c40.Conceptos.Select(Function(c) New CLS_gComprobanteDetalleInfo With {.ClaveProdServ = c.ClaveProdServ, .NoIdentificacion = c.NoIdentificacion,
+                            .Cantidad = c.Cantidad, .ClaveUnidad = c.ClaveUnidad, .Unidad = c.Unidad, .Descripcion = c.Descripcion, .ValorUnitario = c.ValorUnitario,
+                            .Importe = c.Importe, .Descuento = c.Descuento}).ToList()
+                        SetISH(maestra, c40.Complemento?.Any?.ToList())
+                        version = "3.3"
+                    ElseIf version = "3.3" Then
                         Dim c33 = cfdv3_3.Comprobante.LoadFromFile(FileName)
-                        comprobante.Detalle = CreategComprobanteObject3_3(Nothing, c33, Nothing).Detalle
+                        detalle = CreategComprobanteObject3_3(Nothing, c33, Nothing).Detalle
                         SetImpuestoISH(maestra, c33)
                     Else
                         Dim c32 = cfdv3_2.Comprobante.LoadFromFile(FileName)
-                        comprobante.Detalle = CreategComprobanteObject(Nothing, c32, Nothing).Detalle
+                        detalle = CreategComprobanteObject(Nothing, c32, Nothing).Detalle
                         SetImpuestoISH(maestra, c32)
                     End If
-                    If maestra.ISHImporte <> 0 Then maestraBal.Save(maestra)
+                    Id = maestraBal.Save(maestra, FileName)
+                    Dim comprobante = CreategComprobanteObject(row, Id, version, ConnectionString)
+                    comprobante.Detalle = detalle
                     Call New CLS_gComprobanteBAL With {.ConnectionString = ConnectionString}.Save(comprobante)
                     For Each t In ImpuestosTrasladosComprobante(row, Id, version)
                         Call New CLS_gTrasladosBAL With {.ConnectionString = ConnectionString}.Save(t)

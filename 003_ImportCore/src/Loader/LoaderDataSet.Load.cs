@@ -225,7 +225,7 @@ namespace ImportCore.Loader
             bool nomina = Elements(complemento, "Nomina").Any();
             string company = LoaderSettings.RFCCompany ?? "";
             string tipo = TipoComprobante(c.TipoDeComprobante);
-            string origen = nomina ? TypesEnums.OrigenDatos.ReciboNET : tipo == "pago" ? "Pagos"
+            string origen = nomina ? TypesEnums.OrigenDatos.ReciboNET
                 : string.Equals(emisor?.Rfc, company, StringComparison.OrdinalIgnoreCase) ? TypesEnums.OrigenDatos.Facturak : TypesEnums.OrigenDatos.ValidaNET;
             var fechaFacturacion = Date(c.Fecha);
             var fechaTimbrado = timbre != null ? Date(timbre.GetAttribute("FechaTimbrado")) : fechaFacturacion;
@@ -603,6 +603,7 @@ namespace ImportCore.Loader
                     InsertGenericDOC(ref idMaestra, ref idComprobante, uuid, uuidRecibo, true, subtotal, descuento, subtotal - descuento,
                         n.GetAttribute("TipoNomina"), clave, false, DateTime.MinValue, 0, "", "", "");
                 }
+                data.Tables["gMaestra"].Rows[idMaestra - 1]["FechaPago"] = n.HasAttribute("FechaPago") ? (object)Date(n.GetAttribute("FechaPago")) : DBNull.Value;
                 var row = NewRow("gRecibos");
                 row["IdOperation"] = idMaestra;
                 row["ComprobanteId"] = idComprobante;
