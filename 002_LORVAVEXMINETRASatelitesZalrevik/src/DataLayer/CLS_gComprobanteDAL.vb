@@ -30,8 +30,11 @@ Namespace DataLayer
             Return New CLS_FieldValues(p.Name, v, ModEnums.FieldType.Numeric)
         End Function
 
+        ''' <summary>Writes a new header with its concept lines (Detalle) as the book's detail; returns its record number.</summary>
         Public Function Insert(ByVal Info As CLS_gComprobanteInfo) As Integer
-            Return Functions.InsertinBook(BookName, Columns.Select(Function(p) Value(p, Info)).ToList(), Nothing, ConnectionString)
+            Dim lines = If(Info.Detalle, New List(Of CLS_gComprobanteDetalleInfo)).Select(Function(d) GetType(CLS_gComprobanteDetalleInfo).GetProperties().Select(
+                Function(p) New CLS_FieldValues(p.Name, p.GetValue(d, Nothing), If(p.PropertyType Is GetType(String), ModEnums.FieldType.String, ModEnums.FieldType.Numeric))).ToList()).ToList()
+            Return Functions.InsertinBook(BookName, Columns.Select(Function(p) Value(p, Info)).ToList(), lines, ConnectionString)
         End Function
 
         Public Function Update(ByVal Info As CLS_gComprobanteInfo) As Integer
