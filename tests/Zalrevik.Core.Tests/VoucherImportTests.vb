@@ -66,11 +66,11 @@ Public Class VoucherImportTests
         Dim pagos As New Complementos.CLS_RecepcionPagosBAL
         Dim listed = Function(Origen As String, Uuid As String) Query(String.Format("SELECT Monto FROM {0} WHERE ({1}) AND OperacionId IN (SELECT NUM_DOC FROM {{gMaestra}} WHERE uuid = @u)",
                                                                                    Table("ComplementosPagosPago"), pagos.GetOrCreateSubsetGenericPagosProveedoresClientes(0, Origen).Filter), Uuid).Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0))).ToArray()
-        ' GBA (the company as supplier) lists what its clients paid it, GBB (the company as client) what it paid its suppliers.
-        Assert.Equal({1160D}, listed("Proveedores", fromClient))
-        Assert.Empty(listed("Clientes", fromClient))
-        Assert.Equal({580D}, listed("Clientes", toSupplier))
-        Assert.Empty(listed("Proveedores", toSupplier))
+        ' GBB (Clientes) lists what the company's clients paid it, GBA (Proveedores) what it paid its suppliers.
+        Assert.Equal({1160D}, listed("Clientes", fromClient))
+        Assert.Empty(listed("Proveedores", fromClient))
+        Assert.Equal({580D}, listed("Proveedores", toSupplier))
+        Assert.Empty(listed("Clientes", toSupplier))
         Assert.Equal(1, Query(String.Format("SELECT d.NUM_DOC FROM {0} d INNER JOIN {1} p ON p.NUM_DOC = d.OperacionId WHERE p.OperacionId IN (SELECT NUM_DOC FROM {{gMaestra}} WHERE uuid = @u)",
                                             Table("ComplementosPagosDoctoRelacionado"), Table("ComplementosPagosPago")), toSupplier).Rows.Count)
     End Sub

@@ -31,7 +31,7 @@ Public Class FieldEquivalencesTests
 
         ' One equivalence a source table of the CSV, with its column pairs in the file's order.
         Dim fields = New CLS_FieldsImport_BAL("").GetFieldsByProduct("Zalrevik")
-        Assert.Equal({"ImpuestosRetenciones", "ImpuestosTraslados", "gBitacora", "gComprobanteDET", "gComprobanteENC", "gMaestra"}, fields.Select(Function(x) x.BookOrigen).OrderBy(Function(x) x, StringComparer.Ordinal))
+        Assert.Equal({"ComplementosPagosDoctoRelacionado", "ComplementosPagosPago", "ImpuestosRetenciones", "ImpuestosTraslados", "gBitacora", "gComprobanteDET", "gComprobanteENC", "gMaestra"}, fields.Select(Function(x) x.BookOrigen).OrderBy(Function(x) x, StringComparer.Ordinal))
         Dim maestra = fields.Single(Function(x) x.BookOrigen = "gMaestra")
         Assert.Equal("gMaestra", maestra.BookDestino)
         Assert.Equal(35, maestra.Detalle.Count)

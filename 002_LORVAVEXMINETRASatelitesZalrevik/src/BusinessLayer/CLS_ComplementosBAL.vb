@@ -185,16 +185,15 @@ Namespace BusinessLayer.Complementos
     Public Class CLS_RecepcionPagosBAL
 
         ''' <summary>
-        ''' The saved view (subset) of the payments of the company as Proveedores (supplier: the payments its clients made to it,
-        ''' on the receipts it issued, origin Clientes) or as Clientes (client: the payments it made to its suppliers, on their
-        ''' receipts, origin Proveedores), created the first time it is asked for.
+        ''' The saved view (subset) of the payments of an origin (Proveedores or Clientes), created the first time it is asked
+        ''' for: the payments whose gMaestra voucher has that origin.
         ''' </summary>
         Public Function GetOrCreateSubsetGenericPagosProveedoresClientes(ByVal Id As Integer, ByVal Origen As String) As CLS_SubsetInfo
             Dim book = New CLS_Book().GetBook("ComplementosPagosPago")
             If book Is Nothing Then Throw New Exception("No existe el book ComplementosPagosPago")
             Dim maestra As String = New CLS_gMaestraDAL().HeaderTableName()
             Return GetOrCreateBookSubset("ZALREVIK_PAGOS_" & Origen.ToUpper, "Pagos " & Origen, book,
-                String.Format("OperacionId IN (SELECT NUM_DOC FROM {0} WHERE Origen = '{1}')", maestra, If(Origen = "Proveedores", "Clientes", "Proveedores")))
+                String.Format("OperacionId IN (SELECT NUM_DOC FROM {0} WHERE Origen = '{1}')", maestra, If(Origen = "Clientes", "Clientes", "Proveedores")))
         End Function
 
     End Class
