@@ -48,13 +48,15 @@ public sealed class Engine : IDisposable
     }
 
     const string SysViews = @"
+CREATE TABLE IF NOT EXISTS main.tsql_procedures (name TEXT PRIMARY KEY COLLATE NOCASE, parameters TEXT, body TEXT);
 CREATE TEMP VIEW IF NOT EXISTS sys_objects AS
   SELECT name, rowid AS id, rowid AS object_id, CASE type WHEN 'view' THEN 'V' ELSE 'U' END AS type, CASE type WHEN 'view' THEN 'VIEW' ELSE 'USER_TABLE' END AS type_desc, 1 AS schema_id
-  FROM main.sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%'
-  UNION ALL SELECT name, 1000000 + rowid, 1000000 + rowid, 'U', 'USER_TABLE', 1 FROM temp.sqlite_master WHERE type = 'table';
+  FROM main.sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' AND name <> 'tsql_procedures'
+  UNION ALL SELECT name, 1000000 + rowid, 1000000 + rowid, 'U', 'USER_TABLE', 1 FROM temp.sqlite_master WHERE type = 'table'
+  UNION ALL SELECT name, 2000000 + rowid, 2000000 + rowid, 'P', 'SQL_STORED_PROCEDURE', 1 FROM main.tsql_procedures;
 CREATE TEMP VIEW IF NOT EXISTS sys_tables AS SELECT name, object_id, type, type_desc, schema_id FROM sys_objects WHERE type = 'U' AND object_id < 1000000;
 CREATE TEMP VIEW IF NOT EXISTS sys_views AS SELECT name, object_id, type, type_desc, schema_id FROM sys_objects WHERE type = 'V';
-CREATE TEMP VIEW IF NOT EXISTS sysobjects AS SELECT name, id, CASE type WHEN 'U' THEN 'U' ELSE 'V' END AS xtype, type FROM sys_objects;
+CREATE TEMP VIEW IF NOT EXISTS sysobjects AS SELECT name, id, type AS xtype, type FROM sys_objects;
 CREATE TEMP VIEW IF NOT EXISTS sys_sysobjects AS SELECT * FROM sysobjects;
 CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_columns AS
   SELECT 'dbo' AS TABLE_SCHEMA, m.name AS TABLE_NAME, p.name AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, p.dflt_value AS COLUMN_DEFAULT,
@@ -64,14 +66,14 @@ CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_columns AS
          WHEN lower(p.type) LIKE '%char%' OR lower(p.type) LIKE '%text%' THEN -1 END AS CHARACTER_MAXIMUM_LENGTH,
     CASE WHEN lower(p.type) LIKE 'decimal%' OR lower(p.type) LIKE 'numeric%' THEN CAST(substr(p.type, instr(p.type, '(') + 1) AS INTEGER) END AS NUMERIC_PRECISION,
     CASE WHEN instr(p.type, ',') > 0 THEN CAST(substr(p.type, instr(p.type, ',') + 1) AS INTEGER) END AS NUMERIC_SCALE
-  FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table','view') AND m.name NOT LIKE 'sqlite%';
+  FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table','view') AND m.name NOT LIKE 'sqlite%' AND m.name <> 'tsql_procedures';
 CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_tables AS
   SELECT 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, CASE type WHEN 'view' THEN 'VIEW' ELSE 'BASE TABLE' END AS TABLE_TYPE
-  FROM main.sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%';
+  FROM main.sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' AND name <> 'tsql_procedures';
 CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
   SELECT o.rowid AS object_id, p.name AS name, p.cid + 1 AS column_id, CASE WHEN p.""notnull"" = 1 THEN 0 ELSE 1 END AS is_nullable,
     CASE WHEN p.pk = 1 AND lower(p.type) = 'integer' AND o.sql LIKE '%AUTOINCREMENT%' THEN 1 ELSE 0 END AS is_identity
-  FROM main.sqlite_master o JOIN pragma_table_info(o.name) p WHERE o.type IN ('table','view') AND o.name NOT LIKE 'sqlite%';
+  FROM main.sqlite_master o JOIN pragma_table_info(o.name) p WHERE o.type IN ('table','view') AND o.name NOT LIKE 'sqlite%' AND o.name <> 'tsql_procedures';
 ";
 
     SqliteConnection Cur => Conn(Database);
@@ -263,6 +265,8 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
             if (f.Is("IF") && j < t.Count && t[j].Is("ELSE")) { i = j + 1; st.Else = ParseOne(t, ref i); }
             return st;
         }
+        // CREATE / ALTER PROCEDURE: the rest of the batch is the procedure
+        if (IsProcHeader(t, i)) { var all = t.GetRange(i, t.Count - i); i = t.Count; return new Stmt { Toks = all }; }
         // simple statement
         var toks = new List<Tok> { f }; i++;
         string first = f.U; int d = 0, caseDepth = 0; bool setSeen = false, selectSeen = first == "SELECT";
@@ -282,6 +286,7 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
                 else if (x.Is("SET") && first == "UPDATE" && !setSeen) { cont = true; setSeen = true; }
                 else if ((x.Is("DROP") || x.Is("ALTER")) && first == "ALTER" && toks.Count > 1 && !toks[1].Is("PROC") && !toks[1].Is("PROCEDURE")) cont = true;
                 else if ((x.Is("EXEC") || x.Is("EXECUTE")) && first == "INSERT") cont = true;
+                else if (x.Is("IF") && first == "DROP" && toks.Count == 2) cont = true; // DROP … IF EXISTS
                 else if (x.Is("SELECT") && (first == "CREATE" || first == "ALTER") && toks.Count > 1 && (toks[1].Is("VIEW") || toks[1].Is("PROC") || toks[1].Is("PROCEDURE"))) cont = true;
                 if (!cont) break;
             }
@@ -329,9 +334,20 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
     string Translate(List<Tok> toks)
     {
         if (tableVars.Count > 0) toks = toks.Select(x => x.Kind == TK.Var && tableVars.Contains(x.Text) ? new Tok(TK.Quoted, x.Text.ToLowerInvariant()) : x).ToList();
-        ctx = new Sql.Ctx { Database = Database, IsDatabase = server.Exists, DatabasesQuery = DatabasesQuery };
+        ctx = new Sql.Ctx { Database = Database, IsDatabase = server.Exists, DatabasesQuery = DatabasesQuery, IsDateColumn = IsDateColumn };
         return Sql.Translate(toks, ctx);
     }
+    /// <summary>True when a table or view of the database (or a #temp table) has a date column of that name.</summary>
+    bool IsDateColumn(string column)
+    {
+        using var cmd = Cur.CreateCommand();
+        cmd.CommandText = "SELECT count(*) FROM (SELECT name FROM main.sqlite_master WHERE type IN ('table','view') UNION ALL SELECT name FROM temp.sqlite_master WHERE type = 'table') m " +
+            "JOIN pragma_table_info(m.name) p WHERE p.name = $c COLLATE NOCASE AND (upper(p.type) LIKE '%DATE%' OR upper(p.type) = 'TIME')";
+        cmd.Parameters.AddWithValue("$c", column);
+        if (tx != null && txDb.Equals(Database, StringComparison.OrdinalIgnoreCase)) cmd.Transaction = tx;
+        return (long)cmd.ExecuteScalar() > 0;
+    }
+
     string DatabasesQuery()
     {
         var names = server.Databases().ToList(); if (!names.Contains("master", StringComparer.OrdinalIgnoreCase)) names.Insert(0, "master");
@@ -422,6 +438,7 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
             case "INSERT": Insert(t); return;
             case "UPDATE": Update(t); return;
             case "DELETE": Delete(t); return;
+            case "CREATE" when IsProcHeader(t, 0): case "ALTER" when IsProcHeader(t, 0): DefineProc(t); return;
             case "CREATE": Create(t); return;
             case "ALTER": Alter(t); return;
             case "DROP": Drop(t); return;
@@ -551,7 +568,8 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
                     return;
                 }
         }
-        throw new SqlError(2812, "Could not find stored procedure '" + proc + "'.");
+        var def = ProcDefinition(proc) ?? throw new SqlError(2812, "Could not find stored procedure '" + proc + "'.");
+        RunNested(def.body, ProcArguments(proc, def.parameters, args));
     }
 
     static List<Tok> Unnest(List<Tok> nested)
@@ -571,6 +589,78 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
         try { var toks = Sql.Tokenize(text); int i = 0; RunList(ParseBlock(toks, ref i, false)); }
         catch (ReturnSignal) { }
         finally { vars = saved; }
+    }
+
+    // ------------------------------------------------------------------ stored procedures
+    // Kept in the database's table tsql_procedures: the parameter list and the body as T-SQL text, run on EXEC.
+    static bool IsProcHeader(List<Tok> t, int i)
+    {
+        if (!(t[i].Is("CREATE") || t[i].Is("ALTER"))) return false;
+        int k = i + 1; if (k + 1 < t.Count && t[k].Is("OR") && t[k + 1].Is("ALTER")) k += 2;
+        return k < t.Count && (t[k].Is("PROC") || t[k].Is("PROCEDURE"));
+    }
+
+    static string Text(IEnumerable<Tok> toks) => string.Join(" ", toks.Select(x => x.Kind switch { TK.Str => Sql.Lit(x.Text), TK.Quoted => "[" + x.Text.Replace("]", "]]") + "]", _ => x.Text }));
+
+    void DefineProc(List<Tok> t)
+    {
+        int k = 1; bool orAlter = t[1].Is("OR"), alter = orAlter || t[0].Is("ALTER");
+        k += orAlter ? 3 : 1;
+        string name = null;
+        while (k < t.Count && ((t[k].IsName && !t[k].Is("AS")) || t[k].IsOp("."))) { if (t[k].IsName) name = t[k].Text; k++; }
+        int a = k, d = 0;
+        while (a < t.Count && !(d == 0 && t[a].Is("AS") && !t[a - 1].Is("EXECUTE"))) { if (t[a].IsOp("(")) d++; else if (t[a].IsOp(")")) d--; a++; }
+        var pars = t.GetRange(k, a - k);
+        int with = pars.FindIndex(x => x.Is("WITH")); if (with >= 0) pars = pars.Take(with).ToList(); // WITH RECOMPILE / EXECUTE AS change nothing here
+        if (pars.Count > 1 && pars[0].IsOp("(") && pars[^1].IsOp(")")) pars = pars.GetRange(1, pars.Count - 2);
+        bool exists = ProcDefinition(name) != null;
+        if (exists && !alter) throw new SqlError(2714, "There is already an object named '" + name + "' in the database.");
+        if (!exists && alter && !orAlter) throw new SqlError(208, "Invalid object name '" + name + "'.");
+        using (var cmd = ProcCommand("INSERT OR REPLACE INTO tsql_procedures (name, parameters, body) VALUES ($n, $p, $b)", name, Text(pars), Text(t.Skip(a + 1))))
+            cmd.ExecuteNonQuery();
+        Done(0xC6, 0, false);
+    }
+
+    SqliteCommand ProcCommand(string sql, string name, string parameters = null, string body = null)
+    {
+        var cmd = Cur.CreateCommand(); cmd.CommandText = sql;
+        if (tx != null && txDb.Equals(Database, StringComparison.OrdinalIgnoreCase)) cmd.Transaction = tx;
+        cmd.Parameters.AddWithValue("$n", name);
+        if (parameters != null) { cmd.Parameters.AddWithValue("$p", parameters); cmd.Parameters.AddWithValue("$b", body); }
+        return cmd;
+    }
+
+    (string parameters, string body)? ProcDefinition(string name)
+    {
+        using var cmd = ProcCommand("SELECT parameters, body FROM tsql_procedures WHERE name = $n", name);
+        using var r = cmd.ExecuteReader();
+        return r.Read() ? (r.GetString(0), r.GetString(1)) : null;
+    }
+
+    /// <summary>The procedure's parameters with the values of the call (by position or @name = value; DEFAULT or none takes the declared default).</summary>
+    Dictionary<string, object> ProcArguments(string proc, string parameters, List<List<Tok>> args)
+    {
+        var defs = Sql.SplitCommas(Sql.Nest(Sql.Tokenize(parameters))).Where(p => p.Count > 0 && p[0].Kind == TK.Var).ToList();
+        var given = new Dictionary<string, List<Tok>>(StringComparer.OrdinalIgnoreCase);
+        for (int k = 0; k < args.Count; k++)
+        {
+            var a = args[k].Where(x => !x.Is("OUTPUT") && !x.Is("OUT")).ToList();
+            if (a.Count > 2 && a[0].Kind == TK.Var && a[1].IsOp("=")) given[a[0].Text] = a.Skip(2).ToList();
+            else if (k < defs.Count) given[defs[k][0].Text] = a;
+            else throw new SqlError(8144, "Procedure or function " + proc + " has too many arguments specified.");
+        }
+        var d = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
+        foreach (var p in defs)
+        {
+            int eq = p.FindIndex(x => x.IsOp("="));
+            var type = p.Skip(1).Take((eq < 0 ? p.Count : eq) - 1).Where(x => !x.Is("AS") && !x.Is("OUTPUT") && !x.Is("OUT") && !x.Is("READONLY")).ToList();
+            object v;
+            if (given.TryGetValue(p[0].Text, out var a) && !(a.Count == 1 && a[0].Is("DEFAULT"))) v = Eval(Unnest(a));
+            else if (eq > 0) v = Eval(Unnest(p.Skip(eq + 1).Where(x => !x.Is("OUTPUT") && !x.Is("OUT")).ToList()));
+            else throw new SqlError(201, "Procedure or function '" + proc + "' expects parameter '" + p[0].Text + "', which was not supplied.");
+            d[p[0].Text.ToLowerInvariant()] = Shape(type, v);
+        }
+        return d;
     }
 
     // ------------------------------------------------------------------ DML
@@ -918,7 +1008,13 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
             }
             string name = nm.Last(x => x.IsName).Text;
             string what = kind == "VIEW" ? "VIEW" : "TABLE";
-            if (kind is "PROCEDURE" or "PROC" or "FUNCTION" or "TRIGGER") continue;
+            if (kind is "PROCEDURE" or "PROC")
+            {
+                using var del = ProcCommand("DELETE FROM tsql_procedures WHERE name = $n", name);
+                if (del.ExecuteNonQuery() == 0 && !ifExists) throw new SqlError(3701, "Cannot drop the procedure '" + name + "', because it does not exist or you do not have permission.");
+                continue;
+            }
+            if (kind is "FUNCTION" or "TRIGGER") continue;
             NonQuery("DROP " + what + (ifExists ? " IF EXISTS " : " ") + (name.StartsWith("#") ? "temp." : "") + Sql.Quote(name), null, 0xC6, true, true);
         }
         Done(0xC6, 0, false);

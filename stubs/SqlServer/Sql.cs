@@ -134,7 +134,7 @@ public static class Sql
     public sealed class Ctx
     {
         public string Database; public Func<string, bool> IsDatabase; public HashSet<string> Attach = new(StringComparer.OrdinalIgnoreCase);
-        public Func<string> DatabasesQuery;
+        public Func<string> DatabasesQuery; public Func<string, bool> IsDateColumn;
     }
 
     public static string Translate(List<Tok> flat, Ctx ctx) => Render(Transform(Nest(flat), ctx));
@@ -154,6 +154,7 @@ public static class Sql
     public static List<Tok> Transform(List<Tok> l, Ctx ctx)
     {
         foreach (var t in l) if (t.Kind == TK.Group) t.Items = Transform(t.Items, ctx);
+        DateLiterals(l, ctx);
         var r = new List<Tok>();
         for (int i = 0; i < l.Count; i++)
         {
@@ -238,6 +239,25 @@ public static class Sql
         CollapseCase(r);
         PlusChains(r);
         return r;
+    }
+
+    static readonly HashSet<string> Comparisons = new() { "=", "<>", "!=", "<", ">", "<=", ">=", "!<", "!>" };
+
+    /// <summary>A 'yyyyMMdd' literal compared with a date column (col op 'lit', 'lit' op col, col BETWEEN 'lit' AND 'lit') is
+    /// that date, as SQL Server converts it to the column's type: it takes the text form date columns keep.</summary>
+    static void DateLiterals(List<Tok> l, Ctx ctx)
+    {
+        if (ctx.IsDateColumn == null) return;
+        for (int i = 0; i < l.Count; i++)
+        {
+            if (l[i].Kind != TK.Str || l[i].Text.Length != 8 || !DateTime.TryParseExact(l[i].Text, "yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, out var d)) continue;
+            Tok Col(int k) => k >= 0 && k < l.Count && l[k].IsName ? l[k] : null;
+            var col = i >= 2 && l[i - 1].Kind == TK.Op && Comparisons.Contains(l[i - 1].Text) ? Col(i - 2)
+                : i + 2 < l.Count && l[i + 1].Kind == TK.Op && Comparisons.Contains(l[i + 1].Text) ? Col(i + 2)
+                : i >= 2 && l[i - 1].Is("BETWEEN") ? Col(i - 2)
+                : i >= 4 && l[i - 1].Is("AND") && l[i - 3].Is("BETWEEN") ? Col(i - 4) : null;
+            if (col != null && ctx.IsDateColumn(col.Text)) l[i] = new Tok(TK.Str, Functions.DateText(d));
+        }
     }
 
     /// <summary>CASE … END becomes one operand (its branches rewritten first), so that + around it is seen.</summary>
