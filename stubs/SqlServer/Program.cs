@@ -41,7 +41,10 @@
 // (per connection, dropped when the pooled connection is reset), SELECT … INTO, ALTER TABLE ADD col[, col] / DROP COLUMN
 // (ALTER COLUMN and constraints change nothing), DROP TABLE [IF EXISTS], CREATE [UNIQUE] INDEX, DROP INDEX, CREATE VIEW,
 // TRUNCATE TABLE. DML: INSERT [INTO] … VALUES/SELECT, UPDATE a SET a.x = … FROM t a JOIN …, DELETE a FROM t a JOIN ….
-// Not understood: stored procedures and functions of one's own, cursors, table variables, INSERT … EXEC, MERGE, PIVOT,
+// Stored procedures: CREATE [OR ALTER] / ALTER / DROP PROCEDURE keep the parameters and the body (table tsql_procedures
+// of the database, listed in sys.objects as type P); EXEC proc args (by position or @name = value, DEFAULT) and an RPC
+// call by name run the body. A 'yyyyMMdd' literal compared with a date column (=, <, >=, BETWEEN …) is that date.
+// Not understood: functions of one's own, cursors, table variables, INSERT … EXEC, MERGE, PIVOT,
 // FOR XML, OPENQUERY/linked servers, output parameters, MARS, encryption.
 using System.Net;
 using System.Net.Sockets;
