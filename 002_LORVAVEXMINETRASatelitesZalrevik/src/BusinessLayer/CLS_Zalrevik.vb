@@ -9,7 +9,7 @@ Namespace BusinessLayer
     ''' <summary>
     ''' The table verification of Zalrevik (options GAA and CHKAUTO): creates the books Zalrevik keeps its data in
     ''' (with their tables) when they are missing, adds the fields an existing book lacks, and writes the default
-    ''' records (voucher types, the unclassified group of each origin and voucher type).
+    ''' records (voucher types, the document types of the SAP list, the unclassified group of each origin and voucher type).
     ''' </summary>
     Public Class CLS_Zalrevik
 
@@ -134,6 +134,17 @@ Namespace BusinessLayer
             Dim tiposDao As New CLS_TipoComprobanteDAO
             tiposDao.VerifyDefaultCFDTypes()
             tiposDao.VerifyReciboNEtCFDTypes()
+            ' The document types the SAP list import asks its service for (ALL stands for every one).
+            Dim tiposDocumento As New CLS_BookDataset(CLS_gTipoDocumentoBAL.BookName, "NUM_DOC > 0")
+            If tiposDocumento.HeaderTable.Rows.Count = 0 Then
+                For Each t As String In {"ALL:Todos", "I:Ingreso", "E:Egreso", "T:Traslado", "N:Nómina", "P:Pago"}
+                    Dim row As DataRow = tiposDocumento.HeaderTable.NewRow()
+                    row("TypeDocument") = t.Split(":"c)(0)
+                    row("Description") = t.Split(":"c)(1)
+                    tiposDocumento.HeaderTable.Rows.Add(row)
+                Next
+                created += tiposDocumento.Update()
+            End If
 
             ReportStep("Verificando clasificaciones")
             Dim groups As New CLS_AgrupacionesBAL
