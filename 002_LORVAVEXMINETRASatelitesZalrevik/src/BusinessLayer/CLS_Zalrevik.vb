@@ -77,7 +77,9 @@ Namespace BusinessLayer
             {CLS_gImpuestosDAL.TrasladosBook, {"IdComprobante:N", "OperacionId:N", "Clave_Impuesto:T:10", "impuesto:T:20", CLS_gImpuestosDAL.TipoFactorColumn & ":T:20", "tasa:N", "importe:N"}},
             {CLS_gImpuestosDAL.RetencionesBook, {"IdComprobante:N", "OperacionId:N", "Clave_Impuesto:T:10", "impuesto:T:20", "importe:N"}},
             {CLS_ComConBAL.BookName, {"RFC:T:20", "Conn:T:1000"}},
-            {CLS_gTipoDocumentoBAL.BookName, {"TypeDocument:T:50", "Description:T:200"}}}
+            {CLS_gTipoDocumentoBAL.BookName, {"TypeDocument:T:50", "Description:T:200"}},
+            {CLS_gMaestraObservaciones_BAL.BookName, {"UUID:T:500", "Observaciones1:T:500", "Observaciones2:T:500", "Observaciones3:T:500", "Observaciones4:T:500", "Observaciones5:T:500"}},
+            {CLS_gImportFail_BAL.FailBookName, {"UUID:T:500", "Serie:T:500", "Folio:T:500", "Mensaje:T:2000"}}}
 
         ''' <summary>Origins and voucher types that each get an unclassified group.</summary>
         Private Shared ReadOnly Origenes As String() = {"Clientes", "Proveedores", "Pagos", "Recibos de Nómina"}
