@@ -10,6 +10,12 @@ public sealed class Server
     public string DataDir = "."; public string DefaultDatabase = "master"; public string Name = "127.0.0.1";
     public string PathOf(string db) => Path.Combine(DataDir, db + ".sqlite");
     public bool Exists(string db) => File.Exists(PathOf(db));
+    /// <summary>True when the name (an address or a host name) is this machine's.</summary>
+    public bool IsThisMachine(string name)
+    {
+        try { return name.Equals(System.Net.Dns.GetHostName(), StringComparison.OrdinalIgnoreCase) || System.Net.Dns.GetHostAddresses(name).Any(System.Net.IPAddress.IsLoopback); }
+        catch (Exception e) when (e is System.Net.Sockets.SocketException || e is ArgumentException) { return false; }
+    }
     public IEnumerable<string> Databases() => Directory.GetFiles(DataDir, "*.sqlite").Select(Path.GetFileNameWithoutExtension).OrderBy(x => x);
 }
 
@@ -334,8 +340,16 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
     string Translate(List<Tok> toks)
     {
         if (tableVars.Count > 0) toks = toks.Select(x => x.Kind == TK.Var && tableVars.Contains(x.Text) ? new Tok(TK.Quoted, x.Text.ToLowerInvariant()) : x).ToList();
-        ctx = new Sql.Ctx { Database = Database, IsDatabase = server.Exists, DatabasesQuery = DatabasesQuery, IsDateColumn = IsDateColumn };
+        ctx = new Sql.Ctx { Database = Database, IsDatabase = server.Exists, DatabasesQuery = DatabasesQuery, IsDateColumn = IsDateColumn, LinkedDatabase = LinkedDatabase };
         return Sql.Translate(toks, ctx);
+    }
+    /// <summary>A linked server that names this machine (as a loopback linked server): "server" reaches the current
+    /// database, "server-database" (how the program names them) that database; any other name null.</summary>
+    string LinkedDatabase(string name)
+    {
+        for (int k = name.IndexOf('-'); k > 0; k = name.IndexOf('-', k + 1))
+            if (server.Exists(name.Substring(k + 1)) && server.IsThisMachine(name.Substring(0, k))) return name.Substring(k + 1);
+        return server.IsThisMachine(name) ? Database : null;
     }
     /// <summary>True when a table or view of the database (or a #temp table) has a date column of that name.</summary>
     bool IsDateColumn(string column)
@@ -448,7 +462,7 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
         NonQuery(Translate(t), t, 0xC1, false);
     }
 
-    Sql.Ctx NewCtx() => ctx = new Sql.Ctx { Database = Database, IsDatabase = server.Exists, DatabasesQuery = DatabasesQuery };
+    Sql.Ctx NewCtx() => ctx = new Sql.Ctx { Database = Database, IsDatabase = server.Exists, DatabasesQuery = DatabasesQuery, LinkedDatabase = LinkedDatabase };
 
     void Declare(List<Tok> t)
     {

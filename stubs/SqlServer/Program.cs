@@ -44,8 +44,10 @@
 // Stored procedures: CREATE [OR ALTER] / ALTER / DROP PROCEDURE keep the parameters and the body (table tsql_procedures
 // of the database, listed in sys.objects as type P); EXEC proc args (by position or @name = value, DEFAULT) and an RPC
 // call by name run the body. A 'yyyyMMdd' literal compared with a date column (=, <, >=, BETWEEN …) is that date.
+// A linked server that names this machine (its address or host name) is a loopback one: server.db.schema.table and
+// OPENQUERY([server], 'query') / OPENQUERY([server-db], 'query') read that database here.
 // Not understood: functions of one's own, cursors, table variables, INSERT … EXEC, MERGE, PIVOT,
-// FOR XML, OPENQUERY/linked servers, output parameters, MARS, encryption.
+// FOR XML, linked servers on other machines, output parameters, MARS, encryption.
 using System.Net;
 using System.Net.Sockets;
 using System.Text.RegularExpressions;

@@ -135,6 +135,7 @@ public static class Sql
     {
         public string Database; public Func<string, bool> IsDatabase; public HashSet<string> Attach = new(StringComparer.OrdinalIgnoreCase);
         public Func<string> DatabasesQuery; public Func<string, bool> IsDateColumn;
+        public Func<string, string> LinkedDatabase; // the database here that a linked server name reaches, or null
     }
 
     public static string Translate(List<Tok> flat, Ctx ctx) => Render(Transform(Nest(flat), ctx));
@@ -167,6 +168,9 @@ public static class Sql
             // multi-part names
             if (t.IsName && Nx(1)?.IsOp(".") == true)
             {
+                // server.db.schema.b on a linked server that names this machine: db.b here
+                if (Nx(2)?.IsName == true && Nx(3)?.IsOp(".") == true && Nx(4)?.IsName == true && Nx(5)?.IsOp(".") == true && Nx(6)?.IsName == true && ctx.LinkedDatabase?.Invoke(t.Text) != null)
+                { AddObject(r, Nx(2).Text, Nx(6), ctx); i += 6; continue; }
                 // a..b / a.dbo.b / a.sys.b
                 if (Nx(2)?.IsOp(".") == true && Nx(3)?.IsName == true) { AddObject(r, t.Text, Nx(3), ctx); i += 3; continue; }
                 if (Nx(2)?.IsName == true && Nx(3)?.IsOp(".") == true && Nx(4)?.IsName == true)
@@ -216,6 +220,12 @@ public static class Sql
                     case "SCOPE_IDENTITY": rep = Raw("last_insert_rowid()"); break;
                     case "IDENT_CURRENT": rep = Raw("(SELECT seq FROM sqlite_sequence WHERE name = tsql_objname(" + Render(args[0]) + ") COLLATE NOCASE)"); break;
                     case "USER_NAME": case "SUSER_SNAME": case "SUSER_NAME": case "HOST_NAME": case "APP_NAME": rep = Raw("'sa'"); break;
+                    case "OPENQUERY":
+                        {
+                            var db = args.Count == 2 && args[1].Count == 1 && args[1][0].Kind == TK.Str ? ctx.LinkedDatabase?.Invoke(args[0][0].Text) : null;
+                            if (db != null) rep = Raw("(" + Translate(InDatabase(Tokenize(args[1][0].Text), db), ctx) + ")");
+                            break;
+                        }
                     case "ROUND": if (args.Count == 3) rep = Raw("round(" + Render(args[0]) + "," + Render(args[1]) + ")"); break;
                 }
                 if (rep != null) { r.Add(rep); i++; continue; }
@@ -292,6 +302,24 @@ public static class Sql
         if (db.Equals("tempdb", StringComparison.OrdinalIgnoreCase) || db.Equals(ctx.Database, StringComparison.OrdinalIgnoreCase) || !ctx.IsDatabase(db)) { r.Add(obj); return; }
         ctx.Attach.Add(db);
         r.Add(new Tok(TK.Quoted, db)); r.Add(new Tok(TK.Op, ".")); r.Add(obj);
+    }
+
+    /// <summary>The query of an OPENQUERY with its tables (FROM/JOIN name, schema.name, .name) named in that database.</summary>
+    static List<Tok> InDatabase(List<Tok> l, string db)
+    {
+        var r = new List<Tok>();
+        for (int i = 0; i < l.Count; i++)
+        {
+            r.Add(l[i]);
+            if (!l[i].Is("FROM") && !l[i].Is("JOIN")) continue;
+            int k = i + 1;
+            if (k < l.Count && l[k].IsOp(".")) k++;
+            else if (k + 2 < l.Count && l[k].IsName && l[k + 1].IsOp(".") && l[k + 2].IsName) k += 2;
+            if (k >= l.Count || !l[k].IsName || (k + 1 < l.Count && l[k + 1].IsOp("."))) continue;
+            r.AddRange(new[] { new Tok(TK.Quoted, db), new Tok(TK.Op, "."), new Tok(TK.Word, "dbo"), new Tok(TK.Op, "."), l[k] });
+            i = k;
+        }
+        return r;
     }
 
     static void TopToLimit(List<Tok> r)

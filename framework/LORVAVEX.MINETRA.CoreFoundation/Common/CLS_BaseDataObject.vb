@@ -104,7 +104,7 @@ Namespace Common.DataLayer
             Dim names As New List(Of String) From {"NUM_DOC"}
             Dim parameters = Pars(Values, names, "@p")
             parameters.Insert(0, New KeyValuePair(Of String, Object)("@NUM_DOC", numDoc))
-            DB.NonQuery(ConnectionString, String.Format("INSERT INTO {0} ({1}) VALUES ({2})", info.TableName, String.Join(",", names), String.Join(",", parameters.Select(Function(x) x.Key))), parameters, tran)
+            DB.NonQuery(ConnectionString, eBook.BusinessLayer.CLS_Book.InsertSql(info.TableName, names, parameters.Select(Function(x) x.Key), ConnectionString, tran), parameters, tran)
             WriteDetail(info, numDoc, DetailOrTransaction, tran, ConnectionString)
             Return numDoc
         End Function

@@ -59,6 +59,20 @@ Namespace eBook.BusinessLayer
             Return n
         End Function
 
+        ''' <summary>
+        ''' INSERT of a row under its document number @NUM_DOC into Names / Keys. The header tables CLS_BookStructure
+        ''' creates also number their rows by the identity CVE_ENC, which an import that leaves NUM_DOC out copies into
+        ''' NUM_DOC: there CVE_ENC takes the same number (SQL Server takes it under IDENTITY_INSERT), so both stay equal.
+        ''' </summary>
+        Friend Shared Function InsertSql(ByVal Table As String, ByVal Names As IEnumerable(Of String), ByVal Keys As IEnumerable(Of String), ByVal ConnectionString As String, ByVal Transaction As CLS_SqlCommandWithTransaction) As String
+            Dim sql = "INSERT INTO {0} ({1}) VALUES ({2})"
+            If DB.Table(ConnectionString, "SELECT TOP 0 * FROM " & Table, Nothing, Transaction).Columns.Contains("CVE_ENC") Then
+                Names = Names.Concat({"CVE_ENC"}) : Keys = Keys.Concat({"@NUM_DOC"})
+                sql = "SET IDENTITY_INSERT {0} ON; " & sql & "; SET IDENTITY_INSERT {0} OFF"
+            End If
+            Return String.Format(sql, Table, String.Join(",", Names), String.Join(",", Keys))
+        End Function
+
     End Class
 
     ''' <summary>The virtual books (filled from an outside database through dbCONF_TRANSFVIRTUAL).</summary>
@@ -93,7 +107,7 @@ Namespace eBook.BusinessLayer
         Public Function Update(Optional ByVal Transaction As CLS_SqlCommandWithTransaction = Nothing) As Integer
             Dim count As Integer = 0
             Dim bookBal As New CLS_Book With {.ConnectionString = ConnectionString}
-            Dim cols = HeaderTable.Columns.Cast(Of DataColumn).Where(Function(c) Not c.ColumnName.Equals("NUM_DOC", StringComparison.OrdinalIgnoreCase)).ToList()
+            Dim cols = HeaderTable.Columns.Cast(Of DataColumn).Where(Function(c) Not c.ColumnName.Equals("NUM_DOC", StringComparison.OrdinalIgnoreCase) AndAlso Not c.ColumnName.Equals("CVE_ENC", StringComparison.OrdinalIgnoreCase)).ToList()
             For Each row As DataRow In HeaderTable.Rows.Cast(Of DataRow).ToList()
                 Select Case row.RowState
                     Case DataRowState.Added
@@ -102,8 +116,8 @@ Namespace eBook.BusinessLayer
                         For i As Integer = 0 To cols.Count - 1
                             pars.Add(New KeyValuePair(Of String, Object)("@p" & i, row(cols(i))))
                         Next
-                        count += DB.NonQuery(ConnectionString, String.Format("INSERT INTO {0} (NUM_DOC{1}) VALUES (@NUM_DOC{2})", Book.TableName,
-                            String.Concat(cols.Select(Function(c) "," & c.ColumnName)), String.Concat(cols.Select(Function(c, i) ",@p" & i))), pars, Transaction)
+                        count += DB.NonQuery(ConnectionString, CLS_Book.InsertSql(Book.TableName, {"NUM_DOC"}.Concat(cols.Select(Function(c) c.ColumnName)),
+                            {"@NUM_DOC"}.Concat(cols.Select(Function(c, i) "@p" & i)), ConnectionString, Transaction), pars, Transaction)
                     Case DataRowState.Modified
                         Dim pars = DB.P("@NUM_DOC", row("NUM_DOC"))
                         For i As Integer = 0 To cols.Count - 1
@@ -172,10 +186,15 @@ Namespace eBook.BusinessLayer
             Book.TemplateId = Template.Save()
             DB.NonQuery(ConnectionString, "UPDATE dbCONF_BLOQ SET CVE_TEMPLATE = @t WHERE CVE_BLOQ = @id", DB.P("@t", Book.TemplateId, "@id", Book.Id))
 
-            DB.NonQuery(ConnectionString, CreateTableSql(Book.TableName, "NUM_DOC INT NOT NULL PRIMARY KEY", Template.Fields.Where(Function(x) x.SectionType <> "D")))
+            Dim header = Template.Fields.Where(Function(x) x.SectionType <> "D").ToList()
+            DB.NonQuery(ConnectionString, CreateTableSql(Book.TableName, "CVE_ENC INT IDENTITY(1,1) NOT NULL PRIMARY KEY, NUM_DOC INT NULL" & String.Concat(RecordColumns.Where(
+                Function(c) Not header.Any(Function(f) c.StartsWith(f.FieldName & " ", StringComparison.OrdinalIgnoreCase))).Select(Function(c) ", " & c)), header))
             If hasDetail Then DB.NonQuery(ConnectionString, CreateTableSql(Book.DetailTableName, "NUM_DOC INT NOT NULL, NUM_REN INT NOT NULL", Template.Fields.Where(Function(x) x.SectionType = "D")))
             Return 1
         End Function
+
+        ''' <summary>The columns a header row keeps of its book and of who changed it last (where no field of the book has the name).</summary>
+        Private Shared ReadOnly RecordColumns As String() = {"CVE_BLOQ INT NULL", "USUARIO NVARCHAR(50) NULL", "FHA_CAMBIO DATETIME NULL", "ULTIMOUSR NVARCHAR(50) NULL"}
 
         Private Shared Function CreateTableSql(ByVal Table As String, ByVal Keys As String, ByVal Fields As IEnumerable(Of CLS_Template_Fields)) As String
             Return String.Format("CREATE TABLE {0} ({1}{2})", Table, Keys, String.Concat(Fields.Select(Function(f) ", " & ColumnDefinition(f))))

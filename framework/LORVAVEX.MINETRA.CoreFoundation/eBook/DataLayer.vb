@@ -14,6 +14,11 @@ Namespace eBook.DataLayer
             Return Lookup(BookName, "TAB_ENC")
         End Function
 
+        ''' <summary>Header table of the book of that id (CVE_BLOQ).</summary>
+        Public Function GetHeaderTableName(ByVal BookId As Integer) As String
+            Return DB.Str(DB.Scalar(ConnectionString, "SELECT TAB_ENC FROM DBMAESTRA WHERE CVE_BLOQ = @id", DB.P("@id", BookId)))
+        End Function
+
         ''' <summary>Detail table of the book (empty when it has none).</summary>
         Public Function GetDetailTableName(ByVal BookName As String) As String
             Return Lookup(BookName, "TAB_DET")
@@ -28,11 +33,14 @@ Namespace eBook.DataLayer
         End Function
     End Module
 
-    ''' <summary>Connections of the virtual books to outside databases (dbCONF_TRANSFVIRTUAL.PROVEEDORBD).</summary>
+    ''' <summary>
+    ''' Connections of the virtual books to outside databases (dbCONF_TRANSFVIRTUAL.PROVEEDORBD): an Oracle table is read
+    ''' through OPENQUERY on a linked server, a SQL Server table through its four-part name.
+    ''' </summary>
     Public Class CLS_Conf_TransfVirtual
         Public Enum ProveedorBDV
-            SQLServer = 1
-            Oracle = 2
+            Oracle = 1
+            SQLServer = 2
         End Enum
     End Class
 
