@@ -475,7 +475,7 @@ Partial Public Class XmlImportForm
             Return False
         End If
 
-        ServerConfigInfo = ExternalTableInfo.ServerConfig.Find(Function(x) x.Id = ServerConfigId)
+        ServerConfigInfo = ExternalTableInfo.ServerConfig.Find(Function(x) x.Id = ServerConfigId AndAlso x.Key = FunctionName)
         ' Field bindings must match both the configuration id and the function name.
         BindingFieldsInfo = ExternalTableInfo.BindingFields.Find(Function(x) x.ServerConfigId = ServerConfigId AndAlso x.FunctionName = FunctionName)
 

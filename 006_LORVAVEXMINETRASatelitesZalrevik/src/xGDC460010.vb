@@ -269,12 +269,11 @@ Public Class xGDC460010
             Dim serverCfg As CLS_ExternalTable_InfoServerConfig = Nothing
             ServerConfig = New CLS_ExternalTable_Info()
             ServerConfig = ServerConfig.LoadOrSaveFromFile(FileConfigName)
-            ' Only the first server entry is used. It is created when the file has none.
-            If ServerConfig Is Nothing OrElse ServerConfig.ServerConfig.Count <= 0 Then
-                serverCfg = New CLS_ExternalTable_InfoServerConfig()
+            ' This screen's server entry (key ConfigKey) is used. It is created when the file has none.
+            serverCfg = ServerConfig.ServerConfig.Find(Function(x) x.Key = ConfigKey)
+            If serverCfg Is Nothing Then
+                serverCfg = New CLS_ExternalTable_InfoServerConfig() With {.Id = 1, .Key = ConfigKey}
                 ServerConfig.ServerConfig.Add(serverCfg)
-            Else
-                serverCfg = ServerConfig.ServerConfig(0)
             End If
             serverCfg.Server = ServerTextEdit.Text.Trim
             serverCfg.UserName = UserTextEdit.Text.Trim
@@ -282,14 +281,15 @@ Public Class xGDC460010
             serverCfg.Password = PasswordTextEdit.Text.Trim
             serverCfg.DataBaseName = DataBaseComboBoxEdit.Text.Trim
             serverCfg.TableName = TableNameComboBoxEdit.Text.Trim
-            ' All saved binding sets are replaced by a single one with ConfigId 1 and ConfigKey 1,
-            ' the exact pair FillControls looks up when the form opens again.
-            If (ServerConfig IsNot Nothing) AndAlso (ServerConfig.BindingFields.Count > 0) Then
-                ServerConfig.BindingFields.Clear()
-            End If
+            ' This screen's binding set is replaced by one with ConfigId 1 and ConfigKey, the pair
+            ' FillControls looks up when the form opens again; the import finds it by its server
+            ' and function name. The other screens' sets in the file stay.
+            ServerConfig.BindingFields.RemoveAll(Function(x) x.ConfigKey = ConfigKey)
             Dim bindingFields As New CLS_ExternalTable_InfoBindingFields
             bindingFields.ConfigId = 1
-            bindingFields.ConfigKey = 1
+            bindingFields.ConfigKey = ConfigKey
+            bindingFields.ServerConfigId = serverCfg.Id
+            bindingFields.FunctionName = ConfigKey
             bindingFields.Field = New List(Of CLS_ExternalTable_InfoBindingFieldsField)
             For Each dRow As DataRow In (TryCast(FieldNameGridControl.DataSource, DataTable)).Rows
                 Dim row As New CLS_ExternalTable_InfoBindingFieldsField
@@ -307,33 +307,26 @@ Public Class xGDC460010
     End Sub
 
     ''' <summary>
-    ''' Returns the first server entry from the saved file, or Nothing when there is none.
+    ''' Returns this screen's server entry from the saved file, or Nothing when there is none.
     ''' </summary>
     Public Shared Function LoadConfig() As CLS_ExternalTable_InfoServerConfig
         Try
             Dim tempConfig As New CLS_ExternalTable_Info()
             tempConfig = tempConfig.LoadOrSaveFromFile(FileConfigName)
-            If tempConfig IsNot Nothing AndAlso tempConfig.ServerConfig IsNot Nothing AndAlso tempConfig.ServerConfig.Count > 0 Then
-                Return tempConfig.ServerConfig(0)
-            End If
-            Return Nothing
+            Return tempConfig.ServerConfig.Find(Function(x) x.Key = ConfigKey)
         Catch ex As Exception
             Throw New Exception(String.Format("LoadConfig: {0}", ex.Message))
         End Try
     End Function
 
     ''' <summary>
-    ''' Returns the fields of the first binding set whatever its ConfigId, or Nothing when none is
-    ''' saved.
+    ''' Returns the fields of this screen's binding set, or Nothing when none is saved.
     ''' </summary>
     Public Shared Function LoadFieldsConfig() As List(Of CLS_ExternalTable_InfoBindingFieldsField)
         Try
             Dim tempConfig As New CLS_ExternalTable_Info()
             tempConfig = tempConfig.LoadOrSaveFromFile(FileConfigName)
-            If tempConfig IsNot Nothing AndAlso tempConfig.BindingFields IsNot Nothing AndAlso tempConfig.BindingFields.Count > 0 Then
-                Return tempConfig.BindingFields(0).Field
-            End If
-            Return Nothing
+            Return tempConfig.BindingFields.Find(Function(x) x.ConfigKey = ConfigKey)?.Field
         Catch ex As Exception
             Throw New Exception(String.Format("LoadConfig: {0}", ex.Message))
         End Try
@@ -343,8 +336,8 @@ Public Class xGDC460010
         Try
             ServerConfig = New CLS_ExternalTable_Info()
             ServerConfig = ServerConfig.LoadOrSaveFromFile(FileConfigName)
-            If ServerConfig IsNot Nothing AndAlso ServerConfig.ServerConfig IsNot Nothing AndAlso ServerConfig.ServerConfig.Count > 0 Then
-                Dim serverCfg As CLS_ExternalTable_InfoServerConfig = ServerConfig.ServerConfig(0)
+            Dim serverCfg As CLS_ExternalTable_InfoServerConfig = ServerConfig.ServerConfig.Find(Function(x) x.Key = ConfigKey)
+            If serverCfg IsNot Nothing Then
                 ServerTextEdit.Text = serverCfg.Server
                 UserTextEdit.Text = serverCfg.UserName
                 PasswordTextEdit.Text = serverCfg.Password
@@ -361,7 +354,7 @@ Public Class xGDC460010
                 rowTable.Columns.Add("ColumnaExterna", GetType(String))
                 GetColumnsName()
                 If ServerConfig.BindingFields IsNot Nothing Then
-                    Dim bindField = ServerConfig.BindingFields.Find(Function(x) x.ConfigId = 1 And x.ConfigKey = 1)
+                    Dim bindField = ServerConfig.BindingFields.Find(Function(x) x.ConfigId = 1 And x.ConfigKey = ConfigKey)
                     If bindField IsNot Nothing AndAlso bindField.Field.Count > 0 Then
                         For Each field As CLS_ExternalTable_InfoBindingFieldsField In bindField.Field
                             rowTable.Rows.Add(

@@ -53,7 +53,7 @@ Public Class ConfigTests
     <Fact>
     Public Sub GAC_SavesTheCompany_AndOpensItAgainAsTheLastDocument()
         StartProgram("FormsCompany" & Date.Now.Ticks, Verify:=False)
-        Assert.Equal(0, New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo().Id)
+        Assert.Null(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo())
         OptionTests.RunClean("GAC", Function(f)
                                         If f.GetType().Name <> "CompanyInfoForm" Then Return False
                                         Find(f, "RfcTextEdit").Text = "CCC010101CCC"

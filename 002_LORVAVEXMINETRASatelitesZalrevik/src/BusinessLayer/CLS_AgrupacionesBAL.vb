@@ -29,9 +29,13 @@ Namespace BusinessLayer
                                  {CLS_AgrupacionesInfo.SinClasificar, If(Origen, ""), If(TipoComprobante, "")}).FirstOrDefault()
         End Function
 
-        ''' <summary>Adds the classification; returns its number.</summary>
+        ''' <summary>Rewrites the classification when it has a number, else adds it; returns its number.</summary>
         Public Function Save(ByVal Info As CLS_AgrupacionesInfo) As Integer
-            Info.Id = Dal().Insert(Info)
+            If Info.Id > 0 Then
+                Dal().Update(Info)
+            Else
+                Info.Id = Dal().Insert(Info)
+            End If
             Return Info.Id
         End Function
 

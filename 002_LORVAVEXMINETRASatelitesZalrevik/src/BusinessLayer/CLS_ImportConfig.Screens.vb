@@ -221,7 +221,7 @@ Namespace BusinessLayer
     Partial Public Class CLS_IoXMLBAL
         ''' <summary>The RFC of the company the program keeps vouchers for.</summary>
         Private Shared Function CompaniaRfcOrigen() As String
-            Return If(New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo().Rfc, "").Trim.ToUpper
+            Return If(New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()?.Rfc, "").Trim.ToUpper
         End Function
 
         ''' <summary>The origin of a voucher for the company: a payroll complement makes it Recibos de Nómina, a payment Pagos;

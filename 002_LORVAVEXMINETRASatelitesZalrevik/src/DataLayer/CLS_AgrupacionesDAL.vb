@@ -27,13 +27,20 @@ Namespace DataLayer
             Return ExecuteDatatable(sql, Names, Values).Rows.Cast(Of DataRow).Select(AddressOf GetEntityObject).ToList()
         End Function
 
-        Public Function Insert(ByVal Info As CLS_AgrupacionesInfo) As Integer
-            Dim values As New List(Of CLS_FieldValues) From {
+        Private Shared Function Values(ByVal Info As CLS_AgrupacionesInfo) As List(Of CLS_FieldValues)
+            Return New List(Of CLS_FieldValues) From {
                 New CLS_FieldValues("Nombre", Info.Nombre, ModEnums.FieldType.String),
                 New CLS_FieldValues("ParentId", Info.ParentId, ModEnums.FieldType.Numeric),
                 New CLS_FieldValues("Origen", Info.Origen, ModEnums.FieldType.String),
                 New CLS_FieldValues("TipoComprobante", Info.TipoComprobante, ModEnums.FieldType.String)}
-            Return Functions.InsertinBook(BookName, values, Nothing, ConnectionString)
+        End Function
+
+        Public Function Insert(ByVal Info As CLS_AgrupacionesInfo) As Integer
+            Return Functions.InsertinBook(BookName, Values(Info), Nothing, ConnectionString)
+        End Function
+
+        Public Function Update(ByVal Info As CLS_AgrupacionesInfo) As Integer
+            Return Functions.UpdateinBook(BookName, Values(Info), Nothing, Info.Id, ConnectionString)
         End Function
 
         ''' <summary>Deletes the classification the book's way (its number negated), in the transaction; returns the rows changed.</summary>

@@ -48,7 +48,7 @@ Namespace eBook.BusinessLayer.DefaultBooks
 
     End Class
 
-    ''' <summary>The company's own data (book eFact_CompanyInfo, its last document).</summary>
+    ''' <summary>The company's own data (book eFact_CompanyInfo, its last document; Nothing when none is configured).</summary>
     Public Class CLS_CompaniaBAL
         Inherits CLS_DefaultBookBAL
 
@@ -60,7 +60,7 @@ Namespace eBook.BusinessLayer.DefaultBooks
 
         Public Function GetCompaniaInfo() As CLS_CompaniaInfo
             Dim r = Rows(Nothing).Cast(Of DataRow).LastOrDefault()
-            If r Is Nothing Then Return New CLS_CompaniaInfo With {.Rfc = String.Empty, .RazonSocial = String.Empty}
+            If r Is Nothing Then Return Nothing
             Return New CLS_CompaniaInfo With {.Id = DB.Int(r("NUM_DOC")), .Rfc = Col(r, "Rfc"), .RazonSocial = Col(r, "RazonSocial")}
         End Function
     End Class

@@ -22,7 +22,7 @@ Namespace EntityObjects.DIOT
         Public Property OriginCFDI As String
         ''' <summary>Origin of the account catalog the third-party accounts are chosen from.</summary>
         <XmlAttribute("OriginCuentas")>
-        Public Property OriginCuentas As String
+        Public Property OriginCuentas As String = ""
     End Class
 
     ' CLS_CuentasTerceros_Info: merged by core into EntityObjects/DIOT/CLS_CuentasTerceros_Info.vb (with its DAL and
@@ -800,20 +800,29 @@ Namespace BusinessLayer.DIOT
 
 #Region "Cuentas"
 
-        ''' <summary>The accounts of the chart of that origin (book CatalogoCuentas): Cuenta, Nivel (its parent account), NumeroCuenta, Descripcion, CodigoAgrupador.</summary>
+        ''' <summary>The default books that keep an accounting account (CveCtaContable, DescCtaContable) for each client, supplier, worker and product.</summary>
+        Private Shared ReadOnly BooksConCuenta As String() = {"eClient", "eSupplier", "eTrabajador", "eProduct", "eProductSupplier", "eProductTrabajador"}
+
+        ''' <summary>The chart of accounts: each account given in the default books (BooksConCuenta) once, by number: Cuenta, Nivel (its parent account), NumeroCuenta, Descripcion, CodigoAgrupador (kept by no book, empty).</summary>
         Public Function getCatalogoCuentas(ByVal Origen As String) As DataTable
             Dim dt As New DataTable("Cuentas")
             For Each c In {"Cuenta", "Nivel", "NumeroCuenta", "Descripcion", "CodigoAgrupador"}
                 dt.Columns.Add(c, GetType(String))
             Next
-            Dim t = New CLS_MAESTRA With {.ConnectionString = Db().ConnectionString}.GetHeaderTableName("CatalogoCuentas")
-            If String.IsNullOrEmpty(t) Then Return dt
-            Dim src = Db().ExecuteDatatable(String.Format("SELECT NumeroCuenta, Descripcion, CodigoAgrupador FROM {0} WHERE NUM_DOC > 0 ORDER BY NumeroCuenta", t))
-            Dim cuentas = src.Rows.Cast(Of DataRow).Select(Function(r) Convert.ToString(r(0))).ToList()
-            For Each r As DataRow In src.Rows
-                Dim cuenta = Convert.ToString(r(0))
+            Dim maestra = New CLS_MAESTRA With {.ConnectionString = Db().ConnectionString}
+            Dim descripciones As New SortedDictionary(Of String, String)(StringComparer.Ordinal)
+            For Each book In BooksConCuenta
+                Dim t = maestra.GetHeaderTableName(book)
+                If String.IsNullOrEmpty(t) Then Continue For
+                For Each r As DataRow In Db().ExecuteDatatable(String.Format("SELECT CveCtaContable, DescCtaContable FROM {0} WHERE NUM_DOC > 0 AND CveCtaContable <> ''", t)).Rows
+                    Dim cuenta = Convert.ToString(r(0)).Trim()
+                    If cuenta <> "" AndAlso Not descripciones.ContainsKey(cuenta) Then descripciones(cuenta) = Convert.ToString(r(1))
+                Next
+            Next
+            Dim cuentas = descripciones.Keys.ToList()
+            For Each cuenta In cuentas
                 Dim padre = cuentas.Where(Function(c) c <> cuenta AndAlso cuenta.StartsWith(c)).OrderByDescending(Function(c) c.Length).FirstOrDefault()
-                dt.Rows.Add(cuenta, If(padre, ""), cuenta, r(1), r(2))
+                dt.Rows.Add(cuenta, If(padre, ""), cuenta, descripciones(cuenta), "")
             Next
             Return dt
         End Function

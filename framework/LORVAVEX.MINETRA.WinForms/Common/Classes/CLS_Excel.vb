@@ -1,13 +1,13 @@
-Imports System.IO
-
 Namespace Common.Classes
     Public Class CLS_Excel
         ''' <summary>
-        ''' Exports what a grid or pivot grid shows to a new workbook in the temporary folder and opens it.
+        ''' Exports what a grid or pivot grid shows to the workbook the user chooses in the save dialog and opens it;
+        ''' nothing is written when the dialog is cancelled.
         ''' </summary>
         Public Shared Sub ExportAndOpenExcelFile(ByVal ExportControl As Object)
             Dim name As String = If(TryCast(ExportControl, Control)?.Name, "Export")
-            Dim filePath As String = Path.Combine(Path.GetTempPath(), String.Format("{0}_{1:yyyyMMddHHmmss}.xlsx", name, Date.Now))
+            Dim filePath As String = CLS_FileAccess.PerformSaveFileDialog("Exportar a Excel", "Libro de Excel (*.xlsx)|*.xlsx", ".xlsx", String.Format("{0}_{1:yyyyMMddHHmmss}.xlsx", name, Date.Now))
+            If String.IsNullOrEmpty(filePath) Then Return
             ExportControl.ExportToXlsx(filePath)
             OpenExcelFile(filePath)
         End Sub

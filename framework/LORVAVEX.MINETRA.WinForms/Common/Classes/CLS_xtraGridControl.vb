@@ -12,12 +12,13 @@ Namespace Common.Classes
             Return If(String.IsNullOrEmpty(user), name, String.Format("{0}_{1}", name, user))
         End Function
 
+        ''' <summary>Where the screens look for a layout: Temp\v&lt;name&gt;.xml in the working folder.</summary>
         Private Shared Function LayoutFile(ByVal LayoutName As String) As String
-            Dim folder As String = Path.Combine(Environment.CurrentDirectory, "Layouts")
+            Dim folder As String = Path.Combine(Environment.CurrentDirectory, "Temp")
             For Each c As Char In Path.GetInvalidFileNameChars()
                 LayoutName = LayoutName.Replace(c, "_"c)
             Next
-            Return Path.Combine(folder, LayoutName & ".xml")
+            Return Path.Combine(folder, "v" & LayoutName & ".xml")
         End Function
 
         Public Sub SaveDevexpressLayout(ByVal LayoutName As String, ByVal View As GridView)
