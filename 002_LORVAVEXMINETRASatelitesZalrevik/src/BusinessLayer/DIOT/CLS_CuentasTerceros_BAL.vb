@@ -8,6 +8,9 @@ Namespace BusinessLayer.DIOT
 
         Public Property ConnectionString As String
 
+        ''' <summary>The SAT grouping codes (código agrupador) of supplier and creditor accounts: the accounts that hold third-party operations.</summary>
+        Public ReadOnly Property CuentasTerceros As String() = {"201", "201.01", "201.02", "201.03", "201.04", "205", "205.01", "205.02", "205.03", "205.04"}
+
         Private Function Dal() As CLS_CuentasTerceros_DAL
             Return New CLS_CuentasTerceros_DAL With {.ConnectionString = ConnectionString}
         End Function

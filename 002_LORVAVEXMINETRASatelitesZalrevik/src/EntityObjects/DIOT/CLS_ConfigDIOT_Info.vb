@@ -52,5 +52,11 @@ End Class
     Public Property Origin As Integer
     <XmlAttribute("useContaNET")>
     Public Property useContaNET As Boolean
+    ''' <summary>Where the DIOT reads the vouchers from (a CLS_DIOT_BAL.Origen name).</summary>
+    <XmlAttribute("OriginCFDI")>
+    Public Property OriginCFDI As String
+    ''' <summary>Origin of the account catalog the third-party accounts are chosen from.</summary>
+    <XmlAttribute("OriginCuentas")>
+    Public Property OriginCuentas As String = ""
 End Class
 End Namespace
