@@ -1,5 +1,3 @@
-' What the DIOT, purchase-order (OC) and digitalizer screens of 006 call on Core: the DIOT declaration, documents and notes.
-
 Imports System.Data.SqlClient
 Imports System.Globalization
 Imports System.IO
@@ -9,298 +7,17 @@ Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
-Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects.Digitalizador
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects.DIOT
-Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects.OC
 Imports LORVAVEX.PROCNASA.BackgroundTask
 
-Namespace EntityObjects.DIOT
-
-    Partial Public Class General
-        ''' <summary>Where the DIOT reads the vouchers from (a CLS_DIOT_BAL.Origen name).</summary>
-        <XmlAttribute("OriginCFDI")>
-        Public Property OriginCFDI As String
-        ''' <summary>Origin of the account catalog the third-party accounts are chosen from.</summary>
-        <XmlAttribute("OriginCuentas")>
-        Public Property OriginCuentas As String
-    End Class
-
-    ' CLS_CuentasTerceros_Info: merged by core into EntityObjects/DIOT/CLS_CuentasTerceros_Info.vb (with its DAL and
-    ' BusinessLayer.DIOT.CLS_CuentasTerceros_BAL: getCuentasTerceros, Delete, Save).
-
-End Namespace
-
-Namespace DataLayer
-
-    ''' <summary>Plain tables of the DIOT and the digitizer, named after their book (created on first use when the book is not there).</summary>
-    Public Class CLS_DiotocTables
-        Inherits CLS_BaseDataObject
-
-        ''' <summary>The header table of the book, or a table of that name with the given columns.</summary>
-        Public Function Table(ByVal BookName As String, ByVal Columns As String) As String
-            Dim t = New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookName)
-            If Not String.IsNullOrEmpty(t) Then Return t
-            If CInt(ExecuteScalar("SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @t", {"@t"}, {BookName})) = 0 Then
-                ExecuteNonQuery(String.Format("CREATE TABLE {0} (NUM_DOC INT IDENTITY(1,1) PRIMARY KEY, FHA_ALTA DATETIME, USUARIO NVARCHAR(50), {1})", BookName, Columns))
-            End If
-            Return BookName
-        End Function
-    End Class
-
-End Namespace
-
-Namespace DataLayer.Digitalizador
-
-    Partial Public Class CLS_Digitalizador_DAL
-        Inherits CLS_BaseDataObject
-
-        Public Const BookName As String = "gDigitalizador"
-
-        Public Function TableName() As String
-            Return New CLS_DiotocTables With {.ConnectionString = ConnectionString}.Table(BookName,
-                "Descripcion NVARCHAR(500), FileFullName NVARCHAR(500), FileSizeDoc NVARCHAR(50), FileDataId INT, DocId INT, BookId INT, FileName NVARCHAR(250), FileType NVARCHAR(50)")
-        End Function
-    End Class
-
-End Namespace
-
-Namespace BusinessLayer.Digitalizador
-
-    ''' <summary>Documents attached to a voucher (DocId): the record in gDigitalizador, the file in dbFilesAttach ("@gDigitalizador", record id).</summary>
-    Partial Public Class CLS_Digitalizador_BAL
-        Public Property ConnectionString As String
-
-        Private Function Dal(ByVal Cs As String) As DataLayer.Digitalizador.CLS_Digitalizador_DAL
-            Return New DataLayer.Digitalizador.CLS_Digitalizador_DAL With {.ConnectionString = If(String.IsNullOrEmpty(Cs), ConnectionString, Cs)}
-        End Function
-
-        Public Function Save(ByVal Info As CLS_Digitalizador_Info, ByVal Cs As String) As Integer
-            Dim d = Dal(Cs)
-            Dim t = d.TableName()
-            Dim data As Byte() = File.ReadAllBytes(Info.FileFullName)
-            Info.Id = CInt(d.ExecuteScalar(String.Format("INSERT INTO {0} (FHA_ALTA, USUARIO, Descripcion, FileFullName, FileSizeDoc, FileDataId, DocId, BookId, FileName, FileType) VALUES (GETDATE(), @u, @de, @ff, @fs, 0, @doc, @book, @fn, @ft); SELECT CAST(SCOPE_IDENTITY() AS INT)", t),
-                {"@u", "@de", "@ff", "@fs", "@doc", "@book", "@fn", "@ft"},
-                {If(PROCNASA.GLOBAL.gUsuario Is Nothing, "", PROCNASA.GLOBAL.gUsuario.Iniciales), Info.Descripcion, Info.FileFullName, Info.FileSizeDoc, Info.DocId, Info.BookId, Info.FileName, Info.FileType}))
-            Info.FileDataId = New CLS_FileAttach With {.ConnectionString = d.ConnectionString}.Save(New CLS_FileAttachInfo With {
-                .ProgramSec = "@" & DataLayer.Digitalizador.CLS_Digitalizador_DAL.BookName, .IdSec = Info.Id, .FileName = Info.FileName & Info.FileType, .ContentType = Info.FileType, .FileData = data})
-            d.ExecuteNonQuery(String.Format("UPDATE {0} SET FileDataId = @f WHERE NUM_DOC = @id", t), {"@f", "@id"}, {Info.FileDataId, Info.Id})
-            Return Info.Id
-        End Function
-
-        Public Function GetDocumentosDigitalizados(ByVal DocId As Integer, ByVal Cs As String) As DataTable
-            Dim d = Dal(Cs)
-            Return d.ExecuteDatatable(String.Format("SELECT NUM_DOC, FHA_ALTA, FileName, FileType, FileSizeDoc, Descripcion, DocId, BookId, FileDataId FROM {0} WHERE DocId = @doc ORDER BY NUM_DOC", d.TableName()), {"@doc"}, {DocId})
-        End Function
-
-        Public Function GetEntityObject(ByVal Id As Integer, ByVal Cs As String) As CLS_Digitalizador_Info
-            Dim d = Dal(Cs)
-            Dim dt = d.ExecuteDatatable(String.Format("SELECT * FROM {0} WHERE NUM_DOC = @id", d.TableName()), {"@id"}, {Id})
-            If dt.Rows.Count = 0 Then Return Nothing
-            Dim r = dt.Rows(0)
-            Dim s = Function(c As String) If(IsDBNull(r(c)), "", CStr(r(c)))
-            Dim n = Function(c As String) If(IsDBNull(r(c)), 0, CInt(r(c)))
-            Return New CLS_Digitalizador_Info With {.Id = CInt(r("NUM_DOC")), .Descripcion = s("Descripcion"), .FileFullName = s("FileFullName"), .FileSizeDoc = s("FileSizeDoc"),
-                .FileDataId = n("FileDataId"), .DocId = n("DocId"), .BookId = n("BookId"), .FileName = s("FileName"), .FileType = s("FileType")}
-        End Function
-
-        Public Function Delete(ByVal Id As Integer, ByVal Cs As String) As Integer
-            Dim d = Dal(Cs)
-            Return d.ExecuteNonQuery(String.Format("DELETE FROM {0} WHERE NUM_DOC = @id", d.TableName()), {"@id"}, {Id})
-        End Function
-
-        Public Function DeleteAttachFile(ByVal FileDataId As Integer, ByVal Cs As String) As Integer
-            Return Dal(Cs).ExecuteNonQuery("DELETE FROM dbFilesAttach WHERE Id = @id", {"@id"}, {FileDataId})
-        End Function
-    End Class
-
-    ''' <summary>Notes of a voucher (DocId), book gNotas.</summary>
-    Partial Public Class CLS_gNotasBAL
-        Private Function Dal(ByVal Cs As String) As DataLayer.CLS_DiotocTables
-            Return New DataLayer.CLS_DiotocTables With {.ConnectionString = Cs}
-        End Function
-
-        Private Function TableName(ByVal d As DataLayer.CLS_DiotocTables) As String
-            Return d.Table("gNotas", "Nota NVARCHAR(MAX), DocId INT")
-        End Function
-
-        Public Function Save(ByVal Info As CLS_gNotasInfo, ByVal Cs As String) As Integer
-            Dim d = Dal(Cs)
-            Return d.ExecuteNonQuery(String.Format("INSERT INTO {0} (FHA_ALTA, USUARIO, Nota, DocId) VALUES (GETDATE(), @u, @n, @doc)", TableName(d)),
-                {"@u", "@n", "@doc"}, {If(PROCNASA.GLOBAL.gUsuario Is Nothing, "", PROCNASA.GLOBAL.gUsuario.Iniciales), Info.Nota, Info.DocId})
-        End Function
-
-        Public Function Delete(ByVal Id As Integer, ByVal Cs As String) As Integer
-            Dim d = Dal(Cs)
-            Return d.ExecuteNonQuery(String.Format("DELETE FROM {0} WHERE NUM_DOC = @id", TableName(d)), {"@id"}, {Id})
-        End Function
-
-        Public Function GetListNote(ByVal DocId As Double, ByVal Cs As String) As DataTable
-            Dim d = Dal(Cs)
-            Return d.ExecuteDatatable(String.Format("SELECT NUM_DOC, FHA_ALTA, USUARIO, Nota FROM {0} WHERE DocId = @doc ORDER BY NUM_DOC", TableName(d)), {"@doc"}, {DocId})
-        End Function
-    End Class
-
-End Namespace
-
-Namespace BusinessLayer.OC
-
-    ''' <summary>Invoices received by every project (company) the user may see, and the purchase-order steps run on a project's database.</summary>
-    Partial Public Class CLS_OCMultiempresa_BAL
-        Private ReadOnly Dal As New DataLayer.OC.CLS_OCMultiempresa_DAL
-
-        ''' <summary>The corporate database (dbPROJECTS, permits), read by LoadConfigCorp.</summary>
-        Public Property CorpConnectionString As String
-
-        Public Sub LoadConfigCorp()
-            CorpConnectionString = PROCNASA.GLOBAL.CONFIG_CORP.DbMinetraConnectionString
-            If String.IsNullOrEmpty(CorpConnectionString) Then CorpConnectionString = PROCNASA.GLOBAL.CONFIG.SystemConnectionString
-        End Sub
-
-        ''' <summary>The system database of a project of Projects.sys (by its id).</summary>
-        Private Function ProjectConnection(ByVal ProjectId As Integer) As String
-            Dim p As New CoreFoundation.Chk_Net.BusinessLayer.CLS_Project
-            Dim info = p.GetProjectFromSys(ProjectId)
-            If info Is Nothing Then Throw New Exception(String.Format("No existe el proyecto {0} en la configuración", ProjectId))
-            Return p.GetConnectionStringsObject(info).SystemConnectionString
-        End Function
-
-        Public Function GetProjectConnectionString(ByVal ProjectKey As String) As String
-            Dim row = Dal.GetProjectByKey(ProjectKey)
-            If row Is Nothing Then Throw New Exception(String.Format("No existe el proyecto {0}", ProjectKey))
-            Return ProjectConnection(CInt(row("PROJECTID")))
-        End Function
-
-        Public Function GetKioskoConnection(ByVal ConnectionString As String) As String
-            Return ProjectConnection(Dal.ProjectKioskoId(ConnectionString))
-        End Function
-
-        Public Function GetFacturasByUserAndProjects(ByVal Anio As Integer, ByVal Mes As String, ByVal Iniciales As String, ByVal Estatus As Integer) As DataTable
-            If String.IsNullOrEmpty(CorpConnectionString) Then LoadConfigCorp()
-            Dim result As DataTable = Nothing
-            For Each p As DataRow In Dal.GetProjectsByUser(Iniciales, CorpConnectionString).Rows
-                Dim cs = ProjectConnection(CInt(p("PROJECTID")))
-                Dim contratos As New DataTable
-                contratos.Columns.Add("RFC", GetType(String))
-                Try
-                    contratos = Dal.GetAllContratos(GetKioskoConnection(cs))
-                Catch
-                    ' A project without a kiosk has no contracts.
-                End Try
-                Dim dt = Dal.GetAllFacturasByProject(Anio, Mes, "Fecha de Timbrado", CStr(p("PROJECTNAME")), CStr(p("PROJECTKEY")), CInt(p("PROJECTID")), Estatus, cs, contratos)
-                If dt Is Nothing Then Continue For
-                If result Is Nothing Then result = dt Else result.Merge(dt)
-            Next
-            Return result
-        End Function
-
-        Public Function GetContratosByRFC(ByVal RFC As String, ByVal ConnectionString As String) As DataTable
-            Return Dal.GetContratosByRFC(RFC, ConnectionString)
-        End Function
-
-        Public Function GetContrato(ByVal NUM_DOC As String, ByVal NumeroDocumento As String, ByVal RFC As String, ByVal ConnectionString As String) As DataRow
-            Return Dal.GetContrato(NUM_DOC, NumeroDocumento, RFC, ConnectionString)
-        End Function
-
-        Public Function ExistsPartidasPendientes(ByVal OrdenCompra As String, ByVal ConnectionString As String) As Boolean
-            Return Dal.ExistsPartidasPendientes(OrdenCompra, ConnectionString)
-        End Function
-
-        Public Function IsOpenOC(ByVal OrdenCompra As String, ByVal ConnectionString As String) As Boolean
-            Return Dal.IsOpenOC(OrdenCompra, ConnectionString)
-        End Function
-
-        Public Function CerrarOrdenCompra(ByVal OrdenCompra As String, ByVal ConnectionString As String) As Boolean
-            Return Dal.CerrarOrdenCompra(OrdenCompra, ConnectionString)
-        End Function
-
-        Public Sub RechazarFactura(ByVal UUID As String, ByVal MotivoRechazo As String, ByVal ConnectionString As String)
-            Dal.RechazarFactura(UUID, MotivoRechazo, ConnectionString)
-        End Sub
-
-        Public Sub ChangeGasto(ByVal UUID As String, ByVal NumeroOrdenCompra As String, ByVal NumeroPartida As String, ByVal CtaContable As String, ByVal NuevoGasto As String, ByVal ConnectionString As String)
-            Dal.ChangeGasto(UUID, NumeroOrdenCompra, NumeroPartida, CtaContable, NuevoGasto, ConnectionString)
-        End Sub
-
-        ''' <summary>The lines of the accounting voucher (ePoliza) of that folio.</summary>
-        Public Function PolizasToExport(ByVal FolioPoliza As String, ByVal ConnectionString As String) As DataTable
-            Return Dal.GetPolizaByFolio(FolioPoliza, ConnectionString)
-        End Function
-
-        ''' <summary>The voucher as text: a line of column names, then one line a row, fields separated by "|".</summary>
-        Public Function GenerateScript(ByVal DtPoliza As DataTable) As String
-            Dim sb As New System.Text.StringBuilder
-            sb.AppendLine(String.Join("|", DtPoliza.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName)))
-            For Each r As DataRow In DtPoliza.Rows
-                sb.AppendLine(String.Join("|", r.ItemArray.Select(Function(v) If(IsDBNull(v), "", Convert.ToString(v, CultureInfo.InvariantCulture)))))
-            Next
-            Return sb.ToString()
-        End Function
-    End Class
-
-    ''' <summary>Extra documents of a purchase-order line (book COM_DocumentosExtras; the file in the detail's "Archivo" file field).</summary>
-    Partial Public Class CLS_DocumentosExtrasBAL
-        Public Const BookName As String = "COM_DocumentosExtras"
-        Public Property ConnectionString As String
-
-        Private Function Cs() As String
-            Return If(String.IsNullOrEmpty(ConnectionString), New CLS_BaseDataObject().ConnectionString, ConnectionString)
-        End Function
-
-        ''' <summary>Writes the header and its detail rows; each detail's Archivo (a file path) is stored as the file of field Archivo.</summary>
-        Public Function Save(ByVal Info As CLS_DocumentosExtrasInfo) As Integer
-            Dim detail As New List(Of List(Of CLS_FieldValues))
-            For Each d In If(Info.Detalle, New List(Of CLS_DocumentosExtrasDETInfo))
-                detail.Add(New List(Of CLS_FieldValues) From {New CLS_FieldValues(CLS_DocumentosExtrasDETInfo.FieldNames.Archivo, Path.GetFileName(d.Archivo))})
-            Next
-            Dim values As New List(Of CLS_FieldValues) From {
-                New CLS_FieldValues(CLS_DocumentosExtrasInfo.FieldNames.Num_Compra, Info.Num_Compra),
-                New CLS_FieldValues(CLS_DocumentosExtrasInfo.FieldNames.NumPartida, Info.NumPartida)}
-            Info.Id = Functions.InsertinBook(BookName, values, detail, Cs())
-            Dim book = New CoreFoundation.eBook.BusinessLayer.CLS_Book With {.ConnectionString = Cs()}.GetBook(BookName)
-            For Each d In If(Info.Detalle, New List(Of CLS_DocumentosExtrasDETInfo))
-                d.Id = Info.Id
-                If File.Exists(d.Archivo) Then
-                    Call New CLS_FileAttach With {.ConnectionString = Cs()}.Save(New CLS_FileAttachInfo With {
-                        .ProgramSec = String.Format("{0}|D|{1}", book.Id, CLS_DocumentosExtrasDETInfo.FieldNames.Archivo), .IdSec = Info.Id,
-                        .FileName = Path.GetFileName(d.Archivo), .ContentType = Path.GetExtension(d.Archivo), .FileData = File.ReadAllBytes(d.Archivo)})
-                End If
-            Next
-            Return Info.Id
-        End Function
-
-        ''' <summary>The documents of that order and line (the last saved), or Nothing.</summary>
-        Public Function GetFileByOCByPartida(ByVal OrdenCompra As String, ByVal Partida As String) As CLS_DocumentosExtrasInfo
-            Dim m As New CLS_MAESTRA With {.ConnectionString = Cs()}
-            Dim h = m.GetHeaderTableName(BookName), det = m.GetDetailTableName(BookName)
-            If String.IsNullOrEmpty(h) Then Return Nothing
-            Dim db As New CLS_BaseDataObject With {.ConnectionString = Cs()}
-            Dim dt = db.ExecuteDatatable(String.Format("SELECT TOP 1 NUM_DOC, Num_Compra, NumPartida FROM {0} WHERE NUM_DOC > 0 AND Num_Compra = @oc AND NumPartida = @p ORDER BY NUM_DOC DESC", h), {"@oc", "@p"}, {OrdenCompra, Partida})
-            If dt.Rows.Count = 0 Then Return Nothing
-            Dim info As New CLS_DocumentosExtrasInfo With {.Id = CInt(dt.Rows(0)("NUM_DOC")), .Num_Compra = CStr(dt.Rows(0)("Num_Compra")), .NumPartida = CStr(dt.Rows(0)("NumPartida")), .Detalle = New List(Of CLS_DocumentosExtrasDETInfo)}
-            If Not String.IsNullOrEmpty(det) Then
-                For Each r As DataRow In db.ExecuteDatatable(String.Format("SELECT Archivo FROM {0} WHERE NUM_DOC = @d ORDER BY NUM_REN", det), {"@d"}, {info.Id}).Rows
-                    info.Detalle.Add(New CLS_DocumentosExtrasDETInfo With {.Id = info.Id, .Archivo = If(IsDBNull(r(0)), "", CStr(r(0)))})
-                Next
-            End If
-            Return info
-        End Function
-    End Class
-
-End Namespace
-
 Namespace BusinessLayer.DIOT
-
-    Partial Public Class CLS_CuentasTerceros_BAL
-        ''' <summary>The SAT grouping codes (código agrupador) of supplier and creditor accounts: the accounts that hold third-party operations.</summary>
-        Public ReadOnly Property CuentasTerceros As String() = {"201", "201.01", "201.02", "201.03", "201.04", "205", "205.01", "205.02", "205.03", "205.04"}
-    End Class
 
     ''' <summary>
     ''' The DIOT (informative return of operations with third parties): the supplier vouchers of a month with
     ''' their VAT bases, their payments, the imports of the customs data stage (pedimentos) and the return rows
     ''' grouped by supplier.
     ''' </summary>
-    Partial Public Class CLS_DIOT_BAL
+    Public Class CLS_DIOT_BAL
 
         ''' <summary>Where the vouchers come from: the program's own book (Facturas), its payments (Pagos) or AuditaNET.</summary>
         Public Enum Origen
@@ -800,20 +517,29 @@ Namespace BusinessLayer.DIOT
 
 #Region "Cuentas"
 
-        ''' <summary>The accounts of the chart of that origin (book CatalogoCuentas): Cuenta, Nivel (its parent account), NumeroCuenta, Descripcion, CodigoAgrupador.</summary>
+        ''' <summary>The default books that keep an accounting account (CveCtaContable, DescCtaContable) for each client, supplier, worker and product.</summary>
+        Private Shared ReadOnly BooksConCuenta As String() = {"eClient", "eSupplier", "eTrabajador", "eProduct", "eProductSupplier", "eProductTrabajador"}
+
+        ''' <summary>The chart of accounts: each account given in the default books (BooksConCuenta) once, by number: Cuenta, Nivel (its parent account), NumeroCuenta, Descripcion, CodigoAgrupador (kept by no book, empty).</summary>
         Public Function getCatalogoCuentas(ByVal Origen As String) As DataTable
             Dim dt As New DataTable("Cuentas")
             For Each c In {"Cuenta", "Nivel", "NumeroCuenta", "Descripcion", "CodigoAgrupador"}
                 dt.Columns.Add(c, GetType(String))
             Next
-            Dim t = New CLS_MAESTRA With {.ConnectionString = Db().ConnectionString}.GetHeaderTableName("CatalogoCuentas")
-            If String.IsNullOrEmpty(t) Then Return dt
-            Dim src = Db().ExecuteDatatable(String.Format("SELECT NumeroCuenta, Descripcion, CodigoAgrupador FROM {0} WHERE NUM_DOC > 0 ORDER BY NumeroCuenta", t))
-            Dim cuentas = src.Rows.Cast(Of DataRow).Select(Function(r) Convert.ToString(r(0))).ToList()
-            For Each r As DataRow In src.Rows
-                Dim cuenta = Convert.ToString(r(0))
+            Dim maestra = New CLS_MAESTRA With {.ConnectionString = Db().ConnectionString}
+            Dim descripciones As New SortedDictionary(Of String, String)(StringComparer.Ordinal)
+            For Each book In BooksConCuenta
+                Dim t = maestra.GetHeaderTableName(book)
+                If String.IsNullOrEmpty(t) Then Continue For
+                For Each r As DataRow In Db().ExecuteDatatable(String.Format("SELECT CveCtaContable, DescCtaContable FROM {0} WHERE NUM_DOC > 0 AND CveCtaContable <> ''", t)).Rows
+                    Dim cuenta = Convert.ToString(r(0)).Trim()
+                    If cuenta <> "" AndAlso Not descripciones.ContainsKey(cuenta) Then descripciones(cuenta) = Convert.ToString(r(1))
+                Next
+            Next
+            Dim cuentas = descripciones.Keys.ToList()
+            For Each cuenta In cuentas
                 Dim padre = cuentas.Where(Function(c) c <> cuenta AndAlso cuenta.StartsWith(c)).OrderByDescending(Function(c) c.Length).FirstOrDefault()
-                dt.Rows.Add(cuenta, If(padre, ""), cuenta, r(1), r(2))
+                dt.Rows.Add(cuenta, If(padre, ""), cuenta, descripciones(cuenta), "")
             Next
             Return dt
         End Function
