@@ -321,7 +321,6 @@ namespace DevExpress.XtraGrid.Views.Base
             g.CurrentCellDirtyStateChanged += Grid_CurrentCellDirtyStateChanged;
             g.ColumnWidthChanged += Grid_ColumnWidthChanged;
             g.DataError += Grid_DataError;
-            g.Resize += Grid_Resize;
             RefreshData();
         }
         internal override void Detach()
@@ -350,7 +349,6 @@ namespace DevExpress.XtraGrid.Views.Base
             g.CurrentCellDirtyStateChanged -= Grid_CurrentCellDirtyStateChanged;
             g.ColumnWidthChanged -= Grid_ColumnWidthChanged;
             g.DataError -= Grid_DataError;
-            g.Resize -= Grid_Resize;
             g.Columns.Clear();
             g.RowCount = 0;
         }
@@ -548,7 +546,6 @@ namespace DevExpress.XtraGrid.Views.Base
                 UpdateFooter();
             }
             SetFocused(newFocus, true);
-            RaiseLayout();
         }
 
         int IndexOfItem(object item)
@@ -1045,11 +1042,10 @@ namespace DevExpress.XtraGrid.Views.Base
         void Grid_KeyUp(object sender, KeyEventArgs e) { RaiseKeyUp(e); }
         void Grid_KeyPress(object sender, KeyPressEventArgs e) { RaiseKeyPress(e); }
         void Grid_GotFocus(object sender, EventArgs e) { RaiseGotFocus(); }
-        void Grid_Resize(object sender, EventArgs e) { RaiseLayout(); }
         void Grid_DataError(object sender, DataGridViewDataErrorEventArgs e) { e.ThrowException = false; }
         void Grid_ColumnWidthChanged(object sender, DataGridViewColumnEventArgs e)
         {
-            if (!_sync && e.Column.Tag is GridColumn c) c.Width = e.Column.Width;
+            if (!_sync && e.Column.Tag is GridColumn c) { c.Width = e.Column.Width; RaiseLayout(); }
         }
         void Grid_ColumnHeaderMouseClick(object sender, DataGridViewCellMouseEventArgs e)
         {
@@ -1062,10 +1058,11 @@ namespace DevExpress.XtraGrid.Views.Base
             foreach (DataGridViewColumn dc in Grid.Columns) dc.HeaderCell.SortGlyphDirection = SortOrder.None;
             Grid.Columns[e.ColumnIndex].HeaderCell.SortGlyphDirection = next == ColumnSortOrder.Ascending ? SortOrder.Ascending : SortOrder.Descending;
             Rebuild();
+            RaiseLayout();
         }
 
         // ---------- layout, width ----------
-        public void BestFitColumns() { Grid?.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells); SyncWidths(); }
+        public void BestFitColumns() { _sync = true; try { Grid?.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells); } finally { _sync = false; } SyncWidths(); }
         public void BestFitColumns(bool onlyVisibleRows) { BestFitColumns(); }
         internal void BestFitColumn(GridColumn c)
         {
