@@ -12,11 +12,6 @@ Public Class ImportRulesTests
         LORVAVEX.PROCNASA.GLOBAL.gUsuario = New LORVAVEX.PROCNASA.Classes.CLS_USUARIO With {.Login = "demo"}
         ' The import reads the general configuration (option GAI) when it starts.
         Call New CLS_GeneralConfigBAL().Save(New CLS_GeneralConfigInfo With {.TipoFecha = "Fecha de Timbrado"})
-        ' And the company (option GAC), the receiver of the vouchers WriteCfdi writes.
-        Using cn As New SqlClient.SqlConnection(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
-            cn.Open()
-            Call New SqlClient.SqlCommand("IF NOT EXISTS (SELECT 1 FROM dbENC1 WHERE NUM_DOC = 1) INSERT INTO dbENC1 (NUM_DOC, Rfc, RazonSocial) VALUES (1, 'BBB010101BBB', 'Empresa Receptora')", cn).ExecuteNonQuery()
-        End Using
         ' The field equivalences the engine writes through, as option GKC loads them from the CSV that ships with 004.
         Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         While Not IO.File.Exists(IO.Path.Combine(dir.FullName, "Zalrevik.sln"))

@@ -23,6 +23,8 @@ Friend Module TestSupport
             .EstuderConnectionString = New SqlConnectionStringBuilder(cs) With {.InitialCatalog = "Estuder"}.ConnectionString}
         If Not Verified Then
             Call New CLS_Zalrevik().ExecuteAssemblyBookStructure()
+            ' The company (option GAC): the receiver of the vouchers the tests write, whose RFC the imports read.
+            LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery("IF NOT EXISTS (SELECT 1 FROM dbENC1) INSERT INTO dbENC1 (NUM_DOC, Rfc, RazonSocial) VALUES (1, 'BBB010101BBB', 'Empresa Receptora')", sys)
             Verified = True
         End If
         Return sys

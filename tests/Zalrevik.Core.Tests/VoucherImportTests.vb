@@ -19,9 +19,6 @@ Public Class VoucherImportTests
         End While
         Call New Importacion.CLS_FieldsImport_BAL(IO.Path.Combine(dir.FullName, "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")) With {
             .ConnectionString = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString}.ImportarCSV()
-        ' The company (option GAC), whose RFC tells what it issued from what it received.
-        SqlHelper.ExecuteNonQuery("IF NOT EXISTS (SELECT 1 FROM dbENC1 WHERE Rfc = @rfc) INSERT INTO dbENC1 (NUM_DOC, Rfc, RazonSocial) VALUES (1, @rfc, 'Empresa')",
-                                   LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString, New SqlClient.SqlParameter("@rfc", Company))
     End Sub
 
     ''' <summary>A stamped CFDI of the version and type given, Body being its nodes between Receptor and Complemento, Complement inside Complemento.</summary>
