@@ -19,14 +19,4 @@ Friend Module TestSupport
         Return New SqlConnectionStringBuilder(cs) With {.InitialCatalog = database}.ConnectionString
     End Function
 
-    ''' <summary>The folder of the repository (where Zalrevik.sln is), found upwards from the test's folder.</summary>
-    Public Function RepositoryRoot() As String
-        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While dir IsNot Nothing AndAlso Not IO.File.Exists(IO.Path.Combine(dir.FullName, "Zalrevik.sln"))
-            dir = dir.Parent
-        End While
-        If dir Is Nothing Then Assert.Fail("Zalrevik.sln not found above " & AppDomain.CurrentDomain.BaseDirectory)
-        Return dir.FullName
-    End Function
-
 End Module
