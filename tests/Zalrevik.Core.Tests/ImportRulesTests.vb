@@ -13,12 +13,7 @@ Public Class ImportRulesTests
         ' The import reads the general configuration (option GAI) when it starts.
         Call New CLS_GeneralConfigBAL().Save(New CLS_GeneralConfigInfo With {.TipoFecha = "Fecha de Timbrado"})
         ' The field equivalences the engine writes through, as option GKC loads them from the CSV that ships with 004.
-        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.File.Exists(IO.Path.Combine(dir.FullName, "Zalrevik.sln"))
-            dir = dir.Parent
-        End While
-        Call New Importacion.CLS_FieldsImport_BAL(IO.Path.Combine(dir.FullName, "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")) With {
-            .ConnectionString = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString}.ImportarCSV()
+        LoadFieldEquivalences()
     End Sub
 
     Private Shared Function Rows(ByVal Uuid As String) As Integer

@@ -34,12 +34,7 @@ Public Class StoredProcedureTests
         UseStandIn()
         LORVAVEX.PROCNASA.GLOBAL.gUsuario = New LORVAVEX.PROCNASA.Classes.CLS_USUARIO With {.Login = "demo", .Iniciales = "DEM"}
         Call New CLS_GeneralConfigBAL().Save(New CLS_GeneralConfigInfo With {.TipoFecha = "Fecha de Timbrado", .AutoImportSupplier = True, .AutoImportSupplierProducts = True})
-        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.File.Exists(IO.Path.Combine(dir.FullName, "Zalrevik.sln"))
-            dir = dir.Parent
-        End While
-        Call New Importacion.CLS_FieldsImport_BAL(IO.Path.Combine(dir.FullName, "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")) With {
-            .ConnectionString = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString}.ImportarCSV()
+        LoadFieldEquivalences()
         Dim rfc = "P" & Date.Now.Ticks.ToString().Substring(7, 11)
         Dim import = Function(overwrite As Boolean, name As String) New Importacion.CLS_ImportarCFDIv2().StartImport(overwrite, New List(Of String) From {
             WriteCfdi40(Guid.NewGuid().ToString().ToUpper, rfc, name, "T-" & rfc)})

@@ -30,6 +30,16 @@ Friend Module TestSupport
         Return sys
     End Function
 
+    ''' <summary>The field equivalences the import writes through, as option GKC loads them from the CSV that ships with 004.</summary>
+    Public Sub LoadFieldEquivalences()
+        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not IO.File.Exists(IO.Path.Combine(dir.FullName, "Zalrevik.sln"))
+            dir = dir.Parent
+        End While
+        Call New Importacion.CLS_FieldsImport_BAL(IO.Path.Combine(dir.FullName, "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")) With {
+            .ConnectionString = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString}.ImportarCSV()
+    End Sub
+
     ''' <summary>A CFDI 3.3 written to a temporary file: an invoice of 1,000 + 160 VAT, with an addenda.</summary>
     Public Function WriteCfdi(ByVal Uuid As String) As String
         Dim xml As String =

@@ -13,12 +13,7 @@ Public Class VoucherImportTests
         UseStandIn()
         LORVAVEX.PROCNASA.GLOBAL.gUsuario = New LORVAVEX.PROCNASA.Classes.CLS_USUARIO With {.Login = "demo"}
         Call New CLS_GeneralConfigBAL().Save(New CLS_GeneralConfigInfo With {.TipoFecha = "Fecha de Timbrado"})
-        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.File.Exists(IO.Path.Combine(dir.FullName, "Zalrevik.sln"))
-            dir = dir.Parent
-        End While
-        Call New Importacion.CLS_FieldsImport_BAL(IO.Path.Combine(dir.FullName, "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")) With {
-            .ConnectionString = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString}.ImportarCSV()
+        LoadFieldEquivalences()
     End Sub
 
     ''' <summary>A stamped CFDI of the version and type given, Body being its nodes between Receptor and Complemento, Complement inside Complemento.</summary>

@@ -53,10 +53,10 @@ Public Class ImportTests
         Assert.True(mentions("roto.xml"))
     End Sub
 
-    ''' <summary>The purchases of March 2026 in the annual purchases report (option GBH): vouchers and total.</summary>
-    Private Shared Function MarchPurchases() As Tuple(Of Integer, Decimal)
+    ''' <summary>The vouchers and total of March 2026 in an annual report (option GBH: purchases, GBG: sales).</summary>
+    Friend Shared Function MarchFigures(ByVal Code As String) As Tuple(Of Integer, Decimal)
         Dim data As DataTable = Nothing
-        RunOption("GBH", Function(f)
+        RunOption(Code, Function(f)
                              If f.GetType().Name = "ReportGridForm" Then data = CType(Field(Of Object)(f, "Grid").DataSource, DataTable)
                              Return False
                          End Function)
@@ -68,7 +68,7 @@ Public Class ImportTests
 
     <Fact>
     Public Sub GBD_BulkImportsTheConfiguredFolder_AndThePurchasesReportCountsThem()
-        Dim before = MarchPurchases()
+        Dim before = MarchFigures("GBH")
         Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Bulk" & Date.Now.Ticks)
         Dim a = Guid.NewGuid().ToString().ToUpper, b = Guid.NewGuid().ToString().ToUpper
         WriteCfdi(folder, a, "7")
@@ -84,7 +84,7 @@ Public Class ImportTests
                                                End Function)
         Dim maestra As New CLS_gMaestraBAL
         Assert.True(maestra.ExistComprobante(a.ToLower) OrElse maestra.ExistComprobante(a), String.Join(" || ", run.Seen))
-        Dim after = MarchPurchases()
+        Dim after = MarchFigures("GBH")
         Assert.Equal(before.Item1 + 2, after.Item1)
         Assert.Equal(before.Item2 + 2320D, after.Item2)
     End Sub
