@@ -45,7 +45,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool ShowAutoFilterRow { get; set; }
         public bool ColumnAutoWidth { get; set; } = true;
         public bool RowAutoHeight { get; set; }
-        public bool ShowPreview { get; set; }
+        bool _preview;
+        public bool ShowPreview { get { return _preview; } set { _preview = value; Changed?.Invoke(); } }
         public bool AutoCalcPreviewLineCount { get; set; }
         public bool ShowViewCaption { get; set; }
         public bool ShowIndicator { get; set; } = true;
@@ -218,9 +219,23 @@ namespace DevExpress.XtraGrid.Views.Grid
             catch (InvalidOperationException) { }
             g.AutoSizeRowsMode = OptionsView.RowAutoHeight ? DataGridViewAutoSizeRowsMode.AllCells : DataGridViewAutoSizeRowsMode.None;
             if (OptionsView.RowAutoHeight) g.DefaultCellStyle.WrapMode = DataGridViewTriState.True;
+            // The preview: each row one line taller, with PreviewFieldName's text drawn in that line.
+            int preview = OptionsView.ShowPreview && !string.IsNullOrEmpty(PreviewFieldName) ? g.Font.Height + 4 : 0;
+            g.RowTemplate.Height = new DataGridViewRow().Height + preview;
+            g.RowsDefaultCellStyle.Padding = new Padding(0, 0, 0, preview);
+            g.RowPostPaint -= PaintPreview;
+            if (preview > 0) g.RowPostPaint += PaintPreview;
             if (OptionsView.ColumnAutoWidth)
                 foreach (DataGridViewColumn c in g.Columns) if (c.Tag is GridColumn gc) { c.FillWeight = Math.Max(1, gc.Width); if (gc.OptionsColumn.FixedWidth) c.AutoSizeMode = DataGridViewAutoSizeColumnMode.None; }
                     else c.AutoSizeMode = DataGridViewAutoSizeColumnMode.None;
+        }
+
+        void PaintPreview(object sender, DataGridViewRowPostPaintEventArgs e)
+        {
+            var g = (DataGridView)sender; int h = g.RowsDefaultCellStyle.Padding.Bottom, x = g.RowHeadersVisible ? g.RowHeadersWidth : 0;
+            var color = (e.State & DataGridViewElementStates.Selected) != 0 ? SystemColors.HighlightText : SystemColors.ControlText;
+            TextRenderer.DrawText(e.Graphics, Convert.ToString(GetRowCellValue(e.RowIndex, PreviewFieldName)), g.Font,
+                new Rectangle(e.RowBounds.X + x + 4, e.RowBounds.Bottom - h, e.RowBounds.Width - x - 4, h), color, TextFormatFlags.Left | TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
         }
 
         internal override void StyleCell(int rowHandle, GridColumn column, DataGridViewCellStyle style)
