@@ -104,7 +104,8 @@ Namespace Common.DataLayer
             Dim names As New List(Of String) From {"NUM_DOC"}
             Dim parameters = Pars(Values, names, "@p")
             parameters.Insert(0, New KeyValuePair(Of String, Object)("@NUM_DOC", numDoc))
-            DB.NonQuery(ConnectionString, eBook.BusinessLayer.CLS_Book.InsertSql(info.TableName, names, parameters.Select(Function(x) x.Key), ConnectionString, tran), parameters, tran)
+            DB.NonQuery(ConnectionString, eBook.BusinessLayer.CLS_Book.InsertSql(info.TableName, names, parameters.Select(Function(x) x.Key),
+                DB.Table(ConnectionString, "SELECT TOP 0 * FROM " & info.TableName, Nothing, tran).Columns.Contains("CVE_ENC")), parameters, tran)
             WriteDetail(info, numDoc, DetailOrTransaction, tran, ConnectionString)
             Return numDoc
         End Function

@@ -61,12 +61,13 @@ Namespace eBook.BusinessLayer
 
         ''' <summary>
         ''' INSERT of a row under its document number @NUM_DOC into Names / Keys. The header tables CLS_BookStructure
-        ''' creates also number their rows by the identity CVE_ENC, which an import that leaves NUM_DOC out copies into
-        ''' NUM_DOC: there CVE_ENC takes the same number (SQL Server takes it under IDENTITY_INSERT), so both stay equal.
+        ''' creates (Numbered: the table has CVE_ENC) also number their rows by the identity CVE_ENC, which an import that
+        ''' leaves NUM_DOC out copies into NUM_DOC: there CVE_ENC takes the same number (SQL Server takes it under
+        ''' IDENTITY_INSERT), so both stay equal.
         ''' </summary>
-        Friend Shared Function InsertSql(ByVal Table As String, ByVal Names As IEnumerable(Of String), ByVal Keys As IEnumerable(Of String), ByVal ConnectionString As String, ByVal Transaction As CLS_SqlCommandWithTransaction) As String
+        Friend Shared Function InsertSql(ByVal Table As String, ByVal Names As IEnumerable(Of String), ByVal Keys As IEnumerable(Of String), ByVal Numbered As Boolean) As String
             Dim sql = "INSERT INTO {0} ({1}) VALUES ({2})"
-            If DB.Table(ConnectionString, "SELECT TOP 0 * FROM " & Table, Nothing, Transaction).Columns.Contains("CVE_ENC") Then
+            If Numbered Then
                 Names = Names.Concat({"CVE_ENC"}) : Keys = Keys.Concat({"@NUM_DOC"})
                 sql = "SET IDENTITY_INSERT {0} ON; " & sql & "; SET IDENTITY_INSERT {0} OFF"
             End If
@@ -108,6 +109,8 @@ Namespace eBook.BusinessLayer
             Dim count As Integer = 0
             Dim bookBal As New CLS_Book With {.ConnectionString = ConnectionString}
             Dim cols = HeaderTable.Columns.Cast(Of DataColumn).Where(Function(c) Not c.ColumnName.Equals("NUM_DOC", StringComparison.OrdinalIgnoreCase) AndAlso Not c.ColumnName.Equals("CVE_ENC", StringComparison.OrdinalIgnoreCase)).ToList()
+            Dim insert = CLS_Book.InsertSql(Book.TableName, {"NUM_DOC"}.Concat(cols.Select(Function(c) c.ColumnName)),
+                {"@NUM_DOC"}.Concat(cols.Select(Function(c, i) "@p" & i)), HeaderTable.Columns.Contains("CVE_ENC"))
             For Each row As DataRow In HeaderTable.Rows.Cast(Of DataRow).ToList()
                 Select Case row.RowState
                     Case DataRowState.Added
@@ -116,8 +119,7 @@ Namespace eBook.BusinessLayer
                         For i As Integer = 0 To cols.Count - 1
                             pars.Add(New KeyValuePair(Of String, Object)("@p" & i, row(cols(i))))
                         Next
-                        count += DB.NonQuery(ConnectionString, CLS_Book.InsertSql(Book.TableName, {"NUM_DOC"}.Concat(cols.Select(Function(c) c.ColumnName)),
-                            {"@NUM_DOC"}.Concat(cols.Select(Function(c, i) "@p" & i)), ConnectionString, Transaction), pars, Transaction)
+                        count += DB.NonQuery(ConnectionString, insert, pars, Transaction)
                     Case DataRowState.Modified
                         Dim pars = DB.P("@NUM_DOC", row("NUM_DOC"))
                         For i As Integer = 0 To cols.Count - 1
