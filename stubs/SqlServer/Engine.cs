@@ -340,7 +340,7 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
     string Translate(List<Tok> toks)
     {
         if (tableVars.Count > 0) toks = toks.Select(x => x.Kind == TK.Var && tableVars.Contains(x.Text) ? new Tok(TK.Quoted, x.Text.ToLowerInvariant()) : x).ToList();
-        ctx = new Sql.Ctx { Database = Database, IsDatabase = server.Exists, DatabasesQuery = DatabasesQuery, IsDateColumn = IsDateColumn, LinkedDatabase = LinkedDatabase };
+        NewCtx().IsDateColumn = IsDateColumn;
         return Sql.Translate(toks, ctx);
     }
     /// <summary>A linked server that names this machine (as a loopback linked server): "server" reaches the current
