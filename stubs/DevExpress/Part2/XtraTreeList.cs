@@ -50,7 +50,7 @@ namespace DevExpress.XtraTreeList
     public class TreeList : UserControl, ISupportInitialize
     {
         internal readonly TreeView View;
-        object _dataSource; int _unbound; int _nextId;
+        object _dataSource; IBindingList _boundList; int _unbound; int _nextId;
         public TreeList()
         {
             Columns = new TreeListColumnCollection(this);
@@ -105,21 +105,26 @@ namespace DevExpress.XtraTreeList
         public void CollapseAll() { View.CollapseAll(); }
         public void DeleteNode(TreeListNode node) { node?.Remove(); }
 
-        /// <summary>Builds the nodes from the rows of the data source.</summary>
+        /// <summary>Builds the nodes from the rows of the data source, again whenever its list changes; a row keeps its check.</summary>
         public void RefreshDataSource()
         {
+            var checkedRows = new HashSet<object>(AllNodes().Where(n => n.Checked && n.DataItem != null).Select(n => RowOf(n.DataItem)));
             Nodes.ClearNodes();
+            if (_boundList != null) _boundList.ListChanged -= List_ListChanged;
+            _boundList = null;
             if (_dataSource == null) { Redraw(); return; }
             var list = DevExpress.Data.DataBinding.GetList(_dataSource, null);
             var props = DevExpress.Data.DataBinding.GetProperties(list);
             if (list == null) { Redraw(); return; }
+            _boundList = list as IBindingList;
+            if (_boundList != null) _boundList.ListChanged += List_ListChanged;
             var key = props.Find(KeyFieldName ?? "", true); var parentProp = props.Find(ParentFieldName ?? "", true);
             var byKey = new Dictionary<string, TreeListNode>();
             var made = new List<Tuple<TreeListNode, object>>();
             foreach (var item in list)
             {
                 if (item is DataRowView drv && drv.Row.RowState == DataRowState.Deleted) continue;
-                var node = new TreeListNode(this, _nextId++, null) { DataItem = item, Props = props };
+                var node = new TreeListNode(this, _nextId++, null) { DataItem = item, Props = props, CheckStateInternal = checkedRows.Contains(RowOf(item)) ? CheckState.Checked : CheckState.Unchecked };
                 made.Add(Tuple.Create(node, parentProp?.GetValue(item)));
                 if (key != null) byKey[Convert.ToString(key.GetValue(item))] = node;
             }
@@ -131,6 +136,8 @@ namespace DevExpress.XtraTreeList
             }
             Redraw();
         }
+        void List_ListChanged(object sender, ListChangedEventArgs e) { RefreshDataSource(); }
+        static object RowOf(object item) { return item is DataRowView drv ? drv.Row : item; }
 
         internal string NodeText(TreeListNode n)
         {
