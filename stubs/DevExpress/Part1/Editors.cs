@@ -354,9 +354,11 @@ namespace DevExpress.XtraEditors
         {
             // From EditValue, not from the ComboBox: Mono's ComboBox drops its index when Return closes the list.
             get => editValue == null ? -1 : Properties.Items.IndexOf(editValue);
-            set { int old = SelectedIndex; EditValue = value >= 0 && value < Properties.Items.Count ? Properties.Items[value] : null; if (SelectedIndex != old) RaiseSelectedIndexChanged(); }
+            set { EditValue = value >= 0 && value < Properties.Items.Count ? Properties.Items[value] : null; }
         }
-        public object SelectedItem { get => SelectedIndex >= 0 ? Properties.Items[SelectedIndex] : null; set { int old = SelectedIndex; EditValue = value; if (SelectedIndex != old) RaiseSelectedIndexChanged(); } }
+        public object SelectedItem { get => SelectedIndex >= 0 ? Properties.Items[SelectedIndex] : null; set { EditValue = value; } }
+        /// <summary>Set from code; raises SelectedIndexChanged when the value's place in the items changes.</summary>
+        public override object EditValue { get => editValue; set { int old = SelectedIndex; ChangeEditValue(value, true); if (SelectedIndex != old) RaiseSelectedIndexChanged(); } }
         public override void ShowPopup() { Combo.DroppedDown = true; }
         public override void ClosePopup() { Combo.DroppedDown = false; }
         public override void SelectAll() { Combo.SelectAll(); }
