@@ -29,12 +29,19 @@ Namespace BusinessLayer
                                  {CLS_AgrupacionesInfo.SinClasificar, If(Origen, ""), If(TipoComprobante, "")}).FirstOrDefault()
         End Function
 
-        ''' <summary>Rewrites the classification when it has a number, else adds it; returns its number.</summary>
+        ''' <summary>
+        ''' Rewrites the classification when it has a number, else adds it; returns its number. Its parent is the
+        ''' "Sin Clasificar" group of its origin and type (that group's own number for the group itself), so GAE's delete
+        ''' dialog offers only the classifications of that origin and type.
+        ''' </summary>
         Public Function Save(ByVal Info As CLS_AgrupacionesInfo) As Integer
+            Dim Grupo As CLS_AgrupacionesInfo = GetAgrupacionSinClasificar(Info.Origen, Info.TipoComprobante)
+            If Grupo IsNot Nothing Then Info.ParentId = Grupo.Id
             If Info.Id > 0 Then
                 Dal().Update(Info)
             Else
                 Info.Id = Dal().Insert(Info)
+                If Grupo Is Nothing AndAlso Info.Nombre = CLS_AgrupacionesInfo.SinClasificar Then Save(Info)
             End If
             Return Info.Id
         End Function
