@@ -68,6 +68,16 @@ Public Class eBookGeneralRibbonForm
         Me.RibbonStatusBar.Refresh()
     End Sub
 
+    ''' <summary>
+    ''' Screens that close themselves while shown as a dialog (in Load, or when an automatic run ends) dispose themselves
+    ''' too. Under Mono ShowDialog then fails on the disposed form and its owner stays disabled, so while the form is
+    ''' modal its disposal is left to the caller, after ShowDialog returns.
+    ''' </summary>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso Me.Modal Then Exit Sub
+        MyBase.Dispose(disposing)
+    End Sub
+
     Private Sub eBookGeneralRibbonForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If String.IsNullOrEmpty(Me.FormNameBarStaticItem.Caption) Then Me.FormNameBarStaticItem.Caption = Me.Name
     End Sub

@@ -7,10 +7,14 @@ Imports Xunit
 Public Class CatalogueConfigScreensTests
 
     <Fact>
-    Public Sub GAV2_WithoutACompany_AsksToConfigureIt()
+    Public Sub GAV2_WithoutACompany_AsksToConfigureIt_AndTheMainWindowStaysUsable()
         StartProgram("FormsNoCompany" & Date.Now.Ticks)
-        Dim run = RunOption("GAV2", Function(f) DialogWatcher.IsMessageBox(f) AndAlso f.DialogResult = DialogResult.None AndAlso SetResult(f, DialogResult.No))
-        Assert.True(run.Saw("Configure los datos de la compañia"), String.Join(" || ", run.Seen))
+        Using main As New Form
+            main.Show()
+            Dim run = RunOption("GAV2", Function(f) f Is main OrElse DialogWatcher.IsMessageBox(f) AndAlso f.DialogResult = DialogResult.None AndAlso SetResult(f, DialogResult.No))
+            Assert.True(run.Saw("Configure los datos de la compañia"), String.Join(" || ", run.Seen))
+            Assert.True(main.Enabled, String.Join(" || ", run.Seen))
+        End Using
     End Sub
 
     Private Shared Function SetResult(ByVal f As Form, ByVal Result As DialogResult) As Boolean
