@@ -136,7 +136,8 @@ Namespace BusinessLayer
         ''' <summary>
         ''' Imports the files taken from an outside table (GIM), each paired with its Cancelado value ("1", "S", "true" mark the
         ''' voucher cancelled). The names of the files imported (or imported before) go to ListXMLImport, the others to ListXMLError;
-        ''' BitacoraInfo counts them and BitacoraDetails tells each. With Progreso the callback hears of each file.
+        ''' BitacoraInfo counts them and keeps BitacoraDetails, which tells each. With Progreso the callback gets each file's row in the
+        ''' columns of the screen's grid (NEWROW), then its result (UPDATEROW).
         ''' </summary>
         Public Sub ImportarXMLBULKAndStatus(ByVal CallBack As CLS_BackgroundCallBack, ByVal Files As Dictionary(Of IO.FileInfo, String), ByVal MoverArchivos As Boolean, ByVal Progreso As Boolean)
             ImportarBulk(CallBack, Files, MoverArchivos, Progreso, False)
@@ -155,10 +156,10 @@ Namespace BusinessLayer
             Dim processed = If(MoverArchivos AndAlso config IsNot Nothing, config.ImportProcesedPath, "")
             Dim errors = If(MoverArchivos AndAlso config IsNot Nothing, config.ImportErrorPath, "")
             Dim table = CreateValidationTable()
-            Dim n As Integer = 0
+            ' The screen's grid copies a row by position: the columns above up to IdgMaestra, then Cancelado and RFCEmpresa.
+            Dim grid = table.Clone()
+            grid.Columns.Remove("LugarExpedicion") : grid.Columns.Remove("Descuento") : grid.Columns.Add("Cancelado") : grid.Columns.Add("RFCEmpresa")
             For Each kv In Files
-                n += 1
-                If Progreso AndAlso CallBack IsNot Nothing Then CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "PROGRESS", .MssgDet = String.Format("{0} de {1}", n, Files.Count), .IntValue = n})
                 Dim id As Integer = 0
                 Dim message = ImportFile(If(config Is Nothing, "", config.TipoFecha), kv.Key.FullName, processed, errors, table, "", id)
                 Dim row = table.Rows(table.Rows.Count - 1)
@@ -167,15 +168,24 @@ Namespace BusinessLayer
                     Call New CLS_gMaestraBAL With {.ConnectionString = ConnectionString}.UpdateStatusAndFhaCancel(id, True, Now)
                 End If
                 If message = "" OrElse yaExiste Then ListXMLImport.Add(kv.Key.Name) Else ListXMLError.Add(kv.Key.Name)
+                Dim rfcEmpresa = If(row("Origen").ToString = "Clientes", row("RFCEmisor"), row("RFCReceptor")).ToString
+                If Progreso AndAlso CallBack IsNot Nothing Then
+                    grid.ImportRow(row)
+                    Dim gridRow = grid.Rows(grid.Rows.Count - 1)
+                    gridRow("Cancelado") = kv.Value : gridRow("RFCEmpresa") = rfcEmpresa
+                    CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "NEWROW", .Obj = gridRow})
+                    CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "UPDATEROW", .MssgGral = row("ResultMessage").ToString, .StrValue = If(message = "", "1", "0")})
+                End If
                 If BitacoraInfo IsNot Nothing Then
                     BitacoraInfo.NumBuscados += 1
                     If message = "" Then BitacoraInfo.NumImportados += 1 Else BitacoraInfo.NumError += 1
                 End If
                 BitacoraDetails.Add(New CLS_BitacoraMultiempresa_Info.detailsInfo With {.UUID = row("uuid").ToString, .FechaCreacion = Now, .Archivo = kv.Key.Name,
                     .RealizadoPor = If(PROCNASA.GLOBAL.gUsuario IsNot Nothing, PROCNASA.GLOBAL.gUsuario.Login, ""),
-                    .RFCEmpresa = If(MultiEmpresa, If(row("Origen").ToString = "Clientes", row("RFCEmisor"), row("RFCReceptor")).ToString, ""),
+                    .RFCEmpresa = If(MultiEmpresa, rfcEmpresa, ""),
                     .Status = If(message = "", "IMPORTADO", If(yaExiste, "EXISTENTE", "ERROR")), .Mensaje = row("ResultMessage").ToString})
             Next
+            If BitacoraInfo IsNot Nothing Then BitacoraInfo.details = BitacoraDetails
             XMLImportados = String.Join(",", ListXMLImport)
             XLMErrorImport = String.Join(",", ListXMLError)
         End Sub
