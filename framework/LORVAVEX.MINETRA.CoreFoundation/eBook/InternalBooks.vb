@@ -52,8 +52,8 @@ Namespace eBook.BusinessLayer.InternalBooks
         End Function
 
         ''' <summary>
-        ''' The rows the subset shows: the live documents of its book, or the rows of its report run with
-        ''' Parameters, that fit its filter.
+        ''' The rows the subset shows: the live documents of its book (a book with detail lines gives each line beside its
+        ''' document), or the rows of its report run with Parameters, that fit its filter.
         ''' </summary>
         Public Function GetSubsetData(ByVal SubsetId As Integer, Optional ByVal Parameters As Hashtable = Nothing) As DataTable
             Dim info = GetSubSetConfiguration(SubsetId)
@@ -61,9 +61,10 @@ Namespace eBook.BusinessLayer.InternalBooks
             If info.SourceType = CLS_SubsetInfo.eSubSetSourceType.Book Then
                 Dim table = DB.Str(DB.Scalar(ConnectionString, "SELECT TAB_ENC FROM DBMAESTRA WHERE CVE_BLOQ = (SELECT CVE_BLOQ FROM dbTEMPLATES WHERE CVE_TEMPLATE = @t)", DB.P("@t", info.SourceId)))
                 If String.IsNullOrEmpty(table) Then table = DB.Str(DB.Scalar(ConnectionString, "SELECT TAB_ENC FROM DBMAESTRA WHERE CVE_BLOQ = @b", DB.P("@b", info.SourceId)))
-                Dim sql = "SELECT * FROM " & table & " WHERE NUM_DOC > 0"
+                Dim detail = DB.Str(DB.Scalar(ConnectionString, "SELECT TAB_DET FROM DBMAESTRA WHERE TAB_ENC = @t", DB.P("@t", table)))
+                Dim sql = "SELECT * FROM " & table & " h" & If(detail = "", "", " LEFT JOIN " & detail & " d ON d.NUM_DOC = h.NUM_DOC") & " WHERE h.NUM_DOC > 0"
                 If Not String.IsNullOrWhiteSpace(info.Filter) Then sql &= " AND (" & info.Filter & ")"
-                Return DB.Table(ConnectionString, sql & " ORDER BY NUM_DOC")
+                Return DB.Table(ConnectionString, sql & " ORDER BY h.NUM_DOC" & If(detail = "", "", ", d.NUM_REN"))
             End If
             Dim data = New CLS_ReportBAL With {.ConnectionString = ConnectionString}.ExecuteReport(info.SourceId, Parameters)
             If String.IsNullOrWhiteSpace(info.Filter) Then Return data

@@ -88,6 +88,8 @@ Namespace eBOOK.Forms
                     If Not String.IsNullOrWhiteSpace(m_Subset.Filter) Then filter &= " AND (" & m_Subset.Filter & ")"
                     m_BookDataset = New CLS_BookDataset(GetBookName(template.BookId), filter)
                     data = m_BookDataset.HeaderTable
+                    ' A read-only view of a book with detail lines shows each line beside its document.
+                    If Not IsEditable AndAlso Not String.IsNullOrEmpty(m_BookDataset.Book.DetailTableName) Then data = (New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet()).GetSubsetData(m_Subset.Id)
                     SubsetGridControl.DataSource = data
                     ShowFields(VisibleFields(template.Id))
                 Else
