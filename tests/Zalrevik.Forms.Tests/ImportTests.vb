@@ -1,4 +1,5 @@
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
 Imports Xunit
 
 ''' <summary>The import jobs: a folder of CFDI XML files into gMaestra.</summary>
@@ -130,6 +131,58 @@ Public Class ImportTests
         Dim tax = Function(id As Integer) New CLS_gTrasladosBAL().GetEntityObjects(String.Format("IdComprobante={0} and Clave_Impuesto='002'", id), Nothing)
         Assert.Equal(CDec(tax(gb.ID).importe), CDec(tax(ga.ID).importe))
         Assert.Equal(tax(gb.ID).impuesto, tax(ga.ID).impuesto)
+    End Sub
+
+    <Fact>
+    Public Sub GJZ_ListsEachFileOfTheOutsideTableWithItsResult_AndItsLogKeepsALineEach()
+        ConfigureImports()
+        Dim table = "Externos" & Date.Now.Ticks, a = Guid.NewGuid().ToString().ToUpper, bad = "roto" & a & ".xml"
+        Using cn As New SqlClient.SqlConnection(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+            cn.Open()
+            Call New SqlClient.SqlCommand("CREATE TABLE " & table & " ([XML] NVARCHAR(MAX), XMLName NVARCHAR(200), Fecha DATETIME, Procesado INT, Cancelado NVARCHAR(5), RFC NVARCHAR(20))", cn).ExecuteNonQuery()
+            For Each file In {Tuple.Create(a & ".xml", IO.File.ReadAllText(WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, table), a, "21"))), Tuple.Create(bad, "<cfdi:Comprobante esto no es xml")}
+                Dim insert As New SqlClient.SqlCommand("INSERT INTO " & table & " VALUES (@xml, @name, GETDATE(), 0, '0', 'BBB010101BBB')", cn)
+                insert.Parameters.AddWithValue("@xml", file.Item2)
+                insert.Parameters.AddWithValue("@name", file.Item1)
+                insert.ExecuteNonQuery()
+            Next
+        End Using
+        ' The outside table and its columns, as option GKA saves them.
+        Dim sql As New SqlClient.SqlConnectionStringBuilder(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+        Dim settings As New CLS_ExternalTable_Info
+        settings.ServerConfig.Add(New CLS_ExternalTable_InfoServerConfig With {.Server = sql.DataSource, .UserName = sql.UserID, .Password = sql.Password, .DataBaseName = sql.InitialCatalog, .TableName = table})
+        settings.BindingFields.Add(New CLS_ExternalTable_InfoBindingFields)
+        For Each name In {"RFC", "XML", "XMLName", "PDF", "PDFName", "Fecha", "Procesado", "Cancelado"}
+            settings.BindingFields(0).Field.Add(New CLS_ExternalTable_InfoBindingFieldsField With {.FieldName = name, .BindingFieldName = If(name.StartsWith("PDF"), "", name)})
+        Next
+        settings.SaveToFile("ExternalServerConfig2.xml")
+
+        ' Importar, then, once it has finished, the screen's log (Bitacora de Importación).
+        Dim gjz As Form = Nothing, grid As DataTable = Nothing, log As DataTable = Nothing
+        OptionTests.RunClean("GJZ", Function(f)
+                                         Select Case If(DialogWatcher.IsMessageBox(f), DialogWatcher.MessageText(f), f.GetType().Name)
+                                             Case "xGDC450011"
+                                                 gjz = f
+                                                 f.BeginInvoke(New Action(Sub() Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SearchBarButtonItem").PerformClick()))
+                                                 Return True
+                                             Case "Proceso finalizado correctamente"
+                                                 grid = CType(Field(Of DevExpress.XtraGrid.GridControl)(gjz, "ValidatedFilesGridControl").DataSource, DataTable).Copy()
+                                                 gjz.BeginInvoke(New Action(Sub() Field(Of DevExpress.XtraBars.BarButtonItem)(gjz, "ReporteBitacoraBarButtonItem").PerformClick()))
+                                             Case "xEBC560013"
+                                                 log = CType(Field(Of DevExpress.XtraGrid.GridControl)(f, "SubsetGridControl").DataSource, DataTable)
+                                                 AddHandler f.FormClosed, Sub() gjz.BeginInvoke(New Action(AddressOf gjz.Close))
+                                         End Select
+                                         Return False
+                                     End Function)
+        ' One row a file in the grid, in its columns, with its result; one line a file in the log.
+        Assert.NotNull(grid)
+        Assert.Equal(2, grid.Rows.Count)
+        Dim good = grid.Select("FileName = '" & a & ".xml'").Single()
+        Assert.Equal({"Importado ok", "BBB010101BBB"}, {good("ResultMessage").ToString(), good("RFCEmpresa").ToString()})
+        Assert.Equal(1160D, CDec(good("Total")))
+        Assert.NotEqual("Importado ok", grid.Select("FileName = '" & bad & "'").Single()("ResultMessage"))
+        Assert.NotNull(log)
+        Assert.Equal({"IMPORTADO", "ERROR"}, {a & ".xml", bad}.Select(Function(n) log.Select("Archivo = '" & n & "'").Single()("Status").ToString()).ToArray())
     End Sub
 
     <Fact>
