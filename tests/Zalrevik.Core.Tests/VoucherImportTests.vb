@@ -50,11 +50,16 @@ Public Class VoucherImportTests
         Return SqlHelper.ExecuteDatatable(Sql.Replace("{gMaestra}", Table("gMaestra")), LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString, New SqlClient.SqlParameter("@u", Uuid))
     End Function
 
-    <Fact>
-    Public Sub Payments_ListUnderWhoIssuedThem_WithTheirAmounts()
+    ''' <summary>Through GAB's import (ImportCore's loader) and through the reader of GBD, GIM and GJZ (GJZ's bulk import, as GJZ makes it).</summary>
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub Payments_ListUnderWhoIssuedThem_WithTheirAmounts(ByVal ByTheScreensReader As Boolean)
         Dim fromClient = Guid.NewGuid().ToString().ToUpper, toSupplier = Guid.NewGuid().ToString().ToUpper
-        Assert.Equal("", New Importacion.CLS_ImportarCFDIv2().StartImport(False, New List(Of String) From {
-            Payment(Company, "CCC010101CCC", fromClient, "1160.00"), Payment("AAA010101AAA", Company, toSupplier, "580.00")}))
+        Dim files = New List(Of String) From {Payment(Company, "CCC010101CCC", fromClient, "1160.00"), Payment("AAA010101AAA", Company, toSupplier, "580.00")}
+        If ByTheScreensReader Then
+            Call New CLS_IoXMLBAL().ImportarXMLBULKAndStatus(Nothing, files.ToDictionary(Function(f) New IO.FileInfo(f), Function(f) "0"), False, False)
+        Else
+            Assert.Equal("", New Importacion.CLS_ImportarCFDIv2().StartImport(False, files))
+        End If
         Dim pagos As New Complementos.CLS_RecepcionPagosBAL
         Dim listed = Function(Origen As String, Uuid As String) Query(String.Format("SELECT Monto FROM {0} WHERE ({1}) AND OperacionId IN (SELECT NUM_DOC FROM {{gMaestra}} WHERE uuid = @u)",
                                                                                    Table("ComplementosPagosPago"), pagos.GetOrCreateSubsetGenericPagosProveedoresClientes(0, Origen).Filter), Uuid).Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0))).ToArray()

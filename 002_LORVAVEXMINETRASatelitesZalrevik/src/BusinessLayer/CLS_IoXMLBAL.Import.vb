@@ -217,14 +217,10 @@ Namespace BusinessLayer
                     End Select
                 End If
                 Dim complemento = c.ChildNodes.OfType(Of XmlElement).Where(Function(e) e.LocalName = "Complemento").SelectMany(Function(e) e.ChildNodes.OfType(Of XmlElement)).ToList()
-                Dim rfcCompania = If(FacturakInfo IsNot Nothing, If(FacturakInfo.Rfc, "").Trim.ToUpper, Nothing)
+                Dim rfcCompania = If(FacturakInfo IsNot Nothing, If(FacturakInfo.Rfc, "").Trim.ToUpper, CompaniaRfcOrigen())
                 Dim origen As String
-                If rfcCompania Is Nothing Then
-                    origen = OrigenPorRfc(complemento, tipo, Attr(emisor, "rfc"), Attr(receptor, "rfc"))
-                ElseIf tipo = "N" OrElse complemento.Exists(Function(x) x.LocalName = "Nomina") Then
+                If tipo = "N" OrElse complemento.Exists(Function(x) x.LocalName = "Nomina") Then
                     origen = "Recibos de Nómina"
-                ElseIf tipo = "P" Then
-                    origen = "Pagos"
                 Else
                     origen = If(Attr(emisor, "rfc").ToUpper = rfcCompania, "Clientes", If(Attr(receptor, "rfc").ToUpper = rfcCompania, "Proveedores", ""))
                 End If
