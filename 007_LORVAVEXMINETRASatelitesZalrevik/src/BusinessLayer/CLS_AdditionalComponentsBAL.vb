@@ -665,7 +665,7 @@ Namespace BusinessLayer
             Public Function GetOrCreateeTrabajador_ZalrevikView() As Integer
                 Dim v As New eBook.BusinessLayer.CLS_View With {.ConnectionString = Me.ConnectionString}
                 Dim cBalBook As New eBook.BusinessLayer.CLS_Book With {.ConnectionString = Me.ConnectionString}
-                Dim info As eBook.EntityObjects.CLS_BookInfo = cBalBook.GetBook("eTrabajador")
+                Dim info As eBook.EntityObjects.CLS_BookInfo = cBalBook.GetBook("eEmployee")
                 Dim t1 As New eBook.BusinessLayer.CLS_Template(info.TemplateId)
                 Dim t As New eBook.BusinessLayer.CLS_Template(eTrabajador_Zalrevik)
                 CType(v, eBook.BusinessLayer.CLS_Template).Description = eTrabajador_Zalrevik
@@ -724,7 +724,7 @@ Namespace BusinessLayer
                     Return info
                 End If
                 Dim cBalBook As New eBook.BusinessLayer.CLS_Book With {.ConnectionString = Me.ConnectionString}
-                Dim bId As Integer = cBalBook.GetId("eTrabajador")
+                Dim bId As Integer = cBalBook.GetId("eEmployee")
                 If bId > 0 Then
                     info = New eBook.EntityObjects.InternalBooks.CLS_SubsetInfo With {
                         .AllowEdit = True, .AllowDelete = True,

@@ -518,7 +518,7 @@ Namespace BusinessLayer.DIOT
 #Region "Cuentas"
 
         ''' <summary>The default books that keep an accounting account (CveCtaContable, DescCtaContable) for each client, supplier, worker and product.</summary>
-        Private Shared ReadOnly BooksConCuenta As String() = {"eClient", "eSupplier", "eTrabajador", "eProduct", "eProductSupplier", "eProductTrabajador"}
+        Private Shared ReadOnly BooksConCuenta As String() = {"eClient", "eSupplier", "eEmployee", "eProduct", "eProductSupplier", "eProductTrabajador"}
 
         ''' <summary>The chart of accounts: each account given in the default books (BooksConCuenta) once, by number: Cuenta, Nivel (its parent account), NumeroCuenta, Descripcion, CodigoAgrupador (kept by no book, empty).</summary>
         Public Function getCatalogoCuentas(ByVal Origen As String) As DataTable
