@@ -741,7 +741,7 @@ namespace ImportCore.Loader
         {
             if (origen != TypesEnums.OrigenDatos.ReciboNET) return;
             var r = Elements(complemento, "Receptor").FirstOrDefault(e => e.NamespaceURI.Contains("nomina"));
-            AddUnique(Book("eEmployee", "RFC", "RFC", "RazonSocial", "Curp", "NumEmpleado", "Departamento", "Puesto"),
+            AddUnique(Book("eEmployee", "RFC", "RFC", "Nombre", "Curp", "NumEmpleado", "Departamento", "Puesto"),
                 receptor?.Rfc, receptor?.Nombre, r?.GetAttribute("Curp"), r?.GetAttribute("NumEmpleado"), r?.GetAttribute("Departamento"), r?.GetAttribute("Puesto"));
         }
 

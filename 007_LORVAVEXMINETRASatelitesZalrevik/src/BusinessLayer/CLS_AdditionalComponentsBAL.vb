@@ -675,7 +675,7 @@ Namespace BusinessLayer
                 If Not t Is Nothing AndAlso t.Id > 0 Then
                     CType(v, eBook.BusinessLayer.CLS_Template).Id = t.Id
                 End If
-                Dim fieldNames As String() = {"RFC", "RazonSocial", "CveCtaContable", "DescCtaContable", "Departamento", "DescDepartamento"}
+                Dim fieldNames As String() = {"RFC", "Nombre", "CveCtaContable", "DescCtaContable", "Departamento", "DescDepartamento"}
                 For Each f As eBook.BusinessLayer.CLS_Template_Fields In CType(v, eBook.BusinessLayer.CLS_Template).Fields
                     If fieldNames.Contains(f.FieldName) Then
                         Select Case f.FieldName
@@ -683,7 +683,7 @@ Namespace BusinessLayer
                                 f.Coord_Y = 5
                                 f.TabIndex = 1
                                 f.Hide = False
-                            Case "RazonSocial"
+                            Case "Nombre"
                                 f.Coord_Y = 25
                                 f.TabIndex = 2
                                 f.Hide = False
@@ -706,7 +706,7 @@ Namespace BusinessLayer
                                 f.Hide = False
                         End Select
                         f.Coord_X = 5
-                        If f.FieldName = "RFC" Or f.FieldName = "RazonSocial" Then
+                        If f.FieldName = "RFC" Or f.FieldName = "Nombre" Then
                             f.Read_Only = True
                         End If
                     Else
