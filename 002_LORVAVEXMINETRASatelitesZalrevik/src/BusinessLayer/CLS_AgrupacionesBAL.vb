@@ -41,7 +41,10 @@ Namespace BusinessLayer
                 Dal().Update(Info)
             Else
                 Info.Id = Dal().Insert(Info)
-                If Grupo Is Nothing AndAlso Info.Nombre = CLS_AgrupacionesInfo.SinClasificar Then Save(Info)
+                If Grupo Is Nothing AndAlso Info.Nombre = CLS_AgrupacionesInfo.SinClasificar Then
+                    Info.ParentId = Info.Id
+                    Dal().Update(Info)
+                End If
             End If
             Return Info.Id
         End Function
