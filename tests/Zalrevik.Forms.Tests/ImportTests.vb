@@ -138,16 +138,7 @@ Public Class ImportTests
     Public Sub GAR_FillsTheWorker_GAP_ListsIt_AndKeepsAnEdit()
         Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Nomina" & Date.Now.Ticks)
         Dim rfc = "T" & Guid.NewGuid().ToString("N").Substring(0, 12).ToUpper, cuenta = "5101-" & rfc
-        IO.Directory.CreateDirectory(folder)
-        IO.File.WriteAllText(IO.Path.Combine(folder, rfc & ".xml"),
-            "<?xml version=""1.0"" encoding=""utf-8""?><cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" " &
-            "xmlns:nomina12=""http://www.sat.gob.mx/nomina12"" Version=""3.3"" Serie=""N"" Folio=""1"" Fecha=""2026-03-15T10:00:00"" SubTotal=""9000.00"" Moneda=""MXN"" Total=""9000.00"" " &
-            "TipoDeComprobante=""N"" MetodoPago=""PUE"" FormaPago=""99"" LugarExpedicion=""64000""><cfdi:Emisor Rfc=""BBB010101BBB"" Nombre=""Empresa Receptora"" RegimenFiscal=""601""/>" &
-            "<cfdi:Receptor Rfc=""" & rfc & """ Nombre=""Trabajador Uno"" UsoCFDI=""P01""/><cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""84111505"" Cantidad=""1"" ClaveUnidad=""ACT"" " &
-            "Descripcion=""Pago de nómina"" ValorUnitario=""9000"" Importe=""9000""/></cfdi:Conceptos><cfdi:Complemento><nomina12:Nomina Version=""1.2"" TipoNomina=""O"" FechaPago=""2026-03-15"" " &
-            "FechaInicialPago=""2026-03-01"" FechaFinalPago=""2026-03-15"" NumDiasPagados=""15"" TotalPercepciones=""9000""><nomina12:Receptor Curp=""XEXX010101HNEXXXA4"" " &
-            "NumEmpleado=""" & rfc & """ Departamento=""Almacen"" PeriodicidadPago=""04""/></nomina12:Nomina><tfd:TimbreFiscalDigital Version=""1.1"" " &
-            "UUID=""" & Guid.NewGuid().ToString().ToUpper & """ FechaTimbrado=""2026-03-15T10:05:00""/></cfdi:Complemento></cfdi:Comprobante>")
+        WritePayroll(folder, Guid.NewGuid().ToString().ToUpper, rfc)
         ConfigureImports(folder)
         OptionTests.RunClean("GAB", Function(f) False)
         RunOption("GAR")

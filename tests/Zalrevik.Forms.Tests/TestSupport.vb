@@ -224,4 +224,24 @@ Friend Module ImportSupport
         Return path
     End Function
 
+    ''' <summary>A CFDI 3.3 Nómina 1.2 receipt (9,000 of salary less 1,000 ISR and 500 IMSS) of the company BBB010101BBB to the worker Rfc ("Trabajador Uno", department Almacen), written into Folder.</summary>
+    Public Function WritePayroll(ByVal Folder As String, ByVal Uuid As String, ByVal Rfc As String) As String
+        Dim xml As String =
+            "<?xml version=""1.0"" encoding=""utf-8""?><cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" " &
+            "xmlns:nomina12=""http://www.sat.gob.mx/nomina12"" Version=""3.3"" Serie=""N"" Folio=""1"" Fecha=""2026-03-15T10:00:00"" SubTotal=""9000.00"" Descuento=""1500.00"" Moneda=""MXN"" Total=""7500.00"" " &
+            "TipoDeComprobante=""N"" MetodoPago=""PUE"" FormaPago=""99"" LugarExpedicion=""64000""><cfdi:Emisor Rfc=""BBB010101BBB"" Nombre=""Empresa Receptora"" RegimenFiscal=""601""/>" &
+            "<cfdi:Receptor Rfc=""" & Rfc & """ Nombre=""Trabajador Uno"" UsoCFDI=""P01""/><cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""84111505"" Cantidad=""1"" ClaveUnidad=""ACT"" " &
+            "Descripcion=""Pago de nómina"" ValorUnitario=""9000"" Importe=""9000"" Descuento=""1500""/></cfdi:Conceptos><cfdi:Complemento><nomina12:Nomina Version=""1.2"" TipoNomina=""O"" FechaPago=""2026-03-15"" " &
+            "FechaInicialPago=""2026-03-01"" FechaFinalPago=""2026-03-15"" NumDiasPagados=""15"" TotalPercepciones=""9000"" TotalDeducciones=""1500""><nomina12:Receptor Curp=""XEXX010101HNEXXXA4"" " &
+            "TipoContrato=""01"" TipoRegimen=""02"" NumEmpleado=""" & Rfc & """ Departamento=""Almacen"" PeriodicidadPago=""04"" ClaveEntFed=""NLE""/>" &
+            "<nomina12:Percepciones TotalSueldos=""9000"" TotalGravado=""9000"" TotalExento=""0""><nomina12:Percepcion TipoPercepcion=""001"" Clave=""P001"" Concepto=""Sueldo"" ImporteGravado=""9000"" ImporteExento=""0""/></nomina12:Percepciones>" &
+            "<nomina12:Deducciones TotalOtrasDeducciones=""500"" TotalImpuestosRetenidos=""1000""><nomina12:Deduccion TipoDeduccion=""002"" Clave=""D002"" Concepto=""ISR"" Importe=""1000""/>" &
+            "<nomina12:Deduccion TipoDeduccion=""001"" Clave=""D001"" Concepto=""IMSS"" Importe=""500""/></nomina12:Deducciones></nomina12:Nomina><tfd:TimbreFiscalDigital Version=""1.1"" " &
+            "UUID=""" & Uuid & """ FechaTimbrado=""2026-03-15T10:05:00""/></cfdi:Complemento></cfdi:Comprobante>"
+        IO.Directory.CreateDirectory(Folder)
+        Dim path As String = IO.Path.Combine(Folder, Uuid & ".xml")
+        IO.File.WriteAllText(path, xml)
+        Return path
+    End Function
+
 End Module
