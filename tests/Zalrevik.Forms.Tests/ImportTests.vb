@@ -144,11 +144,12 @@ Public Class ImportTests
         RunOption("GAR")
 
         Dim worker As Func(Of Form, DataRow) = Function(f) CType(Field(Of DevExpress.XtraGrid.GridControl)(f, "SubsetGridControl").DataSource, DataTable).Select("RFC = '" & rfc & "'").SingleOrDefault()
-        Dim listed As DataRow = Nothing
+        Dim listed As DataRow = Nothing, shown As List(Of Object) = Nothing
         OptionTests.RunClean("GAP", Function(f)
                                         If f.GetType().Name <> "xEBC560013" Then Return False
                                         listed = worker(f)
                                         If listed Is Nothing Then Return False
+                                        shown = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "SubsetGridView").Columns.Where(Function(c) c.Visible).Select(Function(c) listed(c.FieldName)).ToList()
                                         listed("CveCtaContable") = cuenta
                                         f.BeginInvoke(New Action(Sub()
                                                                      Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SaveBarButtonItem").PerformClick()
@@ -158,6 +159,7 @@ Public Class ImportTests
                                     End Function)
         Assert.NotNull(listed)
         Assert.Equal("Almacen", listed("Departamento"))
+        Assert.Contains("Trabajador Uno", shown)
         Dim kept As Object = Nothing
         OptionTests.RunClean("GAP", Function(f)
                                         If f.GetType().Name = "xEBC560013" Then kept = worker(f)?.Item("CveCtaContable")
