@@ -216,14 +216,7 @@ Namespace BusinessLayer
                         Case Else : tipo = If(tipo = "", "", tipo.Substring(0, 1).ToUpper)
                     End Select
                 End If
-                Dim complemento = c.ChildNodes.OfType(Of XmlElement).Where(Function(e) e.LocalName = "Complemento").SelectMany(Function(e) e.ChildNodes.OfType(Of XmlElement)).ToList()
-                Dim rfcCompania = If(FacturakInfo IsNot Nothing, If(FacturakInfo.Rfc, "").Trim.ToUpper, CompaniaRfcOrigen())
-                Dim origen As String
-                If tipo = "N" OrElse complemento.Exists(Function(x) x.LocalName = "Nomina") Then
-                    origen = "Recibos de Nómina"
-                Else
-                    origen = If(Attr(emisor, "rfc").ToUpper = rfcCompania, "Clientes", If(Attr(receptor, "rfc").ToUpper = rfcCompania, "Proveedores", ""))
-                End If
+                Dim origen = OrigenPorRfc(c, If(FacturakInfo IsNot Nothing, If(FacturakInfo.Rfc, "").Trim.ToUpper, CompaniaRfcOrigen()))
                 Dim fecha As Date = Date.Parse(Attr(c, "fecha"), Globalization.CultureInfo.InvariantCulture)
                 Dim fechaTimbrado As Date = Date.Parse(Attr(tfd, "FechaTimbrado"), Globalization.CultureInfo.InvariantCulture)
                 Dim periodo = If(TipoFecha = "Fecha de Timbrado", fechaTimbrado, fecha)
