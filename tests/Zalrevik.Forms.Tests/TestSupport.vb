@@ -205,15 +205,15 @@ Friend Module ImportSupport
         Return info
     End Function
 
-    ''' <summary>A CFDI 3.3 invoice (1,000 + 160 VAT, from AAA010101AAA to the company BBB010101BBB) written into Folder.</summary>
-    Public Function WriteCfdi(ByVal Folder As String, ByVal Uuid As String, Optional ByVal Folio As String = "101") As String
+    ''' <summary>A CFDI 3.3 invoice (1,000 + 160 VAT, from AAA010101AAA to the company BBB010101BBB, or the other way round when Issued) written into Folder.</summary>
+    Public Function WriteCfdi(ByVal Folder As String, ByVal Uuid As String, Optional ByVal Folio As String = "101", Optional ByVal Issued As Boolean = False) As String
         Dim xml As String =
             "<?xml version=""1.0"" encoding=""utf-8""?>" &
             "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" " &
             "Version=""3.3"" Serie=""A"" Folio=""" & Folio & """ Fecha=""2026-03-15T10:00:00"" SubTotal=""1000.00"" Moneda=""MXN"" Total=""1160.00"" " &
             "TipoDeComprobante=""I"" MetodoPago=""PUE"" FormaPago=""03"" LugarExpedicion=""64000"">" &
-            "<cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""Proveedor Uno"" RegimenFiscal=""601""/>" &
-            "<cfdi:Receptor Rfc=""BBB010101BBB"" Nombre=""Empresa Receptora"" UsoCFDI=""G03""/>" &
+            "<cfdi:Emisor Rfc=""" & If(Issued, "BBB010101BBB", "AAA010101AAA") & """ Nombre=""Proveedor Uno"" RegimenFiscal=""601""/>" &
+            "<cfdi:Receptor Rfc=""" & If(Issued, "AAA010101AAA", "BBB010101BBB") & """ Nombre=""Empresa Receptora"" UsoCFDI=""G03""/>" &
             "<cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""01010101"" Cantidad=""2"" ClaveUnidad=""H87"" Descripcion=""Pieza"" ValorUnitario=""500"" Importe=""1000""/></cfdi:Conceptos>" &
             "<cfdi:Impuestos TotalImpuestosTrasladados=""160""><cfdi:Traslados><cfdi:Traslado Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""160""/></cfdi:Traslados></cfdi:Impuestos>" &
             "<cfdi:Complemento><tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & Uuid & """ FechaTimbrado=""2026-03-15T10:05:00""/></cfdi:Complemento>" &

@@ -129,7 +129,7 @@ Namespace BusinessLayer
             Return FillFromFile(Info, FullFileName)
         End Function
 
-        ''' <summary>The header fields of the voucher (issuer, receiver, seals, stamp) read from its file, keeping its detail (and the origin given); its VAT from the file's transferred taxes.</summary>
+        ''' <summary>The header fields of the voucher (issuer, receiver, seals, stamp) and its origin for the company read from its file, keeping its detail; its VAT from the file's transferred taxes.</summary>
         Private Shared Function FillFromFile(ByVal Info As CLS_gComprobanteInfo, ByVal FullFileName As String) As CLS_gComprobanteInfo
             If String.IsNullOrEmpty(FullFileName) OrElse Not IO.File.Exists(FullFileName) Then Return Info
             Dim t As New DataTable
@@ -141,7 +141,7 @@ Namespace BusinessLayer
             Dim full = CreategComprobanteObject(t.Rows(0), Info.IdgMaestra, Attr(doc.DocumentElement, "version"))
             full.Id = Info.Id
             full.Detalle = Info.Detalle
-            If Not String.IsNullOrEmpty(Info.Origen) Then full.Origen = Info.Origen
+            full.Origen = OrigenPorRfc(doc.DocumentElement, CompaniaRfcOrigen())
             Return full
         End Function
 
