@@ -129,7 +129,7 @@ Namespace BusinessLayer
             Return FillFromFile(Info, FullFileName)
         End Function
 
-        ''' <summary>The header fields of the voucher (issuer, receiver, seals, stamp) read from its file, keeping its detail (and the origin given); its VAT from the file's transferred taxes.</summary>
+        ''' <summary>The header fields of the voucher (issuer, receiver, seals, stamp) and its origin for the company read from its file, keeping its detail; its VAT from the file's transferred taxes.</summary>
         Private Shared Function FillFromFile(ByVal Info As CLS_gComprobanteInfo, ByVal FullFileName As String) As CLS_gComprobanteInfo
             If String.IsNullOrEmpty(FullFileName) OrElse Not IO.File.Exists(FullFileName) Then Return Info
             Dim t As New DataTable
@@ -141,7 +141,7 @@ Namespace BusinessLayer
             Dim full = CreategComprobanteObject(t.Rows(0), Info.IdgMaestra, Attr(doc.DocumentElement, "version"))
             full.Id = Info.Id
             full.Detalle = Info.Detalle
-            If Not String.IsNullOrEmpty(Info.Origen) Then full.Origen = Info.Origen
+            full.Origen = OrigenPorRfc(doc.DocumentElement, CompaniaRfcOrigen())
             Return full
         End Function
 
@@ -216,14 +216,7 @@ Namespace BusinessLayer
                         Case Else : tipo = If(tipo = "", "", tipo.Substring(0, 1).ToUpper)
                     End Select
                 End If
-                Dim complemento = c.ChildNodes.OfType(Of XmlElement).Where(Function(e) e.LocalName = "Complemento").SelectMany(Function(e) e.ChildNodes.OfType(Of XmlElement)).ToList()
-                Dim rfcCompania = If(FacturakInfo IsNot Nothing, If(FacturakInfo.Rfc, "").Trim.ToUpper, CompaniaRfcOrigen())
-                Dim origen As String
-                If tipo = "N" OrElse complemento.Exists(Function(x) x.LocalName = "Nomina") Then
-                    origen = "Recibos de Nómina"
-                Else
-                    origen = If(Attr(emisor, "rfc").ToUpper = rfcCompania, "Clientes", If(Attr(receptor, "rfc").ToUpper = rfcCompania, "Proveedores", ""))
-                End If
+                Dim origen = OrigenPorRfc(c, If(FacturakInfo IsNot Nothing, If(FacturakInfo.Rfc, "").Trim.ToUpper, CompaniaRfcOrigen()))
                 Dim fecha As Date = Date.Parse(Attr(c, "fecha"), Globalization.CultureInfo.InvariantCulture)
                 Dim fechaTimbrado As Date = Date.Parse(Attr(tfd, "FechaTimbrado"), Globalization.CultureInfo.InvariantCulture)
                 Dim periodo = If(TipoFecha = "Fecha de Timbrado", fechaTimbrado, fecha)
