@@ -168,12 +168,12 @@ namespace LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
             return true;
         }
 
-        /// <summary>Links the receipt rows of ClaveNomina to the voucher header (gComprobanteENC) of that UUID.</summary>
+        /// <summary>Links the receipt rows of ClaveNomina to the voucher header (book gComprobante) of that UUID.</summary>
         public void ActualizarComprobanteIdXUUID(string ClaveNomina, string uuid)
         {
             var maestra = new CLS_MAESTRA { ConnectionString = Connection };
             var recibos = maestra.GetHeaderTableName(BookRecibos);
-            var encabezados = maestra.GetHeaderTableName("gComprobanteENC");
+            var encabezados = maestra.GetHeaderTableName("gComprobante");
             Execute($"UPDATE {recibos} SET ComprobanteId = (SELECT MAX(NUM_DOC) FROM {encabezados} WHERE UUID = @uuid) WHERE ClaveNomina = @clave",
                 Connection, new SqlParameter("@uuid", uuid), new SqlParameter("@clave", ClaveNomina));
         }
