@@ -1,0 +1,52 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
+Imports Xunit
+
+''' <summary>A payroll receipt through GBD (a folder, and one file through "Importar xml") and GIM.</summary>
+Public Class PayrollImportTests
+
+    Public Sub New()
+        StartProgram("FormsPayroll")
+    End Sub
+
+    ''' <summary>The receipt is reported imported, gMaestra keeps its payroll fields and gRecibos a row per perception and deduction, tied to its voucher header.</summary>
+    <Theory>
+    <InlineData("GBD", "SearchBarButtonItem")>
+    <InlineData("GBD", "ImportXMLBarButtonItem")>
+    <InlineData("GIM", "")>
+    Public Sub StoresTheReceiptWithItsPayrollFields_AndARowPerMovement(ByVal Code As String, ByVal Button As String)
+        Dim uuid = Guid.NewGuid().ToString().ToUpper
+        Dim file = WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Recibos" & Date.Now.Ticks), uuid, "T" & uuid.Substring(0, 12))
+        ConfigureImports(IO.Path.GetDirectoryName(file))
+        Dim grid As DataTable = Nothing
+        ' GIM True searches the configured folder as it opens and closes when done; Mono's open-file dialog has its file name box focused.
+        OptionTests.RunClean(Code, Function(f)
+                                       Select Case f.GetType().Name
+                                           Case "BulkXmlImportForm"
+                                               f.BeginInvoke(New Action(Sub()
+                                                                            Field(Of DevExpress.XtraBars.BarButtonItem)(f, Button).PerformClick()
+                                                                            grid = Field(Of DevExpress.XtraGrid.GridControl)(f, "ValidatedFilesGridControl").DataSource
+                                                                            f.Close()
+                                                                        End Sub))
+                                           Case "ComprobanteImportForm"
+                                               AddHandler f.FormClosing, Sub() grid = Field(Of DevExpress.XtraGrid.GridControl)(f, "ValidatedFilesGridControl").DataSource
+                                           Case "DialogForm"
+                                               f.ActiveControl.Text = file
+                                               f.AcceptButton.PerformClick()
+                                           Case Else
+                                               Return False
+                                       End Select
+                                       Return True
+                                   End Function, If(Code = "GIM", {"True"}, Nothing))
+        Assert.Equal("Importado ok", grid.Rows(0)("ResultMessage"))
+        Dim maestra = New CLS_gMaestraBAL().GetEntityObjectsByUUID(uuid)
+        Assert.Equal(uuid.Replace("-", ""), maestra.ClaveNomina)
+        Assert.Equal("04", maestra.PeriodicidadPago)
+        Assert.Equal(#3/15/2026#, maestra.FechaPago)
+        Assert.NotEmpty(maestra.TipoNomina)
+        Dim recibos = New CLS_BookDataset("gRecibos", "ClaveNomina = '" & maestra.ClaveNomina & "'").HeaderTable.Rows.Cast(Of DataRow)
+        Assert.Equal({"D", "D", "P"}, recibos.Select(Function(r) r("TipoMovimiento").ToString()).OrderBy(Function(t) t))
+        Assert.All(recibos, Sub(r) Assert.Equal(New CLS_gComprobanteBAL().GetEntityObject(maestra.ID).Id, CInt(r("ComprobanteId"))))
+    End Sub
+
+End Class
