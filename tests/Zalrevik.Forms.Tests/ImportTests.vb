@@ -167,21 +167,20 @@ Public Class ImportTests
         Assert.Single(New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.DIOT.CLS_DIOT_BAL().getCatalogoCuentas("").Select("Cuenta = '" & cuenta & "'"))
     End Sub
 
-    <Fact>
-    Public Sub GJZ_ListsEachFileOfTheOutsideTableWithItsResult_AndItsLogKeepsALineEach()
+    ''' <summary>Puts the files (name, XML) in a new outside table, set up as option GKA saves it, runs GJZ's Importar, then the screen's log (Bitacora de Importación); gives back the grid and the log.</summary>
+    Private Shared Function ImportThroughGJZ(ByVal Files As Tuple(Of String, String)()) As Tuple(Of DataTable, DataTable)
         ConfigureImports()
-        Dim table = "Externos" & Date.Now.Ticks, a = Guid.NewGuid().ToString().ToUpper, bad = "roto" & a & ".xml"
+        Dim table = "Externos" & Date.Now.Ticks
         Using cn As New SqlClient.SqlConnection(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
             cn.Open()
             Call New SqlClient.SqlCommand("CREATE TABLE " & table & " ([XML] NVARCHAR(MAX), XMLName NVARCHAR(200), Fecha DATETIME, Procesado INT, Cancelado NVARCHAR(5), RFC NVARCHAR(20))", cn).ExecuteNonQuery()
-            For Each file In {Tuple.Create(a & ".xml", IO.File.ReadAllText(WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, table), a, "21"))), Tuple.Create(bad, "<cfdi:Comprobante esto no es xml")}
+            For Each file In Files
                 Dim insert As New SqlClient.SqlCommand("INSERT INTO " & table & " VALUES (@xml, @name, GETDATE(), 0, '0', 'BBB010101BBB')", cn)
                 insert.Parameters.AddWithValue("@xml", file.Item2)
                 insert.Parameters.AddWithValue("@name", file.Item1)
                 insert.ExecuteNonQuery()
             Next
         End Using
-        ' The outside table and its columns, as option GKA saves them.
         Dim sql As New SqlClient.SqlConnectionStringBuilder(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
         Dim settings As New CLS_ExternalTable_Info
         settings.ServerConfig.Add(New CLS_ExternalTable_InfoServerConfig With {.Server = sql.DataSource, .UserName = sql.UserID, .Password = sql.Password, .DataBaseName = sql.InitialCatalog, .TableName = table})
@@ -191,7 +190,6 @@ Public Class ImportTests
         Next
         settings.SaveToFile("ExternalServerConfig2.xml")
 
-        ' Importar, then, once it has finished, the screen's log (Bitacora de Importación).
         Dim gjz As Form = Nothing, grid As DataTable = Nothing, log As DataTable = Nothing
         OptionTests.RunClean("GJZ", Function(f)
                                          Select Case If(DialogWatcher.IsMessageBox(f), DialogWatcher.MessageText(f), f.GetType().Name)
@@ -208,8 +206,17 @@ Public Class ImportTests
                                          End Select
                                          Return False
                                      End Function)
-        ' One row a file in the grid, in its columns, with its result; one line a file in the log.
         Assert.NotNull(grid)
+        Return Tuple.Create(grid, log)
+    End Function
+
+    <Fact>
+    Public Sub GJZ_ListsEachFileOfTheOutsideTableWithItsResult_AndItsLogKeepsALineEach()
+        Dim a = Guid.NewGuid().ToString().ToUpper, bad = "roto" & a & ".xml"
+        Dim run = ImportThroughGJZ({Tuple.Create(a & ".xml", IO.File.ReadAllText(WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Externos" & a), a, "21"))),
+                                    Tuple.Create(bad, "<cfdi:Comprobante esto no es xml")})
+        Dim grid = run.Item1, log = run.Item2
+        ' One row a file in the grid, in its columns, with its result; one line a file in the log.
         Assert.Equal(2, grid.Rows.Count)
         Dim good = grid.Select("FileName = '" & a & ".xml'").Single()
         Assert.Equal({"Importado ok", "BBB010101BBB"}, {good("ResultMessage").ToString(), good("RFCEmpresa").ToString()})
@@ -217,6 +224,16 @@ Public Class ImportTests
         Assert.NotEqual("Importado ok", grid.Select("FileName = '" & bad & "'").Single()("ResultMessage"))
         Assert.NotNull(log)
         Assert.Equal({"IMPORTADO", "ERROR"}, {a & ".xml", bad}.Select(Function(n) log.Select("Archivo = '" & n & "'").Single()("Status").ToString()).ToArray())
+    End Sub
+
+    ''' <summary>A payroll receipt through GJZ keeps its payroll fields in gMaestra as GAB and GJM keep them, and is listed under the company, its issuer.</summary>
+    <Fact>
+    Public Sub GJZ_StoresAPayrollReceiptsPayrollFields_AndListsItUnderTheCompany()
+        Dim a = Guid.NewGuid().ToString().ToUpper
+        Dim grid = ImportThroughGJZ({Tuple.Create(a & ".xml", IO.File.ReadAllText(WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Externos" & a), a, "TUNO800101AB1")))}).Item1
+        Assert.Equal({"Importado ok", "BBB010101BBB"}, {grid.Rows(0)("ResultMessage").ToString(), grid.Rows(0)("RFCEmpresa").ToString()})
+        Dim stored = New CLS_gMaestraBAL().GetEntityObjectsByUUID(a)
+        Assert.Equal({a.Replace("-", "") & "0", "O", "04", "2026-03-15"}, {stored.ClaveNomina, stored.TipoNomina, stored.PeriodicidadPago, stored.FechaPago.ToString("yyyy-MM-dd")})
     End Sub
 
     <Fact>

@@ -47,6 +47,11 @@ Namespace BusinessLayer
                         detalle = CreategComprobanteObject(Nothing, c32, Nothing).Detalle
                         SetImpuestoISH(maestra, c32)
                     End If
+                    ' A payroll receipt of a 3.3 or 4.0 file keeps its Nomina 1.2's type, periodicity and pay date, under the key ImportCore's loader gives its first receipt.
+                    If maestra.Origen = "Recibos de Nómina" AndAlso version = "3.3" Then
+                        Call New CLS_ReciboBAL With {.ConnectionString = ConnectionString}.FillgMaestraObjectWithRecibo12(maestra, FileName)
+                        maestra.ClaveNomina = maestra.uuid.Replace("-", "") & "0"
+                    End If
                     Id = maestraBal.Save(maestra, FileName)
                     Dim comprobante = CreategComprobanteObject(row, Id, version, ConnectionString)
                     comprobante.Detalle = detalle
@@ -168,7 +173,7 @@ Namespace BusinessLayer
                     Call New CLS_gMaestraBAL With {.ConnectionString = ConnectionString}.UpdateStatusAndFhaCancel(id, True, Now)
                 End If
                 If message = "" OrElse yaExiste Then ListXMLImport.Add(kv.Key.Name) Else ListXMLError.Add(kv.Key.Name)
-                Dim rfcEmpresa = If(row("Origen").ToString = "Clientes", row("RFCEmisor"), row("RFCReceptor")).ToString
+                Dim rfcEmpresa = If({"Clientes", "Recibos de Nómina"}.Contains(row("Origen").ToString), row("RFCEmisor"), row("RFCReceptor")).ToString
                 If Progreso AndAlso CallBack IsNot Nothing Then
                     grid.ImportRow(row)
                     Dim gridRow = grid.Rows(grid.Rows.Count - 1)
