@@ -98,7 +98,9 @@ Public Class ImportTests
         WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Gab" & stamp), a, "11")
         ConfigureImports(IO.Path.Combine(Environment.CurrentDirectory, "Gab" & stamp))
         OptionTests.RunClean("GAB", Function(f) False)
-        WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Gbd" & stamp), b, "11")
+        ' GBD's folder also holds invoices issued and received by the company, one after the other.
+        Dim roles = Enumerable.Range(0, 4).Select(Function(i) Tuple.Create(If(i = 0, b, Guid.NewGuid().ToString().ToUpper), i Mod 2 = 1)).ToList()
+        roles.ForEach(Sub(r) WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Gbd" & stamp), r.Item1, "11", r.Item2))
         ConfigureImports(IO.Path.Combine(Environment.CurrentDirectory, "Gbd" & stamp))
         OptionTests.RunClean("GBD", Function(f)
                                         If f.GetType().Name <> "BulkXmlImportForm" Then Return False
@@ -131,26 +133,11 @@ Public Class ImportTests
         Dim tax = Function(id As Integer) New CLS_gTrasladosBAL().GetEntityObjects(String.Format("IdComprobante={0} and Clave_Impuesto='002'", id), Nothing)
         Assert.Equal(CDec(tax(gb.ID).importe), CDec(tax(ga.ID).importe))
         Assert.Equal(tax(gb.ID).impuesto, tax(ga.ID).impuesto)
-    End Sub
-
-    ''' <summary>Invoices received and issued by the company, one after the other: each voucher header (gComprobante) keeps its own file's origin, as gMaestra does.</summary>
-    <Fact>
-    Public Sub GBD_StoresEachHeaderWithItsOwnFilesOrigin()
-        Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Origen" & Date.Now.Ticks)
-        Dim files = Enumerable.Range(0, 4).Select(Function(i) Tuple.Create(WriteCfdi(folder, Guid.NewGuid().ToString().ToUpper, CStr(40 + i), i Mod 2 = 1), i Mod 2 = 1)).ToList()
-        ConfigureImports(folder)
-        OptionTests.RunClean("GBD", Function(f)
-                                        If f.GetType().Name <> "BulkXmlImportForm" Then Return False
-                                        f.BeginInvoke(New Action(Sub()
-                                                                     Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SearchBarButtonItem").PerformClick()
-                                                                     f.Close()
-                                                                 End Sub))
-                                        Return True
-                                    End Function)
-        For Each file In files
-            Dim maestra = New CLS_gMaestraBAL().GetEntityObjectsByUUID(IO.Path.GetFileNameWithoutExtension(file.Item1))
-            Assert.Equal(If(file.Item2, "Clientes", "Proveedores"), maestra.Origen)
-            Assert.Equal(maestra.Origen, New CLS_gComprobanteBAL().GetEntityObject(maestra.ID).Origen)
+        ' Each voucher header keeps its own file's origin for the company, as gMaestra does.
+        For Each r In roles
+            Dim m = maestra.GetEntityObjectsByUUID(r.Item1)
+            Assert.Equal(If(r.Item2, "Clientes", "Proveedores"), m.Origen)
+            Assert.Equal(m.Origen, New CLS_gComprobanteBAL().GetEntityObject(m.ID).Origen)
         Next
     End Sub
 
