@@ -157,6 +157,7 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
         if (m.StartsWith("no such column: ")) return (207, "Invalid column name '" + m.Substring(16) + "'.");
         if (m.StartsWith("UNIQUE constraint failed")) return (2627, "Violation of PRIMARY KEY constraint. Cannot insert duplicate key (" + m.Substring(24).Trim(':', ' ') + ").");
         if (m.StartsWith("NOT NULL constraint failed")) return (515, "Cannot insert the value NULL into column '" + m.Substring(27).Trim() + "'; column does not allow nulls. INSERT fails.");
+        if (m.StartsWith("CHECK constraint failed: truncated ")) return (8152, "String or binary data would be truncated.");
         if (m.Contains("already exists")) return (2714, "There is already an object named " + m.Replace("table ", "").Replace(" already exists", "") + " in the database.");
         return (50000, m);
     }
@@ -936,7 +937,10 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
             }
             if (identity != null) for (int r = 0; r < rest.Count; r++) if (rest[r].Is("PRIMARY")) { rest[r] = new Tok(TK.Word, "UNIQUE"); rest.RemoveAt(r + 1); }
             bool isChar = type.Count > 0 && CharTypes.Contains(type[0].Text);
-            outDefs.Add(Sql.Quote(name.Text) + " " + tname + " " + Sql.Render(WrapDefault(Sql.Transform(rest, NewCtx()))) + (isChar ? " COLLATE NOCASE" : ""));
+            // a text of n characters refuses a longer value (trailing blanks are cut, as SQL Server does)
+            var len = isChar && type.Count == 2 && type[1].Kind == TK.Group && int.TryParse(Sql.Render(type[1].Items), out var n) ? n : 0;
+            outDefs.Add(Sql.Quote(name.Text) + " " + tname + " " + Sql.Render(WrapDefault(Sql.Transform(rest, NewCtx()))) + (isChar ? " COLLATE NOCASE" : "") +
+                (len > 0 ? " CONSTRAINT " + Sql.Quote("truncated " + name.Text) + " CHECK (length(rtrim(" + Sql.Quote(name.Text) + ", ' ')) <= " + len + ")" : ""));
         }
         return string.Join(", ", outDefs);
     }

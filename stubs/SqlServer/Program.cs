@@ -36,7 +36,7 @@
 // so that comparing it with a number works as in SQL Server. SCOPE_IDENTITY(), @@IDENTITY, IDENT_CURRENT, @@ROWCOUNT,
 // @@TRANCOUNT, @@VERSION, DB_NAME(), OBJECT_ID('x') (also 'tempdb..#x'), sys.tables/sys.objects/sys.columns/sys.views/
 // sysobjects/sys.databases, INFORMATION_SCHEMA.TABLES/COLUMNS.
-// DDL: CREATE TABLE (T-SQL types kept as declared types; IDENTITY → INTEGER PRIMARY KEY AUTOINCREMENT; text columns
+// DDL: CREATE TABLE (T-SQL types kept as declared types, a text of n characters refusing a longer value; IDENTITY → INTEGER PRIMARY KEY AUTOINCREMENT; text columns
 // compare case-insensitively as SQL Server's default collation; CLUSTERED, WITH (…), ON [PRIMARY] dropped), #temp tables
 // (per connection, dropped when the pooled connection is reset), SELECT … INTO, ALTER TABLE ADD col[, col] / DROP COLUMN
 // (ALTER COLUMN and constraints change nothing), DROP TABLE [IF EXISTS], CREATE [UNIQUE] INDEX, DROP INDEX, CREATE VIEW,

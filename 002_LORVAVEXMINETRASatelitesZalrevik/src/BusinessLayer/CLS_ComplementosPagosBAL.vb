@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects.Complementos
 
 Namespace BusinessLayer
 
-    ''' <summary>The payments complement (pago10) of the CFDI 3.3 of type P: reading it from the file and saving its books.</summary>
+    ''' <summary>The payments complement of a voucher of type P (pago10 of the CFDI 3.3, pago20 of the 4.0): reading it from the file and saving its books.</summary>
     Public Class CLS_ComplementosPagosBAL
 
         Public Property ConnectionString As String

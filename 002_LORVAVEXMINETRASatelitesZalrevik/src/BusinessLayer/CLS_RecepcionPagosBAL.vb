@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.DataLayer
 
 Namespace BusinessLayer.Complementos
 
-    ''' <summary>The payments received and made (ComplementosPagosPago book), as the views of options GJ… show them.</summary>
+    ''' <summary>The payments received and made (ComplementosPagosPago book), as the views of options GBA (suppliers) and GBB (clients) show them.</summary>
     Public Class CLS_RecepcionPagosBAL
 
         ''' <summary>

@@ -22,20 +22,20 @@ Namespace BusinessLayer
         Private Const TemplateVersion As String = "1"
 
         ''' <summary>
-        ''' The books and their fields: "Name:Type[:Length][:D]", Type T text, N number, F date; D for a detail field.
+        ''' The books and their fields: "Name:Type[:Length][:D]", Type T text (Length -1: no limit), N number, F date; D for a detail field.
         ''' </summary>
         Private Shared ReadOnly Books As New Dictionary(Of String, String()) From {
             {CLS_gMaestraDAL.m_BookName, {"uuid:T:50", "Version:T:10", "Serie:T:50", "Folio:T:50", "FechaFacturacion:F", "FechaTimbrado:F", "Anio:N", "Mes:T:20",
                 "Origen:T:50", "TipoComprobante:T:20", "RFCEmisor:T:20", "RazonSocialEmisor:T:500", "RFCReceptor:T:20", "RazonSocialReceptor:T:500",
                 "Subtotal:N", "Descuento:N", "Iva:N", "Total:N", "Moneda:T:10", "TipoDeCambio:N", "FormaDePago:T:50", "MetodoDePago:T:50",
-                "LugarExpedicion:T:50", "XML:T:4000", "IsValid:N", "Informacion:T:500", "Cancelado:N", "FechaCancelacion:F", "AcuseCancelado:T:4000",
+                "LugarExpedicion:T:50", "XML:T:-1", "IsValid:N", "Informacion:T:500", "Cancelado:N", "FechaCancelacion:F", "AcuseCancelado:T:-1",
                 "CanceladoContabilizado:N", "AgrupacionId:N", "IdPDF:N", "PolizaGenerada:N", "FechaGeneracionPoliza:F", "ClaveNomina:T:50",
-                "TipoNomina:T:10", "PeriodicidadPago:T:20", "FechaPago:F", "MontoPago:N", "Sucursal:T:100", "ISHImporte:N", "ISHPorcentaje:N",
+                "TipoNomina:T:1000", "PeriodicidadPago:T:20", "FechaPago:F", "MontoPago:N", "Sucursal:T:100", "ISHImporte:N", "ISHPorcentaje:N",
                 "EstatusSAT:T:50", "FechaIniSAT:F", "FechaUltSAT:F", "FechaCambioEstatus:F",
                 "SeConvirtioMXN:N", "Observaciones1:T:500", "Observaciones2:T:500", "Observaciones3:T:500", "Observaciones4:T:500", "Observaciones5:T:500", "Observaciones6:T:500", "Observaciones7:T:500", "Observaciones8:T:500", "Observaciones9:T:500", "Observaciones10:T:500",
                 "ExtraNumerico1:N", "ExtraNumerico2:N", "ExtraNumerico3:N", "ExtraNumerico4:N", "ExtraNumerico5:N", "ExtraNumerico6:N", "ExtraNumerico7:N", "ExtraNumerico8:N", "ExtraNumerico9:N", "ExtraNumerico10:N"}},
             {CLS_BitacoraDAL.BookName, {"IdgMaestra:N", "Evento:T:100", "FechaDeEvento:F", "FechaImportacion:F", "FileName:T:260", "FullFileName:T:1000",
-                "Origen:T:50", "XML:T:4000", "Message:T:2000", "Usuario:T:50"}},
+                "Origen:T:50", "XML:T:-1", "Message:T:2000", "Usuario:T:50"}},
             {CLS_AgrupacionesDAL.BookName, {"Nombre:T:200", "ParentId:N", "Origen:T:50", "TipoComprobante:T:20"}},
             {CLS_GeneralConfigDAL.BookName, {"ImportXmlPath:T:2000", "ImportErrorPath:T:500", "ImportProcesedPath:T:500", "CtaIvaXCobrar:T:50",
                 "CtaIvaXPagar:T:50", "TipoFecha:T:50", "MostrarImpuestos:N", "MostrarImpuestosDet:N", "MostrarImpuestosSum:N", "ImportSource:N",
@@ -54,7 +54,7 @@ Namespace BusinessLayer
                 "Subtotal:N", "Descuento:N", "Iva:N", "Total:N", "FormaDePago:T:100", "CondicionesDePago:T:500", "SelloCFD:T:1000", "SelloSAT:T:1000", "NoCertificadoSAT:T:50",
                 "EmisorRFC:T:20", "EmisorRazonSocial:T:500", "EmisorCalle:T:200", "EmisorNoExterior:T:50", "EmisorColonia:T:200", "EmisorMunicipio:T:200", "EmisorEstado:T:100", "EmisorPais:T:100", "EmisorCodigoPostal:T:10",
                 "ReceptorRFC:T:20", "ReceptorRazonSocial:T:500", "ReceptorCalle:T:200", "ReceptorNoExterior:T:50", "ReceptorColonia:T:200", "ReceptorMunicipio:T:200", "ReceptorEstado:T:100", "ReceptorPais:T:100", "ReceptorCodigoPostal:T:10",
-                "Origen:T:50", "XML:T:4000", "IsValid:N", "Informacion:T:500", "Cancelado:N", "AcuseCancelado:T:4000", "PolizaGenerada:N",
+                "Origen:T:50", "XML:T:-1", "IsValid:N", "Informacion:T:500", "Cancelado:N", "AcuseCancelado:T:-1", "PolizaGenerada:N",
                 "ClaveProdServ:T:20:D", "NoIdentificacion:T:100:D", "Cantidad:N:0:D", "ClaveUnidad:T:20:D", "Unidad:T:50:D", "Descripcion:T:1000:D",
                 "ValorUnitario:N:0:D", "Importe:N:0:D", "Descuento:N:0:D"}},
             {"ComplementosPagosPago", {"OperacionId:N", "FechaPago:T:30", "FormaDePagoP:T:10", "MonedaP:T:10", "TipoCambioP:N", "Monto:N", "NumOperacion:T:100",
@@ -75,7 +75,7 @@ Namespace BusinessLayer
             {"ValesDeDespensa", {"UUID:T:50", "version:N", "tipoOperacion:T:50", "registroPatronal:T:50", "numeroDeCuenta:T:50", "total:N",
                 "identificador:T:50:D", "fecha:F:0:D", "rfc:T:20:D", "curp:T:20:D", "nombre:T:300:D", "numSeguridadSocial:T:20:D", "importe:N:0:D"}},
             {"gRecibos", {"FHA_ALTA:F", "NUMDOCPADRE:N", "BLQPADRE:N", "CONT_ENC:N", "ClaveNomina:T:50", "ComprobanteBookId:N", "ComprobanteId:N",
-                "TipoNomina:T:10", "EmisorCurp:T:20", "Sindicalizado:T:10", "ClaveEntFed:T:10", "SubRFCLabora:T:20", "TipoOtroPago:T:10",
+                "TipoNomina:T:1000", "EmisorCurp:T:20", "Sindicalizado:T:10", "ClaveEntFed:T:10", "SubRFCLabora:T:20", "TipoOtroPago:T:10",
                 "OtroPagoClave:T:50", "Version:T:10", "Series_Folios:T:100", "ConceptoPago:T:500", "FormaPago:T:50", "CondicionesDePago:T:500",
                 "MetodoPago:T:50", "ErrorMessage:T:2000", "NoInterior:T:50", "IdOperation:N", "Folio:T:50", "TipoRegimen:T:10",
                 "TipoPercepcion_Deduccion:T:10", "TipoMovimiento:T:10", "TipoJornada:T:10", "TipoHorasExtra:T:10", "TipoContrato:T:10",

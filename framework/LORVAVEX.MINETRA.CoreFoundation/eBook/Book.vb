@@ -210,7 +210,7 @@ Namespace eBook.BusinessLayer
                 Case "FECHA" : type = "DATETIME"
                 Case "SINO" : type = "BIT"
                 Case "ARCHIVO" : type = "NVARCHAR(260)"
-                Case Else : type = String.Format("NVARCHAR({0})", If(f.Length > 0, f.Length.ToString(), "255"))
+                Case Else : type = String.Format("NVARCHAR({0})", If(f.Length > 0, f.Length.ToString(), If(f.Length < 0, "MAX", "255")))
             End Select
             Return f.FieldName & " " & type & " NULL"
         End Function
