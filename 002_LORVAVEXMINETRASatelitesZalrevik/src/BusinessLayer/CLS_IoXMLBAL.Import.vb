@@ -225,7 +225,7 @@ Namespace BusinessLayer
                 If imp IsNot Nothing Then
                     iva = imp.GetElementsByTagName("*").OfType(Of XmlElement).Where(Function(e) e.LocalName = "Traslado" AndAlso {"IVA", "002"}.Contains(Attr(e, "impuesto").ToUpper)).Sum(Function(e) Amount(Attr(e, "importe")))
                 End If
-                Dim xml = doc.OuterXml
+                Dim xml = ReadTextFile(FilePath, Nothing)
                 setv("uuid", Attr(tfd, "UUID").ToUpper) : setv("Version", version) : setv("Serie", Attr(c, "serie")) : setv("Folio", Attr(c, "folio"))
                 setv("FechaFacturacion", fecha) : setv("FechaTimbrado", fechaTimbrado) : setv("Anio", periodo.Year) : setv("Mes", MesesIo(periodo.Month - 1))
                 setv("RFCEmisor", Attr(emisor, "rfc").ToUpper) : setv("RazonSocialEmisor", Attr(emisor, "nombre"))
