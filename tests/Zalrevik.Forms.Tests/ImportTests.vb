@@ -17,7 +17,7 @@ Public Class ImportTests
     Public Sub GAB_ImportsTheConfiguredFolder_AndReportsABadFile()
         Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Emitidas" & Date.Now.Ticks)
         Dim a = Guid.NewGuid().ToString().ToUpper, b = Guid.NewGuid().ToString().ToUpper
-        WriteCfdi(folder, a, "1")
+        Dim xml = IO.File.ReadAllText(WriteCfdi(folder, a, "1"))
         WriteCfdi(folder, b, "2")
         IO.File.WriteAllText(IO.Path.Combine(folder, "roto.xml"), "<cfdi:Comprobante esto no es xml")
         ConfigureImports(folder)
@@ -31,6 +31,7 @@ Public Class ImportTests
         Dim maestra As New CLS_gMaestraBAL
         Assert.True(maestra.ExistComprobante(a.ToLower) OrElse maestra.ExistComprobante(a), String.Join(" || ", run.Seen))
         Assert.True(maestra.ExistComprobante(b.ToLower) OrElse maestra.ExistComprobante(b))
+        Assert.Equal(xml, maestra.GetEntityObjectsByUUID(a).XML)
         Assert.NotNull(grid)
         Assert.Equal(3, grid.Rows.Count)
         ' The bad file is listed with its error, not imported, and moved to the error folder; the good ones to the processed one.
@@ -239,11 +240,12 @@ Public Class ImportTests
     ''' <summary>A payroll receipt through GJZ keeps its payroll fields in gMaestra as GAB and GJM keep them, and is listed under the company, its issuer.</summary>
     <Fact>
     Public Sub GJZ_StoresAPayrollReceiptsPayrollFields_AndListsItUnderTheCompany()
-        Dim a = Guid.NewGuid().ToString().ToUpper
-        Dim grid = ImportThroughGJZ({Tuple.Create(a & ".xml", IO.File.ReadAllText(WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Externos" & a), a, "TUNO800101AB1")))}).Item1
+        Dim a = Guid.NewGuid().ToString().ToUpper, text = IO.File.ReadAllText(WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Externos" & a), a, "TUNO800101AB1"))
+        Dim grid = ImportThroughGJZ({Tuple.Create(a & ".xml", text)}).Item1
         Assert.Equal({"Importado ok", "BBB010101BBB"}, {grid.Rows(0)("ResultMessage").ToString(), grid.Rows(0)("RFCEmpresa").ToString()})
         Dim stored = New CLS_gMaestraBAL().GetEntityObjectsByUUID(a)
         Assert.Equal({a.Replace("-", "") & "0", "O", "04", "2026-03-15"}, {stored.ClaveNomina, stored.TipoNomina, stored.PeriodicidadPago, stored.FechaPago.ToString("yyyy-MM-dd")})
+        Assert.Equal(text, stored.XML)
     End Sub
 
     <Fact>

@@ -44,6 +44,7 @@ Public Class PayrollImportTests
         Assert.Equal("04", maestra.PeriodicidadPago)
         Assert.Equal(#3/15/2026#, maestra.FechaPago)
         Assert.NotEmpty(maestra.TipoNomina)
+        Assert.Equal(IO.File.ReadAllText(file), maestra.XML)
         Dim recibos = New CLS_BookDataset("gRecibos", "ClaveNomina = '" & maestra.ClaveNomina & "'").HeaderTable.Rows.Cast(Of DataRow)
         Assert.Equal({"D", "D", "P"}, recibos.Select(Function(r) r("TipoMovimiento").ToString()).OrderBy(Function(t) t))
         Assert.All(recibos, Sub(r) Assert.Equal(New CLS_gComprobanteBAL().GetEntityObject(maestra.ID).Id, CInt(r("ComprobanteId"))))

@@ -205,18 +205,36 @@ Friend Module ImportSupport
         Return info
     End Function
 
+    ''' <summary>The issuer's certificate and seal of a stamped CFDI, of their real size (a certificate of 1,400 bytes, a seal of 256) in base64.</summary>
+    Private Function Sealed() As String
+        Return "NoCertificado=""30001000000400002434"" Certificado=""" & Base64(1400) & """ Sello=""" & Base64(256) & """"
+    End Function
+
+    ''' <summary>The stamp's seals and the SAT's certificate number, of their real size.</summary>
+    Private Function Stamped() As String
+        Return "SelloCFD=""" & Base64(256) & """ NoCertificadoSAT=""20001000000300022323"" SelloSAT=""" & Base64(256) & """"
+    End Function
+
+    Private ReadOnly Bytes As New Random(32)
+
+    Private Function Base64(ByVal Length As Integer) As String
+        Dim b(Length - 1) As Byte
+        Bytes.NextBytes(b)
+        Return Convert.ToBase64String(b)
+    End Function
+
     ''' <summary>A CFDI 3.3 invoice (1,000 + 160 VAT, from AAA010101AAA to the company BBB010101BBB, or the other way round when Issued) written into Folder.</summary>
     Public Function WriteCfdi(ByVal Folder As String, ByVal Uuid As String, Optional ByVal Folio As String = "101", Optional ByVal Issued As Boolean = False) As String
         Dim xml As String =
             "<?xml version=""1.0"" encoding=""utf-8""?>" &
             "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" " &
             "Version=""3.3"" Serie=""A"" Folio=""" & Folio & """ Fecha=""2026-03-15T10:00:00"" SubTotal=""1000.00"" Moneda=""MXN"" Total=""1160.00"" " &
-            "TipoDeComprobante=""I"" MetodoPago=""PUE"" FormaPago=""03"" LugarExpedicion=""64000"">" &
+            "TipoDeComprobante=""I"" MetodoPago=""PUE"" FormaPago=""03"" LugarExpedicion=""64000"" " & Sealed() & ">" &
             "<cfdi:Emisor Rfc=""" & If(Issued, "BBB010101BBB", "AAA010101AAA") & """ Nombre=""Proveedor Uno"" RegimenFiscal=""601""/>" &
             "<cfdi:Receptor Rfc=""" & If(Issued, "AAA010101AAA", "BBB010101BBB") & """ Nombre=""Empresa Receptora"" UsoCFDI=""G03""/>" &
             "<cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""01010101"" Cantidad=""2"" ClaveUnidad=""H87"" Descripcion=""Pieza"" ValorUnitario=""500"" Importe=""1000""/></cfdi:Conceptos>" &
             "<cfdi:Impuestos TotalImpuestosTrasladados=""160""><cfdi:Traslados><cfdi:Traslado Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""160""/></cfdi:Traslados></cfdi:Impuestos>" &
-            "<cfdi:Complemento><tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & Uuid & """ FechaTimbrado=""2026-03-15T10:05:00""/></cfdi:Complemento>" &
+            "<cfdi:Complemento><tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & Uuid & """ FechaTimbrado=""2026-03-15T10:05:00"" " & Stamped() & "/></cfdi:Complemento>" &
             "</cfdi:Comprobante>"
         IO.Directory.CreateDirectory(Folder)
         Dim path As String = IO.Path.Combine(Folder, Uuid & ".xml")
@@ -229,7 +247,7 @@ Friend Module ImportSupport
         Dim xml As String =
             "<?xml version=""1.0"" encoding=""utf-8""?><cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" " &
             "xmlns:nomina12=""http://www.sat.gob.mx/nomina12"" Version=""3.3"" Serie=""N"" Folio=""1"" Fecha=""2026-03-15T10:00:00"" SubTotal=""9000.00"" Descuento=""1500.00"" Moneda=""MXN"" Total=""7500.00"" " &
-            "TipoDeComprobante=""N"" MetodoPago=""PUE"" FormaPago=""99"" LugarExpedicion=""64000""><cfdi:Emisor Rfc=""BBB010101BBB"" Nombre=""Empresa Receptora"" RegimenFiscal=""601""/>" &
+            "TipoDeComprobante=""N"" MetodoPago=""PUE"" FormaPago=""99"" LugarExpedicion=""64000"" " & Sealed() & "><cfdi:Emisor Rfc=""BBB010101BBB"" Nombre=""Empresa Receptora"" RegimenFiscal=""601""/>" &
             "<cfdi:Receptor Rfc=""" & Rfc & """ Nombre=""Trabajador Uno"" UsoCFDI=""P01""/><cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""84111505"" Cantidad=""1"" ClaveUnidad=""ACT"" " &
             "Descripcion=""Pago de nómina"" ValorUnitario=""9000"" Importe=""9000"" Descuento=""1500""/></cfdi:Conceptos><cfdi:Complemento><nomina12:Nomina Version=""1.2"" TipoNomina=""O"" FechaPago=""2026-03-15"" " &
             "FechaInicialPago=""2026-03-01"" FechaFinalPago=""2026-03-15"" NumDiasPagados=""15"" TotalPercepciones=""9000"" TotalDeducciones=""1500""><nomina12:Receptor Curp=""XEXX010101HNEXXXA4"" " &
@@ -237,7 +255,7 @@ Friend Module ImportSupport
             "<nomina12:Percepciones TotalSueldos=""9000"" TotalGravado=""9000"" TotalExento=""0""><nomina12:Percepcion TipoPercepcion=""001"" Clave=""P001"" Concepto=""Sueldo"" ImporteGravado=""9000"" ImporteExento=""0""/></nomina12:Percepciones>" &
             "<nomina12:Deducciones TotalOtrasDeducciones=""500"" TotalImpuestosRetenidos=""1000""><nomina12:Deduccion TipoDeduccion=""002"" Clave=""D002"" Concepto=""ISR"" Importe=""1000""/>" &
             "<nomina12:Deduccion TipoDeduccion=""001"" Clave=""D001"" Concepto=""IMSS"" Importe=""500""/></nomina12:Deducciones></nomina12:Nomina><tfd:TimbreFiscalDigital Version=""1.1"" " &
-            "UUID=""" & Uuid & """ FechaTimbrado=""2026-03-15T10:05:00""/></cfdi:Complemento></cfdi:Comprobante>"
+            "UUID=""" & Uuid & """ FechaTimbrado=""2026-03-15T10:05:00"" " & Stamped() & "/></cfdi:Complemento></cfdi:Comprobante>"
         IO.Directory.CreateDirectory(Folder)
         Dim path As String = IO.Path.Combine(Folder, Uuid & ".xml")
         IO.File.WriteAllText(path, xml)
