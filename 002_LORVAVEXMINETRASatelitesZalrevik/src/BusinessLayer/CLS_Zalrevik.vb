@@ -51,7 +51,7 @@ Namespace BusinessLayer
             {CLS_gConfiguracionWS_DAL.BookName, {"URL:T:500", "UserName:T:100", "Password:T:100", "wsSing:T:200", "wsOption:T:200"}},
             {DataLayer.DIOT.CLS_CuentasTerceros_DAL.BookName, {"NumeroCuenta:T:50", "Origen:T:50"}},
             {CLS_gComprobanteDAL.BookName, {"IdgMaestra:N", "UUID:T:50", "Serie:T:50", "Folio:T:50", "InvoiceDate:F", "FechaFacturacion:F", "FechaTimbrado:F",
-                "Subtotal:N", "Descuento:N", "Iva:N", "Total:N", "FormaDePago:T:100", "CondicionesDePago:T:500", "SelloCFD:T:1000", "SelloSAT:T:1000", "NoCertificadoSAT:T:50",
+                "Subtotal:N", "Descuento:N", "Iva:N", "Total:N", "FormaDePago:T:100", "CondicionesDePago:T:1000", "SelloCFD:T:1000", "SelloSAT:T:1000", "NoCertificadoSAT:T:50",
                 "EmisorRFC:T:20", "EmisorRazonSocial:T:500", "EmisorCalle:T:200", "EmisorNoExterior:T:50", "EmisorColonia:T:200", "EmisorMunicipio:T:200", "EmisorEstado:T:100", "EmisorPais:T:100", "EmisorCodigoPostal:T:10",
                 "ReceptorRFC:T:20", "ReceptorRazonSocial:T:500", "ReceptorCalle:T:200", "ReceptorNoExterior:T:50", "ReceptorColonia:T:200", "ReceptorMunicipio:T:200", "ReceptorEstado:T:100", "ReceptorPais:T:100", "ReceptorCodigoPostal:T:10",
                 "Origen:T:50", "XML:T:-1", "IsValid:N", "Informacion:T:500", "Cancelado:N", "AcuseCancelado:T:-1", "PolizaGenerada:N",
