@@ -134,11 +134,11 @@ Public Class ImportTests
         Dim tax = Function(id As Integer) New CLS_gTrasladosBAL().GetEntityObjects(String.Format("IdComprobante={0} and Clave_Impuesto='002'", id), Nothing)
         Assert.Equal(CDec(tax(gb.ID).importe), CDec(tax(ga.ID).importe))
         Assert.Equal(tax(gb.ID).impuesto, tax(ga.ID).impuesto)
-        ' Each voucher header keeps its own file's origin for the company, as gMaestra does.
+        ' Each voucher header keeps its own file's origin for the company and the file's text, as gMaestra does.
         For Each r In roles
-            Dim m = maestra.GetEntityObjectsByUUID(r.Item1)
+            Dim m = maestra.GetEntityObjectsByUUID(r.Item1), c = New CLS_gComprobanteBAL().GetEntityObject(m.ID)
             Assert.Equal(If(r.Item2, "Clientes", "Proveedores"), m.Origen)
-            Assert.Equal(m.Origen, New CLS_gComprobanteBAL().GetEntityObject(m.ID).Origen)
+            Assert.Equal({m.Origen, m.XML}, {c.Origen, c.XML})
         Next
     End Sub
 

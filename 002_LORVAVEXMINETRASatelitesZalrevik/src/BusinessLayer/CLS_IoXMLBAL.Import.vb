@@ -129,7 +129,7 @@ Namespace BusinessLayer
             Return FillFromFile(Info, FullFileName)
         End Function
 
-        ''' <summary>The header fields of the voucher (issuer, receiver, seals, stamp) and its origin for the company read from its file, keeping its detail; its VAT from the file's transferred taxes.</summary>
+        ''' <summary>The header fields of the voucher (issuer, receiver, seals, stamp), its text and its origin for the company read from its file, keeping its detail; its VAT from the file's transferred taxes.</summary>
         Private Shared Function FillFromFile(ByVal Info As CLS_gComprobanteInfo, ByVal FullFileName As String) As CLS_gComprobanteInfo
             If String.IsNullOrEmpty(FullFileName) OrElse Not IO.File.Exists(FullFileName) Then Return Info
             Dim t As New DataTable
@@ -137,7 +137,7 @@ Namespace BusinessLayer
             Dim doc = LoadXml(FullFileName)
             Dim imp = doc.DocumentElement.ChildNodes.OfType(Of XmlElement).FirstOrDefault(Function(e) e.LocalName = "Impuestos")
             Dim iva As Double = If(imp Is Nothing, 0, imp.GetElementsByTagName("*").OfType(Of XmlElement).Where(Function(e) e.LocalName = "Traslado" AndAlso {"IVA", "002"}.Contains(Attr(e, "impuesto").ToUpper)).Sum(Function(e) Amount(Attr(e, "importe"))))
-            t.Rows.Add(doc.OuterXml, Attr(Timbre(doc), "UUID"), iva)
+            t.Rows.Add(IO.File.ReadAllText(FullFileName), Attr(Timbre(doc), "UUID"), iva)
             Dim full = CreategComprobanteObject(t.Rows(0), Info.IdgMaestra, Attr(doc.DocumentElement, "version"))
             full.Id = Info.Id
             full.Detalle = Info.Detalle
