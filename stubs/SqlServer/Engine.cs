@@ -937,7 +937,7 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
             }
             if (identity != null) for (int r = 0; r < rest.Count; r++) if (rest[r].Is("PRIMARY")) { rest[r] = new Tok(TK.Word, "UNIQUE"); rest.RemoveAt(r + 1); }
             bool isChar = type.Count > 0 && CharTypes.Contains(type[0].Text);
-            // a text of n characters refuses a longer value (trailing blanks are cut, as SQL Server does)
+            // a text of n characters refuses a longer value; blanks at its end do not count (SQL Server cuts them without an error)
             var len = isChar && type.Count == 2 && type[1].Kind == TK.Group && int.TryParse(Sql.Render(type[1].Items), out var n) ? n : 0;
             outDefs.Add(Sql.Quote(name.Text) + " " + tname + " " + Sql.Render(WrapDefault(Sql.Transform(rest, NewCtx()))) + (isChar ? " COLLATE NOCASE" : "") +
                 (len > 0 ? " CONSTRAINT " + Sql.Quote("truncated " + name.Text) + " CHECK (length(rtrim(" + Sql.Quote(name.Text) + ", ' ')) <= " + len + ")" : ""));
