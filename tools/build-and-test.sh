@@ -11,11 +11,13 @@ trap cleanup EXIT
 
 dotnet build stubs/SqlServer/SqlServerStandIn.csproj -c Release -nologo -v q
 dotnet build stubs/Services/Services.csproj -c Release -nologo -v q
-if [ -z "$DISPLAY" ]; then
-  n=97; while [ -e /tmp/.X$n-lock ]; do n=$((n+1)); done
-  export DISPLAY=:$n
-  Xvfb $DISPLAY -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 & pids+=($!)
-  sleep 1
+d=${DISPLAY#*:}
+if [ -z "$DISPLAY" ] || [ ! -S /tmp/.X11-unix/X${d%.*} ]; then
+  XLOG=$(mktemp)
+  Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>"$XLOG.display" >"$XLOG" 2>&1 & pids+=($!)
+  for i in $(seq 1 60); do [ -s "$XLOG.display" ] && break; sleep 0.5; done
+  [ -s "$XLOG.display" ] || { echo "Xvfb did not start:"; cat "$XLOG"; exit 1; }
+  export DISPLAY=:$(cat "$XLOG.display")
 fi
 if [ -z "$ZALREVIK_TEST_SQL" ]; then
   DATA=$(mktemp -d)
