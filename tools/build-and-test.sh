@@ -11,8 +11,7 @@ trap cleanup EXIT
 
 dotnet build stubs/SqlServer/SqlServerStandIn.csproj -c Release -nologo -v q
 dotnet build stubs/Services/Services.csproj -c Release -nologo -v q
-d=${DISPLAY#*:}
-if [ -z "$DISPLAY" ] || [ ! -S /tmp/.X11-unix/X${d%.*} ]; then
+if ! xdpyinfo >/dev/null 2>&1; then
   XLOG=$(mktemp)
   Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>"$XLOG.display" >"$XLOG" 2>&1 & pids+=($!)
   for i in $(seq 1 60); do [ -s "$XLOG.display" ] && break; sleep 0.5; done
