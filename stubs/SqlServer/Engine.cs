@@ -1233,9 +1233,11 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
             }
             if (ownTx) local.Commit();
         }
-        catch
+        catch (Exception e)
         {
             if (ownTx) local?.Rollback();
+            if (MapError(e).Item1 == 8152)
+                throw new SqlError(4815, "Received an invalid column length from the bcp client for colid " + (names.FindIndex(x => e.Message.Contains("truncated " + x + "'", StringComparison.OrdinalIgnoreCase)) + 1) + ".");
             throw;
         }
         finally { ins?.Dispose(); local?.Dispose(); bulkTable = null; }
