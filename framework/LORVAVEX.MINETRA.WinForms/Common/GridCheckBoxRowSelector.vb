@@ -8,12 +8,15 @@ Namespace Common
     Public Class GridCheckBoxRowSelector
 
         Protected ReadOnly m_View As GridView
+        ''' <summary>The checked rows, in grid order, as the last check or uncheck left them: a row removed from the grid stays here until the selection changes.</summary>
+        Private m_Rows As Object() = {}
 
         Public Sub New(ByVal View As GridView)
             m_View = View
             m_View.OptionsSelection.MultiSelect = True
             m_View.OptionsSelection.MultiSelectMode = GridMultiSelectMode.CheckBoxRowSelect
             m_View.ClearSelection()
+            AddHandler m_View.SelectionChanged, Sub() m_Rows = SelectedHandles().Select(Function(h) m_View.GetRow(h)).ToArray()
         End Sub
 
         ''' <summary>Row handles of the checked data rows (group rows are left out), in grid order.</summary>
@@ -39,9 +42,9 @@ Namespace Common
             Return SelectedHandles()(index)
         End Function
 
-        ''' <summary>The data-source object (DataRowView, entity …) of the index-th checked row.</summary>
+        ''' <summary>The data-source object (DataRowView, entity …) of the index-th checked row, also after rows checked before it left the grid.</summary>
         Public Function GetSelectedRow(ByVal index As Integer) As Object
-            Return m_View.GetRow(GetSelectedHandler(index))
+            Return m_Rows(index)
         End Function
 
         Public Sub ClearSelection()
