@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
 Imports Xunit
 
-''' <summary>The configuration the import screens need: the company (GAC) and the outside servers (GBI/GBK).</summary>
+''' <summary>The configuration the import screens need: the company (GAC), the outside servers (GBI/GBK) and the virtual book's mappings (GIWT).</summary>
 Public Class CatalogueConfigScreensTests
 
     <Fact>
@@ -63,6 +63,30 @@ Public Class CatalogueConfigScreensTests
         Dim gbl = OptionTests.RunClean("GBL", Parameters:={"0", "0"})
         Assert.True(gbl.Saw("XmlImportForm"), String.Join(" || ", gbl.Seen))
         Assert.False(gbl.Saw("No es posible continuar"), String.Join(" || ", gbl.Seen))
+    End Sub
+
+    <Fact>
+    Public Sub GIWT_Remover_RemovesEveryCheckedMapping()
+        StartProgram("FormsTests")
+        Dim left As String() = Nothing
+        OptionTests.RunClean("GIWT", Function(f)
+                                         If f.GetType().Name <> "ImportConfigEditForm" Then Return False
+                                         Dim fields = Field(Of DataTable)(f, "dtFields")
+                                         For Each name In {"UUID", "RFC", "FOLIO", "SERIE"}
+                                             fields.Rows.Add(0, name, "C" & name)
+                                         Next
+                                         ' The first and the third are checked.
+                                         Dim view = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "GridViewFields")
+                                         view.SelectRow(0)
+                                         view.SelectRow(2)
+                                         f.BeginInvoke(New Action(Sub()
+                                                                      Field(Of DevExpress.XtraEditors.SimpleButton)(f, "SimpleButtonRemover").PerformClick()
+                                                                      left = fields.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Destination_Field"))).ToArray()
+                                                                      f.Close()
+                                                                  End Sub))
+                                         Return True
+                                     End Function)
+        Assert.Equal({"RFC", "SERIE"}, left)
     End Sub
 
 End Class
