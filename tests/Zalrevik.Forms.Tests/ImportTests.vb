@@ -167,7 +167,7 @@ Public Class ImportTests
                                         Return True
                                     End Function)
         Assert.NotNull(listed)
-        Assert.Equal("Almacen", listed("Departamento"))
+        Assert.Equal(Departamento, listed("Departamento"))
         Assert.Contains("Trabajador Uno", shown)
         Dim kept As Object = Nothing
         OptionTests.RunClean("GAP", Function(f)

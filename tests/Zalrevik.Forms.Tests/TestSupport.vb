@@ -242,7 +242,10 @@ Friend Module ImportSupport
         Return path
     End Function
 
-    ''' <summary>A CFDI 3.3 Nómina 1.2 receipt (9,000 of salary less 1,000 ISR and 500 IMSS) of the company BBB010101BBB to the worker Rfc ("Trabajador Uno", department Almacen), written into Folder.</summary>
+    ''' <summary>The department of WritePayroll's worker: longer than 50 characters, as a receipt's department may be (up to 100).</summary>
+    Public Const Departamento As String = "GERENCIA DE MANTENIMIENTO INDUSTRIAL Y SERVICIOS GENERALES DE PLANTA EL SALTO"
+
+    ''' <summary>A CFDI 3.3 Nómina 1.2 receipt (9,000 of salary less 1,000 ISR and 500 IMSS) of the company BBB010101BBB to the worker Rfc ("Trabajador Uno", department Departamento), written into Folder.</summary>
     Public Function WritePayroll(ByVal Folder As String, ByVal Uuid As String, ByVal Rfc As String) As String
         Dim xml As String =
             "<?xml version=""1.0"" encoding=""utf-8""?><cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" " &
@@ -251,7 +254,7 @@ Friend Module ImportSupport
             "<cfdi:Receptor Rfc=""" & Rfc & """ Nombre=""Trabajador Uno"" UsoCFDI=""P01""/><cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""84111505"" Cantidad=""1"" ClaveUnidad=""ACT"" " &
             "Descripcion=""Pago de nómina"" ValorUnitario=""9000"" Importe=""9000"" Descuento=""1500""/></cfdi:Conceptos><cfdi:Complemento><nomina12:Nomina Version=""1.2"" TipoNomina=""O"" FechaPago=""2026-03-15"" " &
             "FechaInicialPago=""2026-03-01"" FechaFinalPago=""2026-03-15"" NumDiasPagados=""15"" TotalPercepciones=""9000"" TotalDeducciones=""1500""><nomina12:Receptor Curp=""XEXX010101HNEXXXA4"" " &
-            "TipoContrato=""01"" TipoRegimen=""02"" NumEmpleado=""" & Rfc & """ Departamento=""Almacen"" PeriodicidadPago=""04"" ClaveEntFed=""NLE""/>" &
+            "TipoContrato=""01"" TipoRegimen=""02"" NumEmpleado=""" & Rfc & """ Departamento=""" & Departamento & """ PeriodicidadPago=""04"" ClaveEntFed=""NLE""/>" &
             "<nomina12:Percepciones TotalSueldos=""9000"" TotalGravado=""9000"" TotalExento=""0""><nomina12:Percepcion TipoPercepcion=""001"" Clave=""P001"" Concepto=""Sueldo"" ImporteGravado=""9000"" ImporteExento=""0""/></nomina12:Percepciones>" &
             "<nomina12:Deducciones TotalOtrasDeducciones=""500"" TotalImpuestosRetenidos=""1000""><nomina12:Deduccion TipoDeduccion=""002"" Clave=""D002"" Concepto=""ISR"" Importe=""1000""/>" &
             "<nomina12:Deduccion TipoDeduccion=""001"" Clave=""D001"" Concepto=""IMSS"" Importe=""500""/></nomina12:Deducciones></nomina12:Nomina><tfd:TimbreFiscalDigital Version=""1.1"" " &
