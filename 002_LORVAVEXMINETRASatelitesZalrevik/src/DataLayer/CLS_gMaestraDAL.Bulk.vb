@@ -290,7 +290,7 @@ Namespace DataLayer
                     Next
                     For Each kv In tables
                         Dim t = kv.Key.DataContent
-                        Dim cols = t.Columns.Cast(Of DataColumn).ToList()
+                        Dim cols = t.Columns.Cast(Of DataColumn).Where(Function(c) Not c.ColumnName.Equals("idDet", StringComparison.OrdinalIgnoreCase)).ToList()
                         Dim sql = String.Format("INSERT INTO {0} ({1}) VALUES ({2})", kv.Value, String.Join(",", cols.Select(Function(c) "[" & c.ColumnName & "]")),
                                                 String.Join(",", cols.Select(Function(c, i) "@p" & i)))
                         For Each r As DataRow In t.Rows

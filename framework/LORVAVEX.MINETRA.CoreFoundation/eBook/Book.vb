@@ -191,7 +191,7 @@ Namespace eBook.BusinessLayer
             Dim header = Template.Fields.Where(Function(x) x.SectionType <> "D").ToList()
             DB.NonQuery(ConnectionString, CreateTableSql(Book.TableName, "CVE_ENC INT IDENTITY(1,1) NOT NULL PRIMARY KEY, NUM_DOC INT NULL" & String.Concat(RecordColumns.Where(
                 Function(c) Not header.Any(Function(f) c.StartsWith(f.FieldName & " ", StringComparison.OrdinalIgnoreCase))).Select(Function(c) ", " & c)), header))
-            If hasDetail Then DB.NonQuery(ConnectionString, CreateTableSql(Book.DetailTableName, "NUM_DOC INT NOT NULL, NUM_REN INT NOT NULL", Template.Fields.Where(Function(x) x.SectionType = "D")))
+            If hasDetail Then DB.NonQuery(ConnectionString, CreateTableSql(Book.DetailTableName, "idDet INT IDENTITY(1,1) NOT NULL, NUM_DOC INT NOT NULL, NUM_REN INT NOT NULL", Template.Fields.Where(Function(x) x.SectionType = "D")))
             Return 1
         End Function
 
