@@ -258,4 +258,47 @@ Public Class ImportTests
         Assert.False(run.Saw("Proceso Finalizado Correctamente"))
     End Sub
 
+    <Fact>
+    Public Sub GIWU_Modificar_AMappingRemoved_SavesTheOthers()
+        ConfigureImports()
+        Dim bal As New CLS_gConf_ImportVirtualBAL
+        Dim conf As New CLS_gConf_ImportVirtualInfo With {.Destination_Book = "gMaestra", .Origin_Book = "EVIRTUALCOMPROBANTES", .Procedure_Name = "Externa " & Date.Now.Ticks}
+        For Each name In {"UUID", "FechaTimbrado", "FechaFacturacion", "Total"}
+            conf.Detalle.Add(New CLS_gConf_ImportVirtualDETInfo With {.Origin_Field = name, .Destination_Field = name})
+        Next
+        Dim id = bal.Save(conf)
+        ' Once the list has loaded (on activation), it selects the configuration and modifies it; the edit screen checks the Total row, removes it and saves.
+        Dim run = OptionTests.RunClean("GIWU", Function(f)
+                                                    Dim ready As Func(Of Boolean) = Function() True, click As Action
+                                                    Select Case f.GetType().Name
+                                                        Case "ImportVirtualBookConfigForm"
+                                                            Dim list = Field(Of ListView)(f, "lsvVirtualBooks")
+                                                            ready = Function() Field(Of Boolean)(f, "bEnableEvents") AndAlso list.Items.Count > 0
+                                                            click = Sub()
+                                                                        list.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = id.ToString()).Selected = True
+                                                                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemModificar").PerformClick()
+                                                                    End Sub
+                                                        Case "ImportConfigEditForm"
+                                                            Dim view = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "GridViewFields")
+                                                            view.SelectRow(Enumerable.Range(0, view.DataRowCount).Single(Function(h) view.GetRowCellValue(h, "Destination_Field").ToString() = "Total"))
+                                                            click = Sub()
+                                                                        Field(Of DevExpress.XtraEditors.SimpleButton)(f, "SimpleButtonRemover").PerformClick()
+                                                                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemGuardar").PerformClick()
+                                                                    End Sub
+                                                        Case Else
+                                                            Return False
+                                                    End Select
+                                                    Dim wait As New Timer With {.Interval = 100, .Enabled = True}
+                                                    AddHandler wait.Tick, Sub()
+                                                                              If Not ready() Then Return
+                                                                              wait.Dispose()
+                                                                              click()
+                                                                              f.Close()
+                                                                          End Sub
+                                                    Return True
+                                                End Function)
+        Assert.True(run.Saw("Datos Guardados."), String.Join(" || ", run.Seen))
+        Assert.Equal({"UUID", "FechaTimbrado", "FechaFacturacion"}, bal.GetEntityObject(id).Detalle.Select(Function(d) d.Destination_Field).ToArray())
+    End Sub
+
 End Class
