@@ -108,7 +108,6 @@ namespace ImportCore.Loader
                         dtUUIDsExistentes.Rows.Add(uuid);
                     }
                     var dataSetXml = new DataSet();
-                    using (var sr = new StringReader(xml)) dataSetXml.ReadXml(sr);
                     var version = root.GetAttribute("Version");
                     int before = data.Tables["gMaestra"].Rows.Count;
                     rowsAtStart = data.Tables.Cast<DataTable>().ToDictionary(t => t.TableName, t => t.Rows.Count);
