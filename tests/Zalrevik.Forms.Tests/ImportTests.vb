@@ -142,6 +142,23 @@ Public Class ImportTests
         Next
     End Sub
 
+    ''' <summary>An invoice with the food-voucher complement (its own Conceptos/Concepto) through GAB is stored as any other: gMaestra, gComprobante and its concept line.</summary>
+    <Fact>
+    Public Sub GAB_StoresAnInvoiceWithTheFoodVoucherComplement()
+        Dim a = Guid.NewGuid().ToString().ToUpper, path = WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Vales" & a), a, "31")
+        IO.File.WriteAllText(path, IO.File.ReadAllText(path).Replace("<cfdi:Complemento>", "<cfdi:Complemento><valesdedespensa:ValesDeDespensa xmlns:valesdedespensa=""http://www.sat.gob.mx/valesdedespensa"" " &
+            "version=""1.0"" tipoOperacion=""monedero electrónico"" numeroDeCuenta=""0123456789"" total=""1000.00""><valesdedespensa:Conceptos><valesdedespensa:Concepto identificador=""1"" " &
+            "fecha=""2026-03-10T09:00:00"" rfc=""TUNO800101AB1"" curp=""XEXX010101HNEXXXA4"" nombre=""Trabajador Uno"" importe=""1000.00""/></valesdedespensa:Conceptos></valesdedespensa:ValesDeDespensa>"))
+        ConfigureImports(IO.Path.GetDirectoryName(path))
+        OptionTests.RunClean("GAB", Function(f) False)
+        Dim m = New CLS_gMaestraBAL().GetEntityObjectsByUUID(a)
+        Assert.NotNull(m)
+        Dim c = New CLS_gComprobanteBAL().GetEntityObject(m.ID)
+        Dim lines = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable("SELECT Descripcion, Importe FROM " & New LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer.CLS_MAESTRA().GetDetailTableName("gComprobante") &
+            " WHERE NUM_DOC = @n", LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString, New SqlClient.SqlParameter("@n", c.Id))
+        Assert.Equal({"Pieza", "1000"}, {lines.Rows.Cast(Of DataRow).Single()(0).ToString(), CDec(lines.Rows(0)(1)).ToString("0")})
+    End Sub
+
     ''' <summary>GAR fills the workers from a payroll receipt GAB imported; GAP lists the worker, keeps an edit, and its account joins the chart (GJP).</summary>
     <Fact>
     Public Sub GAR_FillsTheWorker_GAP_ListsIt_AndKeepsAnEdit()
