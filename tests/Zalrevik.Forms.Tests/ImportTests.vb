@@ -195,6 +195,26 @@ Public Class ImportTests
         Assert.Single(New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.DIOT.CLS_DIOT_BAL().getCatalogoCuentas("").Select("Cuenta = '" & cuenta & "'"))
     End Sub
 
+    ''' <summary>With "Trabajadores" ticked, GAB writes a payroll receipt's worker with the fields GIM writes for the same receipt.</summary>
+    <Fact>
+    Public Sub GAB_WritesAReceiptsWorker_AsGIMWritesIt()
+        Dim rfcs = {"GAB", "GIM"}.ToDictionary(Function(c) c, Function(c) "T" & Guid.NewGuid().ToString("N").Substring(0, 12).ToUpper)
+        For Each code In rfcs.Keys
+            Dim folder = IO.Path.Combine(Environment.CurrentDirectory, code & Date.Now.Ticks)
+            WritePayroll(folder, Guid.NewGuid().ToString().ToUpper, rfcs(code))
+            Dim info = ConfigureImports(folder)
+            info.AutoImportTrabajador = True
+            Call New CLS_GeneralConfigBAL().Save(info)
+            OptionTests.RunClean(code, Function(f) f.GetType().Name = "ComprobanteImportForm", If(code = "GIM", {"True"}, Nothing))
+        Next
+        Dim worker = Function(code As String) New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eEmployee", "RFC = '" & rfcs(code) & "'").HeaderTable.Rows.Cast(Of DataRow).Single()
+        Dim gab = worker("GAB"), gim = worker("GIM")
+        Assert.Equal("B5510768108", gim("RegistroPatronal"))
+        For Each c In gim.Table.Columns.Cast(Of DataColumn).Select(Function(col) col.ColumnName).Except({"NUM_DOC", "RFC", "NumEmpleado"})
+            Assert.True(Equals(gim(c), gab(c)), String.Format("{0}: GIM {1}, GAB {2}", c, gim(c), gab(c)))
+        Next
+    End Sub
+
     ''' <summary>Puts the files (name, XML) in a new outside table, set up as option GKA saves it, runs GJZ's Importar, then the screen's log (Bitacora de Importación); gives back the grid and the log.</summary>
     Private Shared Function ImportThroughGJZ(ByVal Files As Tuple(Of String, String)()) As Tuple(Of DataTable, DataTable)
         ConfigureImports()

@@ -253,8 +253,10 @@ Friend Module ImportSupport
             "TipoDeComprobante=""N"" MetodoPago=""PUE"" FormaPago=""99"" LugarExpedicion=""64000"" " & Sealed() & "><cfdi:Emisor Rfc=""BBB010101BBB"" Nombre=""Empresa Receptora"" RegimenFiscal=""601""/>" &
             "<cfdi:Receptor Rfc=""" & Rfc & """ Nombre=""Trabajador Uno"" UsoCFDI=""P01""/><cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""84111505"" Cantidad=""1"" ClaveUnidad=""ACT"" " &
             "Descripcion=""Pago de nómina"" ValorUnitario=""9000"" Importe=""9000"" Descuento=""1500""/></cfdi:Conceptos><cfdi:Complemento><nomina12:Nomina Version=""1.2"" TipoNomina=""O"" FechaPago=""2026-03-15"" " &
-            "FechaInicialPago=""2026-03-01"" FechaFinalPago=""2026-03-15"" NumDiasPagados=""15"" TotalPercepciones=""9000"" TotalDeducciones=""1500""><nomina12:Receptor Curp=""XEXX010101HNEXXXA4"" " &
-            "TipoContrato=""01"" TipoRegimen=""02"" NumEmpleado=""" & Rfc & """ Departamento=""" & Departamento & """ PeriodicidadPago=""04"" ClaveEntFed=""NLE""/>" &
+            "FechaInicialPago=""2026-03-01"" FechaFinalPago=""2026-03-15"" NumDiasPagados=""15"" TotalPercepciones=""9000"" TotalDeducciones=""1500""><nomina12:Emisor RegistroPatronal=""B5510768108""/>" &
+            "<nomina12:Receptor Curp=""XEXX010101HNEXXXA4"" NumSeguridadSocial=""12345678901"" FechaInicioRelLaboral=""2019-01-16"" Antigüedad=""P374W"" TipoContrato=""01"" " &
+            "Sindicalizado=""No"" TipoJornada=""01"" TipoRegimen=""02"" NumEmpleado=""" & Rfc & """ Departamento=""" & Departamento & """ Puesto=""Supervisor"" RiesgoPuesto=""2"" " &
+            "PeriodicidadPago=""04"" Banco=""002"" CuentaBancaria=""1234567890"" SalarioBaseCotApor=""612.35"" SalarioDiarioIntegrado=""598.4"" ClaveEntFed=""NLE""/>" &
             "<nomina12:Percepciones TotalSueldos=""9000"" TotalGravado=""9000"" TotalExento=""0""><nomina12:Percepcion TipoPercepcion=""001"" Clave=""P001"" Concepto=""Sueldo"" ImporteGravado=""9000"" ImporteExento=""0""/></nomina12:Percepciones>" &
             "<nomina12:Deducciones TotalOtrasDeducciones=""500"" TotalImpuestosRetenidos=""1000""><nomina12:Deduccion TipoDeduccion=""002"" Clave=""D002"" Concepto=""ISR"" Importe=""1000""/>" &
             "<nomina12:Deduccion TipoDeduccion=""001"" Clave=""D001"" Concepto=""IMSS"" Importe=""500""/></nomina12:Deducciones></nomina12:Nomina><tfd:TimbreFiscalDigital Version=""1.1"" " &

@@ -681,7 +681,7 @@ namespace ImportCore.Loader
 
         void Load_eClient_40(Cfd40.Comprobante c, string tipoFactura) { if (tipoFactura == TypesEnums.OrigenDatos.Facturak) AddPerson("eClient", c.Receptor?.Rfc, c.Receptor?.Nombre); }
         void Load_eSupplier_40(Cfd40.Comprobante c, string tipoFactura) { if (tipoFactura == TypesEnums.OrigenDatos.ValidaNET) AddPerson("eSupplier", c.Emisor?.Rfc, c.Emisor?.Nombre); }
-        void Load_eEmployee_40(DataSet ds, Cfd40.Comprobante c, string tipoFactura) => AddEmployee(c.Receptor, c.Complemento?.Any, tipoFactura);
+        void Load_eEmployee_40(DataSet ds, Cfd40.Comprobante c, string tipoFactura) => AddEmployee(c, c.Emisor, c.Receptor, c.Complemento?.Any, tipoFactura);
         void Load_eProduct_40(Cfd40.Comprobante c, string tipoFactura) { if (tipoFactura == TypesEnums.OrigenDatos.Facturak) AddProducts("eProduct", c.Conceptos, null); }
         void Load_eProductSupplier_40(Cfd40.Comprobante c, string tipoFactura) { if (tipoFactura == TypesEnums.OrigenDatos.ValidaNET) AddProducts("eProductSupplier", c.Conceptos, c.Emisor); }
         void Load_eEmployeeConcept_40(DataSet ds, Cfd40.Comprobante c, string tipoFactura) => AddEmployeeConcepts(c.Complemento?.Any, tipoFactura);
@@ -690,7 +690,7 @@ namespace ImportCore.Loader
         {
             if (LoaderSettings.Clients && origen == TypesEnums.OrigenDatos.Facturak) AddPerson("eClient", receptor?.Rfc, receptor?.Nombre);
             if (LoaderSettings.Suppliers && origen == TypesEnums.OrigenDatos.ValidaNET) AddPerson("eSupplier", emisor?.Rfc, emisor?.Nombre);
-            if (LoaderSettings.Employees) AddEmployee(receptor, complemento, origen);
+            if (LoaderSettings.Employees) AddEmployee(c, emisor, receptor, complemento, origen);
             if (LoaderSettings.Products && origen == TypesEnums.OrigenDatos.Facturak) AddProducts("eProduct", conceptos, null);
             if (LoaderSettings.ProductSuppliers && origen == TypesEnums.OrigenDatos.ValidaNET) AddProducts("eProductSupplier", conceptos, emisor);
             if (LoaderSettings.ProductEmployees) AddEmployeeConcepts(complemento, origen);
@@ -736,12 +736,20 @@ namespace ImportCore.Loader
             }
         }
 
-        void AddEmployee(ComprobanteReceptor receptor, XmlElement[] complemento, string origen)
+        /// <summary>A payroll receipt's worker: its payroll receiver's data, the issuer as company, payment method and employer registration (a salary not given is 0).</summary>
+        void AddEmployee(ComprobanteBase c, ComprobanteEmisor emisor, ComprobanteReceptor receptor, XmlElement[] complemento, string origen)
         {
             if (origen != TypesEnums.OrigenDatos.ReciboNET) return;
             var r = Elements(complemento, "Receptor").FirstOrDefault(e => e.NamespaceURI.Contains("nomina"));
-            AddUnique(Book("eEmployee", "RFC", "RFC", "Nombre", "Curp", "NumEmpleado", "Departamento", "Puesto"),
-                receptor?.Rfc, receptor?.Nombre, r?.GetAttribute("Curp"), r?.GetAttribute("NumEmpleado"), r?.GetAttribute("Departamento"), r?.GetAttribute("Puesto"));
+            var patron = Elements(complemento, "Emisor").FirstOrDefault(e => e.NamespaceURI.Contains("nomina"));
+            string Att(string name) => r?.GetAttributeNode(name)?.Value;
+            AddUnique(Book("eEmployee", "RFC", "RFC", "Nombre", "Curp", "NumEmpleado", "Departamento", "Puesto", "Antiguedad", "NumSeguridadSocial", "RiesgoPuesto",
+                    "TipoRegimen", "TipoJornada", "TipoContrato", "Sindicalizado", "FechaInicioRelLaboral", "PeriodicidadPago", "SalarioBaseCotApor", "SalarioDiarioIntegrado",
+                    "CuentaBancaria", "Banco", "ClaveEntFed", "RFCEmpresa", "RazonSocial", "MetodoDePago", "EstatusMigracionEspirit", "RegistroPatronal"),
+                receptor?.Rfc, receptor?.Nombre, Att("Curp"), Att("NumEmpleado"), Att("Departamento"), Att("Puesto"), Att("Antigüedad"), Att("NumSeguridadSocial"), Att("RiesgoPuesto"),
+                Att("TipoRegimen"), Att("TipoJornada"), Att("TipoContrato"), Att("Sindicalizado"), Att("FechaInicioRelLaboral"), Att("PeriodicidadPago"),
+                Att("SalarioBaseCotApor") ?? "0", Att("SalarioDiarioIntegrado") ?? "0",
+                Att("CuentaBancaria"), Att("Banco"), Att("ClaveEntFed"), emisor?.Rfc, emisor?.Nombre, c.MetodoPago, "0", patron?.GetAttributeNode("RegistroPatronal")?.Value);
         }
 
         void AddEmployeeConcepts(XmlElement[] complemento, string origen)
