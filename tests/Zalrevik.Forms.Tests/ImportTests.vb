@@ -1,3 +1,4 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
 Imports Xunit
@@ -86,6 +87,12 @@ Public Class ImportTests
                                                End Function)
         Dim maestra As New CLS_gMaestraBAL
         Assert.True(maestra.ExistComprobante(a.ToLower) OrElse maestra.ExistComprobante(a), String.Join(" || ", run.Seen))
+        ' Each voucher's gMaestra and gComprobante rows take their document number as the identity CVE_ENC.
+        For Each book In {"gMaestra", "gComprobante"}
+            Dim rows = New CLS_BookDataset(book, String.Format("uuid IN ('{0}','{1}')", a, b)).HeaderTable.Rows.Cast(Of DataRow)
+            Assert.Equal(2, rows.Count)
+            Assert.All(rows, Sub(r) Assert.Equal(r("NUM_DOC"), r("CVE_ENC")))
+        Next
         Dim after = MarchFigures("GBH")
         Assert.Equal(before.Item1 + 2, after.Item1)
         Assert.Equal(before.Item2 + 2320D, after.Item2)

@@ -244,8 +244,8 @@ Namespace DataLayer
         ''' <summary>
         ''' Writes the rows of every book of the batch in one transaction: each header book takes as many document numbers as
         ''' it has rows (its folio advances), its batch numbers become those numbers, and so do the links that point at it
-        ''' (IdgMaestra, IdComprobante, OperacionId, ComprobanteId, the NUM_DOC of detail rows). Returns "" or the error (then
-        ''' nothing is written).
+        ''' (IdgMaestra, IdComprobante, OperacionId, ComprobanteId, the NUM_DOC of detail rows); a header row's identity CVE_ENC
+        ''' takes its NUM_DOC (under IDENTITY_INSERT). Returns "" or the error (then nothing is written).
         ''' </summary>
         Public Function InsertBooksG() As String
             Dim maestra As New CLS_MAESTRA With {.ConnectionString = ConnectionString}
@@ -293,7 +293,10 @@ Namespace DataLayer
                         Dim cols = t.Columns.Cast(Of DataColumn).Where(Function(c) Not c.ColumnName.Equals("idDet", StringComparison.OrdinalIgnoreCase)).ToList()
                         Dim sql = String.Format("INSERT INTO {0} ({1}) VALUES ({2})", kv.Value, String.Join(",", cols.Select(Function(c) "[" & c.ColumnName & "]")),
                                                 String.Join(",", cols.Select(Function(c, i) "@p" & i)))
+                        Dim numbered = t.Columns.Contains("CVE_ENC")
+                        If numbered Then sql = String.Format("SET IDENTITY_INSERT {0} ON; {1}; SET IDENTITY_INSERT {0} OFF", kv.Value, sql)
                         For Each r As DataRow In t.Rows
+                            If numbered Then r("CVE_ENC") = r("NUM_DOC")
                             Using cmd As New SqlCommand(sql, cn, tx)
                                 For i As Integer = 0 To cols.Count - 1
                                     cmd.Parameters.AddWithValue("@p" & i, r(cols(i)))
