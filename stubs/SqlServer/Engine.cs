@@ -25,7 +25,7 @@ public sealed class Engine : IDisposable
     public string Database = "master"; string loginDatabase = "master";
     readonly Dictionary<string, SqliteConnection> conns = new(StringComparer.OrdinalIgnoreCase);
     SqliteTransaction tx; string txDb; public long TxId; static long txCounter;
-    bool nocount, fmtonly;
+    bool nocount, fmtonly; string identityInsert; // the table SET IDENTITY_INSERT … ON holds on this connection
     long lastRowCount;
     // state of a running batch
     TdsWriter w; byte doneToken = 0xFD; (int status, int cmd, long count)? pendingDone;
@@ -109,7 +109,7 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
             using (var cmd = c.CreateCommand()) { cmd.CommandText = "SELECT name FROM temp.sqlite_master WHERE type='table'"; using var r = cmd.ExecuteReader(); while (r.Read()) names.Add(r.GetString(0)); }
             foreach (var n in names) using (var cmd = c.CreateCommand()) { cmd.CommandText = "DROP TABLE temp." + Sql.Quote(n); cmd.ExecuteNonQuery(); }
         }
-        Database = loginDatabase; nocount = false; fmtonly = false;
+        Database = loginDatabase; nocount = false; fmtonly = false; identityInsert = null;
     }
 
     public void Dispose() { try { tx?.Rollback(); } catch { } foreach (var c in conns.Values) c.Dispose(); }
@@ -525,7 +525,14 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
         bool on = t.Count > 2 && t[^1].Is("ON");
         if (opt == "NOCOUNT") nocount = on;
         else if (opt == "FMTONLY") fmtonly = on;
-        // other SET options (ANSI_NULLS, DATEFORMAT, IDENTITY_INSERT, TRANSACTION ISOLATION LEVEL …) change nothing here
+        else if (opt == "IDENTITY_INSERT")
+        {
+            var table = t.Take(t.Count - 1).Last(x => x.IsName).Text;
+            if (on && identityInsert != null && !identityInsert.Equals(table, StringComparison.OrdinalIgnoreCase))
+                throw new SqlError(8107, $"IDENTITY_INSERT is already ON for table '{Database}.dbo.{identityInsert}'. Cannot perform SET operation for table '{table}'.");
+            if (on) identityInsert = table; else if (table.Equals(identityInsert, StringComparison.OrdinalIgnoreCase)) identityInsert = null;
+        }
+        // other SET options (ANSI_NULLS, DATEFORMAT, TRANSACTION ISOLATION LEVEL …) change nothing here
     }
 
     void Exec(List<Tok> t)
@@ -732,6 +739,17 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
         }
         var l = new List<Tok>(t);
         if (!l[1].Is("INTO")) l.Insert(1, new Tok(TK.Word, "INTO"));
+        // naming the table's identity column needs SET IDENTITY_INSERT table ON, and a value other than NULL or DEFAULT
+        var n = Sql.Nest(l.Skip(2).ToList()); int k = 0;
+        while (k + 1 < n.Count && (n[k].IsOp(".") || n[k + 1].IsOp("."))) k++;
+        if (k + 1 < n.Count && n[k + 1].Kind == TK.Group && IdentityColumn(n[k].Text) is string id
+            && Sql.SplitCommas(n[k + 1].Items).FindIndex(x => x.Count == 1 && x[0].Text.Equals(id, StringComparison.OrdinalIgnoreCase)) is int c and >= 0)
+        {
+            if (n.SkipWhile(x => !x.Is("VALUES")).Where(x => x.Kind == TK.Group).Any(r => Sql.SplitCommas(r.Items).ElementAtOrDefault(c) is [var v] && (v.Is("NULL") || v.Is("DEFAULT"))))
+                throw new SqlError(339, "DEFAULT or NULL are not allowed as explicit identity values.");
+            if (!n[k].Text.Equals(identityInsert, StringComparison.OrdinalIgnoreCase))
+                throw new SqlError(544, $"Cannot insert explicit value for identity column in table '{n[k].Text}' when IDENTITY_INSERT is set to OFF.");
+        }
         // INSERT INTO t EXEC …: not supported
         NonQuery(Translate(l), t, 0xC3, false);
     }
@@ -1113,12 +1131,18 @@ CREATE TEMP VIEW IF NOT EXISTS sys_columns AS
     {
         var m = System.Text.RegularExpressions.Regex.Match(sql, @"^\s*SELECT\s+\*\s+FROM\s+""?([^""\s]+)""?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
         if (!m.Success) return;
-        using var cmd = Cur.CreateCommand();
-        cmd.CommandText = "SELECT p.name FROM sqlite_master o JOIN pragma_table_info(o.name) p WHERE o.name = $n AND p.pk = 1 AND lower(p.type) = 'integer' AND o.sql LIKE '%AUTOINCREMENT%'";
-        cmd.Parameters.AddWithValue("$n", m.Groups[1].Value);
-        if (tx != null) cmd.Transaction = tx;
-        var id = cmd.ExecuteScalar() as string;
+        var id = IdentityColumn(m.Groups[1].Value);
         foreach (var c in cols) if (id != null && c.Name.Equals(id, StringComparison.OrdinalIgnoreCase)) { c.Identity = true; c.Nullable = false; }
+    }
+
+    /// <summary>The IDENTITY column of a table of the current database (INTEGER PRIMARY KEY AUTOINCREMENT here), or null.</summary>
+    string IdentityColumn(string table)
+    {
+        using var cmd = Cur.CreateCommand();
+        cmd.CommandText = "SELECT p.name FROM sqlite_master o JOIN pragma_table_info(o.name) p WHERE o.name = $n COLLATE NOCASE AND p.pk = 1 AND lower(p.type) = 'integer' AND o.sql LIKE '%AUTOINCREMENT%'";
+        cmd.Parameters.AddWithValue("$n", table);
+        if (tx != null && txDb.Equals(Database, StringComparison.OrdinalIgnoreCase)) cmd.Transaction = tx;
+        return cmd.ExecuteScalar() as string;
     }
 
     static TdsColumn[] Columns(string[] names, string[] decl, List<object[]> rows, bool metadataOnly)

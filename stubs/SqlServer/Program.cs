@@ -40,7 +40,8 @@
 // compare case-insensitively as SQL Server's default collation; CLUSTERED, WITH (…), ON [PRIMARY] dropped), #temp tables
 // (per connection, dropped when the pooled connection is reset), SELECT … INTO, ALTER TABLE ADD col[, col] / DROP COLUMN
 // (ALTER COLUMN and constraints change nothing), DROP TABLE [IF EXISTS], CREATE [UNIQUE] INDEX, DROP INDEX, CREATE VIEW,
-// TRUNCATE TABLE. DML: INSERT [INTO] … VALUES/SELECT, UPDATE a SET a.x = … FROM t a JOIN …, DELETE a FROM t a JOIN ….
+// TRUNCATE TABLE. DML: INSERT [INTO] … VALUES/SELECT (naming an IDENTITY column is refused, 544, unless SET IDENTITY_INSERT
+// is ON for that table on that connection; NULL or DEFAULT there, 339), UPDATE a SET a.x = … FROM t a JOIN …, DELETE a FROM t a JOIN ….
 // Stored procedures: CREATE [OR ALTER] / ALTER / DROP PROCEDURE keep the parameters and the body (table tsql_procedures
 // of the database, listed in sys.objects as type P); EXEC proc args (by position or @name = value, DEFAULT) and an RPC
 // call by name run the body. A 'yyyyMMdd' literal compared with a date column (=, <, >=, BETWEEN …) is that date.
