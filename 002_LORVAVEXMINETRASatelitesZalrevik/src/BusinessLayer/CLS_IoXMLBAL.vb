@@ -49,7 +49,7 @@ Namespace BusinessLayer
         ''' <summary>
         ''' The gComprobante header of a validated voucher row (its XML, of the CFD/CFDI version given: 2.2, 3.2, 3.3),
         ''' for the gMaestra record IdgMaestra: issuer and receiver (with the 3.2 / 2.2 addresses), amounts, seals and
-        ''' the stamp. Nothing for no row.
+        ''' the stamp, and its concept lines as the detail. Nothing for no row.
         ''' </summary>
         Public Shared Function CreategComprobanteObject(ByVal Row As DataRow, ByVal IdgMaestra As Integer, ByVal Version As String, Optional ByVal ConnectionString As String = Nothing) As CLS_gComprobanteInfo
             If Row Is Nothing Then Return Nothing
@@ -75,7 +75,11 @@ Namespace BusinessLayer
                 .ReceptorMunicipio = Attr(domReceptor, "municipio"), .ReceptorEstado = Attr(domReceptor, "estado"),
                 .ReceptorPais = If(Attr(domReceptor, "pais") <> "", Attr(domReceptor, "pais"), Attr(receptor, "ResidenciaFiscal")),
                 .ReceptorCodigoPostal = Attr(domReceptor, "codigoPostal"),
-                .XML = Row("XML").ToString, .Informacion = "No se ha validado este documento."}
+                .XML = Row("XML").ToString, .Informacion = "No se ha validado este documento.",
+                .Detalle = c.GetElementsByTagName("*").OfType(Of XmlElement).Where(Function(e) e.LocalName = "Concepto" AndAlso e.ParentNode.ParentNode Is c).Select(Function(e) New CLS_gComprobanteDetalleInfo With {
+                    .ClaveProdServ = Attr(e, "ClaveProdServ"), .NoIdentificacion = Attr(e, "NoIdentificacion"), .Cantidad = Amount(Attr(e, "Cantidad")), .ClaveUnidad = Attr(e, "ClaveUnidad"),
+                    .Unidad = Attr(e, "Unidad"), .Descripcion = Attr(e, "Descripcion"), .ValorUnitario = Amount(Attr(e, "ValorUnitario")), .Importe = Amount(Attr(e, "Importe")),
+                    .Descuento = Amount(Attr(e, "Descuento"))}).ToList()}
             Dim fecha As Date
             If Date.TryParse(Attr(c, "fecha"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, fecha) Then
                 info.InvoiceDate = fecha
