@@ -166,6 +166,29 @@ Public Class ImportTests
         Assert.Equal({"Pieza", "1000"}, {lines.Rows.Cast(Of DataRow).Single()(0).ToString(), CDec(lines.Rows(0)(1)).ToString("0")})
     End Sub
 
+    ''' <summary>GIM on invoices of 1, 3 and 2 concepts stores each concept line, as its file gives it, under its voucher's number.</summary>
+    <Fact>
+    Public Sub GIM_StoresEachInvoicesConceptLines_UnderItsVoucher()
+        Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Conceptos" & Date.Now.Ticks)
+        Dim names = {"ClaveProdServ", "NoIdentificacion", "Cantidad", "ClaveUnidad", "Unidad", "Descripcion", "ValorUnitario", "Importe", "Descuento"}
+        Dim lines = {"40141609|VB-12|5|H87|Pieza|Valvula de bola|738.51|3692.55|0", "15121902|GR-1|2.5|KGM|Kilogramo|Grasa de litio|100|250|10", "78101802|FL-9|1|E48|Servicio|Flete|57.45|57.45|0"}
+        Dim invoices = New IEnumerable(Of String)() {lines.Take(1), lines, lines.Skip(1)}.ToDictionary(Function(l) Guid.NewGuid().ToString().ToUpper)
+        For Each i In invoices
+            Dim path = WriteCfdi(folder, i.Key)
+            IO.File.WriteAllText(path, Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(path), "(?<=<cfdi:Conceptos>).*(?=</cfdi:Conceptos>)",
+                String.Concat(i.Value.Select(Function(l) "<cfdi:Concepto " & String.Join(" ", names.Zip(l.Split("|"c), Function(n, v) n & "=""" & v & """")) & "/>"))))
+        Next
+        ConfigureImports(folder)
+        OptionTests.RunClean("GIM", Function(f) f.GetType().Name = "ComprobanteImportForm", {"True"})
+        Dim detail = New LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer.CLS_MAESTRA().GetDetailTableName("gComprobante")
+        For Each i In invoices
+            Dim num = New CLS_gComprobanteBAL().GetEntityObject(New CLS_gMaestraBAL().GetEntityObjectsByUUID(i.Key).ID).Id
+            Dim stored = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable("SELECT * FROM " & detail & " WHERE NUM_DOC = @n ORDER BY idDet",
+                LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString, New SqlClient.SqlParameter("@n", num))
+            Assert.Equal(i.Value, stored.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", names.Select(Function(n) If(TypeOf r(n) Is String, r(n), CDbl(r(n)).ToString(Globalization.CultureInfo.InvariantCulture))))))
+        Next
+    End Sub
+
     ''' <summary>GAR fills the workers from a payroll receipt GAB imported; GAP lists the worker, keeps an edit, and its account joins the chart (GJP).</summary>
     <Fact>
     Public Sub GAR_FillsTheWorker_GAP_ListsIt_AndKeepsAnEdit()
