@@ -69,7 +69,7 @@ Partial Public Class CfdiImportForm2
     ''' As a Const this name is fixed at compile time, while PathLog and FileLog are ordinary fields
     ''' that can be reassigned at run time.
     ''' </summary>
-    Private Const FileName As String = "MonitorWebServiceLantero.xml"
+    Private Const FileName As String = "MonitorWebServiceAlen.xml"
     ''' <summary>
     ''' These lists start as Nothing and must be created before any item is added, or Add throws a
     ''' NullReferenceException.

@@ -334,7 +334,6 @@ Partial Class xGDC330010
     Me.LayoutControl1.Controls.Add(Me.PasswordTextEdit)
     Me.LayoutControl1.Controls.Add(Me.UserNameTextEdit)
     Me.LayoutControl1.Dock = System.Windows.Forms.DockStyle.Fill
-    Me.LayoutControl1.HiddenItems.AddRange(New DevExpress.XtraLayout.BaseLayoutItem() {Me.LayoutControlItem3})
     Me.LayoutControl1.Location = New System.Drawing.Point(0, 0)
     Me.LayoutControl1.Name = "LayoutControl1"
     Me.LayoutControl1.OptionsCustomizationForm.DesignTimeCustomizationFormPositionAndSize = New System.Nullable(Of System.Drawing.Rectangle)(New System.Drawing.Rectangle(347, 101, 650, 400))
@@ -425,7 +424,7 @@ Partial Class xGDC330010
     '
     Me.LayoutControlGroup2.EnableIndentsWithoutBorders = DevExpress.Utils.DefaultBoolean.[True]
     Me.LayoutControlGroup2.GroupBordersVisible = False
-    Me.LayoutControlGroup2.Items.AddRange(New DevExpress.XtraLayout.BaseLayoutItem() {Me.LayoutControlItem1, Me.EmptySpaceItem2, Me.LayoutControlItem4, Me.LayoutControlItem5, Me.LayoutControlItem9, Me.LayoutControlItem11, Me.LayoutControlItem12})
+    Me.LayoutControlGroup2.Items.AddRange(New DevExpress.XtraLayout.BaseLayoutItem() {Me.LayoutControlItem1, Me.EmptySpaceItem2, Me.LayoutControlItem3, Me.LayoutControlItem4, Me.LayoutControlItem5, Me.LayoutControlItem9, Me.LayoutControlItem11, Me.LayoutControlItem12})
     Me.LayoutControlGroup2.Name = "Root"
     Me.LayoutControlGroup2.Size = New System.Drawing.Size(333, 228)
     Me.LayoutControlGroup2.TextVisible = False
@@ -446,9 +445,9 @@ Partial Class xGDC330010
     'EmptySpaceItem2
     '
     Me.EmptySpaceItem2.AllowHotTrack = False
-    Me.EmptySpaceItem2.Location = New System.Drawing.Point(0, 148)
+    Me.EmptySpaceItem2.Location = New System.Drawing.Point(0, 172)
     Me.EmptySpaceItem2.Name = "EmptySpaceItem2"
-    Me.EmptySpaceItem2.Size = New System.Drawing.Size(313, 60)
+    Me.EmptySpaceItem2.Size = New System.Drawing.Size(313, 36)
     Me.EmptySpaceItem2.TextSize = New System.Drawing.Size(0, 0)
     '
     'LayoutControlItem4
@@ -458,7 +457,7 @@ Partial Class xGDC330010
     Me.LayoutControlItem4.AppearanceItemCaption.Options.UseFont = True
     Me.LayoutControlItem4.AppearanceItemCaption.Options.UseForeColor = True
     Me.LayoutControlItem4.Control = Me.SINGTextEdit
-    Me.LayoutControlItem4.Location = New System.Drawing.Point(0, 48)
+    Me.LayoutControlItem4.Location = New System.Drawing.Point(0, 72)
     Me.LayoutControlItem4.Name = "LayoutControlItem4"
     Me.LayoutControlItem4.Size = New System.Drawing.Size(313, 24)
     Me.LayoutControlItem4.Text = "SING:"
@@ -471,7 +470,7 @@ Partial Class xGDC330010
     Me.LayoutControlItem5.AppearanceItemCaption.Options.UseFont = True
     Me.LayoutControlItem5.AppearanceItemCaption.Options.UseForeColor = True
     Me.LayoutControlItem5.Control = Me.OptionTextEdit
-    Me.LayoutControlItem5.Location = New System.Drawing.Point(0, 72)
+    Me.LayoutControlItem5.Location = New System.Drawing.Point(0, 96)
     Me.LayoutControlItem5.Name = "LayoutControlItem5"
     Me.LayoutControlItem5.Size = New System.Drawing.Size(313, 24)
     Me.LayoutControlItem5.Text = "OPTION:"
@@ -494,7 +493,7 @@ Partial Class xGDC330010
     '
     Me.LayoutControlItem11.Control = Me.ConexionSimpleButton
     Me.LayoutControlItem11.CustomizationFormText = "Servicio"
-    Me.LayoutControlItem11.Location = New System.Drawing.Point(0, 122)
+    Me.LayoutControlItem11.Location = New System.Drawing.Point(0, 146)
     Me.LayoutControlItem11.Name = "LayoutControlItem11"
     Me.LayoutControlItem11.Size = New System.Drawing.Size(313, 26)
     Me.LayoutControlItem11.TextSize = New System.Drawing.Size(0, 0)
@@ -505,7 +504,7 @@ Partial Class xGDC330010
     '
     Me.LayoutControlItem12.Control = Me.WindowConSimpleButton
     Me.LayoutControlItem12.CustomizationFormText = "Referencia"
-    Me.LayoutControlItem12.Location = New System.Drawing.Point(0, 96)
+    Me.LayoutControlItem12.Location = New System.Drawing.Point(0, 120)
     Me.LayoutControlItem12.Name = "LayoutControlItem12"
     Me.LayoutControlItem12.Size = New System.Drawing.Size(313, 26)
     Me.LayoutControlItem12.TextSize = New System.Drawing.Size(0, 0)
