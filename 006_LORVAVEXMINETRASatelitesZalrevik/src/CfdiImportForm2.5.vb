@@ -226,6 +226,8 @@ Partial Public Class CfdiImportForm2
                     Me.TipoDocumentoLookUpEdit.EditValue = "ALL"
                     Me.ChkEValidaEstatusSAT.EditValue = False
                     Me.CancelBarButtonItem.Enabled = True
+                    Me.WSBackgroundWorker.WorkerSupportsCancellation = True
+                    Me.WSBackgroundWorker.WorkerReportsProgress = True
                     Me.WSBackgroundWorker.RunWorkerAsync()
                 End If
 
