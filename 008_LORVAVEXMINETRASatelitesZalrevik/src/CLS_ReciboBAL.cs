@@ -118,13 +118,13 @@ namespace LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
                                 otrosPagos.Concepto = Conversions.ToString(r["Concepto"]);
                             if (Ds.Tables["OtroPago"].Columns.Contains("Importe"))
                                 otrosPagos.Importe = Conversions.ToDecimal(r["Importe"]);
-                            // SubsidioAlEmpleo and CompensacionSaldosAFavor rows are not linked to
-                            // a specific OtroPago row. Every OtroPago gets the entity built from
-                            // the last row of each table, and a fresh instance is created for each
-                            // OtroPago.
+                            // SubsidioAlEmpleo and CompensacionSaldosAFavor rows are taken from
+                            // those nested under this OtroPago row when the data set holds that
+                            // relation, otherwise from every row of each table. The last matching
+                            // row wins, and a fresh instance is created for each OtroPago.
                             if (Ds.Tables.Contains("SubsidioAlEmpleo"))
                             {
-                                foreach (DataRow a in Ds.Tables["SubsidioAlEmpleo"].Rows)
+                                foreach (DataRow a in ChildRowsOf(r, "SubsidioAlEmpleo"))
                                 {
                                     SubsidioAlEmpleoEntity subsidioEmpleo = new SubsidioAlEmpleoEntity();
                                     if (Ds.Tables["SubsidioAlEmpleo"].Columns.Contains("SubsidioCausado"))
@@ -134,7 +134,7 @@ namespace LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
                             }
                             if (Ds.Tables.Contains("CompensacionSaldosAFavor"))
                             {
-                                foreach (DataRow a in Ds.Tables["CompensacionSaldosAFavor"].Rows)
+                                foreach (DataRow a in ChildRowsOf(r, "CompensacionSaldosAFavor"))
                                 {
                                     CompensacionSaldosAFavorEntity compensacionSaldos = new CompensacionSaldosAFavorEntity();
                                     if (Ds.Tables["CompensacionSaldosAFavor"].Columns.Contains("SaldoAFavor"))
@@ -579,6 +579,16 @@ namespace LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
                 // catch only the base Exception.
                 throw new Exception(ex1.Message + "\r\n" + ex1.StackTrace);
             }
+        }
+
+        private static DataRow[] ChildRowsOf(DataRow parent, string childTable)
+        {
+            foreach (DataRelation rel in parent.Table.ChildRelations)
+            {
+                if (rel.ChildTable.TableName == childTable)
+                    return parent.GetChildRows(rel);
+            }
+            return parent.Table.DataSet.Tables[childTable].Select();
         }
     }
 }
