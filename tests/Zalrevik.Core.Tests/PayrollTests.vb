@@ -27,7 +27,8 @@ Public Class PayrollTests
             "<nomina12:Deducciones TotalOtrasDeducciones=""500"" TotalImpuestosRetenidos=""1000"">" &
             "<nomina12:Deduccion TipoDeduccion=""002"" Clave=""D002"" Concepto=""ISR"" Importe=""1000""/>" &
             "<nomina12:Deduccion TipoDeduccion=""001"" Clave=""D001"" Concepto=""IMSS"" Importe=""500""/></nomina12:Deducciones>" &
-            "<nomina12:OtrosPagos><nomina12:OtroPago TipoOtroPago=""002"" Clave=""O002"" Concepto=""Subsidio"" Importe=""500""><nomina12:SubsidioAlEmpleo SubsidioCausado=""500""/></nomina12:OtroPago></nomina12:OtrosPagos>" &
+            "<nomina12:OtrosPagos><nomina12:OtroPago TipoOtroPago=""002"" Clave=""O002"" Concepto=""Subsidio"" Importe=""500""><nomina12:SubsidioAlEmpleo SubsidioCausado=""500""/></nomina12:OtroPago>" &
+            "<nomina12:OtroPago TipoOtroPago=""999"" Clave=""O999"" Concepto=""Viaticos"" Importe=""0""/></nomina12:OtrosPagos>" &
             "</nomina12:Nomina>" &
             "<tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & Guid.NewGuid().ToString().ToUpper & """ FechaTimbrado=""2026-03-15T10:05:00""/>" &
             "</cfdi:Complemento></cfdi:Comprobante>")
@@ -45,6 +46,9 @@ Public Class PayrollTests
         Assert.Single(nominas)
         Assert.Equal(1000D, nominas(0).Deducciones.TotalImpuestosRetenidos)
         Assert.Equal(2, nominas(0).Deducciones.Deducciones.Count)
+        ' Only the other payment that holds the subsidy carries it.
+        Assert.Equal(500D, nominas(0).OtrosPagos(0).SubsidioAlEmpleo.SubsidioCausado)
+        Assert.Null(nominas(0).OtrosPagos(1).SubsidioAlEmpleo)
         Dim maestra As New CLS_gMaestraInfo
         Assert.True(recibos.FillgMaestraObjectWithRecibo12_3_3_List(maestra, nominas(0)))
         Assert.Equal(10500.0, maestra.Subtotal)
