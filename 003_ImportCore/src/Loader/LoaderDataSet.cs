@@ -447,7 +447,7 @@ namespace ImportCore.Loader
             switch (valores.Name.ToLower())
             {
              case "iddocumento":
-              row_pagos["IdDocumento"] = Convert.ToString(valores.Value).Trim();
+              row_pagos["IdDocumento"] = valores.Value.Trim();
               break;
              case "serie":
               row_pagos["Serie"] = valores.Value;
@@ -665,7 +665,7 @@ namespace ImportCore.Loader
                   case "impuestop":
                    // The three tax codes become names. Any other code leaves Impuesto unset, but
                    // the row is still added.
-                   switch (attValues.Value.ToString())
+                   switch (attValues.Value)
                    {
                     case "001":
                      rowRetenciones["Impuesto"] = "ISR";
@@ -729,7 +729,7 @@ namespace ImportCore.Loader
                   switch (attValues.Name.ToLower())
                   {
                    case "impuestop":
-                    switch (attValues.Value.ToString())
+                    switch (attValues.Value)
                     {
                      case "001":
                       rowTraslados["Impuesto"] = "ISR";
