@@ -387,7 +387,7 @@ namespace LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
                                         foreach (XmlNode hn in n.ChildNodes)
                                         {
                                             #region HorasExtra
-                                            if (hn.Name.ToString() == "nomina12:HorasExtra")
+                                            if (hn.Name == "nomina12:HorasExtra")
                                             {
                                                 HorasExtraEntity horas = new HorasExtraEntity();
                                                 #region attributes
@@ -435,7 +435,7 @@ namespace LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
                                         foreach (XmlNode t in n.ChildNodes)
                                         {
                                             #region AccionesOTitulos
-                                            if (t.Name.ToString() == "nomina12:AccionesOTitulos")
+                                            if (t.Name == "nomina12:AccionesOTitulos")
                                             {
                                                 AccionesOTitulosEntity acciones = new AccionesOTitulosEntity();
                                                 #region attributes
