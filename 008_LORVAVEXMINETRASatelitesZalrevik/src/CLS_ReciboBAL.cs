@@ -573,11 +573,10 @@ namespace LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
                 // ProjectData.SetProjectError records the error for the VB runtime's Err object
                 // before it is rethrown.
                 ProjectData.SetProjectError(ex);
-                var ex1 = ex;
                 // The new exception keeps the original text and stack trace only inside its
                 // message. The original exception type and InnerException are lost, so callers can
                 // catch only the base Exception.
-                throw new Exception(ex1.Message + "\r\n" + ex1.StackTrace);
+                throw new Exception(ex.Message + "\r\n" + ex.StackTrace);
             }
         }
 
