@@ -90,7 +90,7 @@ Namespace BusinessLayer
                                           ByVal Value As String, Optional ByVal ConnectionString As String = "") As String
             If Names Is Nothing OrElse Names.Count = 0 OrElse String.IsNullOrEmpty(KeyColumn) Then Return ""
             Dim list = String.Join(",", Names.Select(Function(n) "'" & Replace(n, "'", "''") & "'"))
-            Return CStr(If(Dal().UpdateStatuImport(TableName, list, KeyColumn, Value, ConnectionString), ""))
+            Return If(Dal().UpdateStatuImport(TableName, list, KeyColumn, Value, ConnectionString), "")
         End Function
 
     End Class

@@ -108,7 +108,7 @@ Namespace BusinessLayer
 
         ''' <summary>The XML of the voucher with that UUID, whatever its type (same as GetXML by UUID).</summary>
         Public Function GetGenericXML(ByVal UUID As String) As String
-            Return GetXML(CStr(UUID))
+            Return GetXML(UUID)
         End Function
 
         ''' <summary>Marks the voucher as cancelled or in force.</summary>
