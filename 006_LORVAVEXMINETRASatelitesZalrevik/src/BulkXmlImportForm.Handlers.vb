@@ -276,7 +276,7 @@ Partial Public Class BulkXmlImportForm
                         ' first matching row's path is used.
                         Dim ER() As DataRow = SucursalTable.Select(String.Format("NUM_DOC = {0}", SucursalValue), "", DataViewRowState.CurrentRows)
                         If ER IsNot Nothing AndAlso ER.Length > 0 Then
-                            ImportXmlPathButtonEdit.EditValue = ER(0).Item("ImportFilePath").ToString.ToString()
+                            ImportXmlPathButtonEdit.EditValue = ER(0).Item("ImportFilePath").ToString()
                             Dim DirectoryTable As DataTable = CType(ValidatedFilesGridControl.DataSource, DataTable)
                             ' Clearing the grid's table and setting the Sucursal default puts the
                             ' branch number on every row created from this table afterwards. This

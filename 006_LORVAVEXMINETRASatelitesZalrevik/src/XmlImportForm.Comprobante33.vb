@@ -82,7 +82,7 @@ Partial Public Class XmlImportForm
             '21/06/2019
             If dsCFDI IsNot Nothing Then
                 If dsCFDI.Tables.Contains("Nomina") Then
-                    If CBool(dsCFDI.Tables("Nomina").Rows.Count > 0) Then
+                    If dsCFDI.Tables("Nomina").Rows.Count > 0 Then
                         If dsCFDI.Tables("Nomina").Columns.Contains("Version") Then
                             ' Only payroll version 1.2 is read. Any other version leaves Nominas
                             ' empty, and the file goes to the payment or plain-invoice branch.

@@ -362,7 +362,7 @@ Partial Public Class XmlImportForm
                 .ConnectionString = Me.ConnectionStringEx
             }
 
-            Dim DateColumnName As String = CStr(BusinessLayer.CLS_InterfazSql_BAL.FindBindingField(BindingFieldsInfo, "Fecha"))
+            Dim DateColumnName As String = BusinessLayer.CLS_InterfazSql_BAL.FindBindingField(BindingFieldsInfo, "Fecha")
             Dim DownloadConfigInfo As DownloadConfigInfo = LoadConfig()
             Dim FirstDate As Date = Date.MinValue
 

@@ -49,7 +49,7 @@ Partial Public Class XmlImportForm
             ' Only the first branch row with this NUM_DOC is used.
             Dim xRows() As DataRow = sucursales.Select(String.Format("NUM_DOC = {0}", Sucursal), "", DataViewRowState.CurrentRows)
             If xRows IsNot Nothing AndAlso xRows.Length > 0 Then
-                ImportXmlPathButtonEdit.EditValue = xRows(0).Item("ImportFilePath").ToString.ToString()
+                ImportXmlPathButtonEdit.EditValue = xRows(0).Item("ImportFilePath").ToString()
 
                 Dim dt As DataTable
                 dt = ValidatedFilesGridControl.DataSource

@@ -276,7 +276,7 @@ Partial Public Class ZalrevikImportForm
                                         ' If the row has no receipt, Trim throws here. The Catch
                                         ' below then reports the UUID as having no cancellation
                                         ' receipt.
-                                        Dim XMLFile As String = CType(MaestraInfo.XML.Trim(), String)
+                                        Dim XMLFile As String = MaestraInfo.XML.Trim()
                                         XMLFile = Regex.Replace(XMLFile, ">\s+<", "><")
                                         ' The file name uses the same format as the XML download.
                                         ' Saving both into one folder makes the receipt replace
