@@ -225,8 +225,7 @@ Partial Public Class BulkXmlImportForm
                     Dim value As String = CStr(ValidateFiles1GridView.GetRowCellValue(e.RowHandle, ValidateFiles1GridView.Columns("IsValid")))
                     If Not String.IsNullOrEmpty(value) Then
                         If value = "2" Then
-                            Dim color As Color = Color.Salmon
-                            e.Appearance.BackColor = color
+                            e.Appearance.BackColor = Color.Salmon
                             e.Appearance.BackColor2 = Color.SeaShell
                         End If
                     End If

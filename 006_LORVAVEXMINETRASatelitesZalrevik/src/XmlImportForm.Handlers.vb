@@ -101,10 +101,9 @@ Partial Public Class XmlImportForm
                         ' import leaves it empty rather than showing earlier rows.
                         Me.m_DataSource = CreateSourceTable()
                         Me.ValidatedFilesGridControl.DataSource = Me.m_DataSource
-                        Dim Overwrite As Boolean = Me.OverWriteCheckEdit.Checked
                         ' A non-empty result string is an error message. It is thrown so the
                         ' Catch shows it and the Finally closes the wait form.
-                        Dim ImportResult As String = oImportarCFDI.StartImport(Overwrite, lista)
+                        Dim ImportResult As String = oImportarCFDI.StartImport(Me.OverWriteCheckEdit.Checked, lista)
                         If Not String.IsNullOrWhiteSpace(ImportResult) Then
                             Throw New Exception(ImportResult)
                         End If
