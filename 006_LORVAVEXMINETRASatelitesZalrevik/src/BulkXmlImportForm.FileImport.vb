@@ -77,8 +77,8 @@ Partial Public Class BulkXmlImportForm
             If Not String.IsNullOrEmpty(FilePath) Then
                 ' IIf evaluates both branches, so the text boxes are read even when MoveXML is
                 ' False. In that case both paths are empty strings.
-                Dim ob As String = IIf(MoveXML, ImportErrorPathButtonEdit.Text, String.Empty)
-                Dim MP As String = IIf(MoveXML, ImportProcesedPathButtonEdit.Text, String.Empty)
+                Dim ErrorPath As String = IIf(MoveXML, ImportErrorPathButtonEdit.Text, String.Empty)
+                Dim ProcessedPath As String = IIf(MoveXML, ImportProcesedPathButtonEdit.Text, String.Empty)
                 Dim oGeneralConfigInfo As CLS_GeneralConfigInfo = New CLS_GeneralConfigBAL().GetGeneralConfig()
                 Dim oTrasladosInfo As New CLS_gTrasladosInfo
                 Dim oRetencionesInfo As New CLS_gRetencionesInfo
@@ -143,7 +143,7 @@ Partial Public Class BulkXmlImportForm
 
                 Dim oErrorString As String = String.Empty
                 Dim odoXMLBAL As New CLS_IoXMLBAL() With {.FacturakInfo = oFacturakInfo}
-                Dim ocgDR As DataRow = ImportDocument(oGeneralConfigInfo, FilePath, ob, oBitacoraInfo)
+                Dim ocgDR As DataRow = ImportDocument(oGeneralConfigInfo, FilePath, ErrorPath, oBitacoraInfo)
                 ' An error from ImportDocument is thrown before the inner Try, so its Finally
                 ' does not run and no log entry is saved for this file. The outer handler
                 ' discards the exception.
@@ -622,15 +622,15 @@ Partial Public Class BulkXmlImportForm
                     ' it.
                     If Not IsDBNull(ocgDR("Origen")) AndAlso Not String.IsNullOrEmpty(ocgDR("Origen")) Then
                         Try
-                            Dim l As New List(Of Boolean)
-                            l.Add(ClienteCheckEdit.Checked)
-                            l.Add(ProveedorCheckEdit.Checked)
-                            l.Add(TrabajadorCheckEdit.Checked)
-                            l.Add(ProductoCheckEdit.Checked)
-                            l.Add(ProdProveedorCheckEdit.Checked)
-                            l.Add(ProdTrabajadorCheckEdit.Checked)
+                            Dim CheckedBooks As New List(Of Boolean)
+                            CheckedBooks.Add(ClienteCheckEdit.Checked)
+                            CheckedBooks.Add(ProveedorCheckEdit.Checked)
+                            CheckedBooks.Add(TrabajadorCheckEdit.Checked)
+                            CheckedBooks.Add(ProductoCheckEdit.Checked)
+                            CheckedBooks.Add(ProdProveedorCheckEdit.Checked)
+                            CheckedBooks.Add(ProdTrabajadorCheckEdit.Checked)
                             Dim oAddComponentsBAL As New CLS_AdditionalComponentsBAL
-                            oAddComponentsBAL.FillAdditionalBooks(ocgDR("Origen"), ocgDR("FullFileName"), l)
+                            oAddComponentsBAL.FillAdditionalBooks(ocgDR("Origen"), ocgDR("FullFileName"), CheckedBooks)
                         Catch ex As Exception
                             'If this fails, do not tire.
                             ocgDR("ResultMessage") = ex.ToString()

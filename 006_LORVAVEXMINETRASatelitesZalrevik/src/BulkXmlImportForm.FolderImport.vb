@@ -30,7 +30,7 @@ Partial Public Class BulkXmlImportForm
             Dim newPath As String = String.Empty
             Dim NewUUID As String = String.Empty
 
-            Dim do_While As Boolean = False
+            Dim Finished As Boolean = False
             Dim NewBitacora As New CLS_BitacoraInfo
             Dim BitacoraBAL As New CLS_BitacoraBAL
             Dim gMaestraInfo As New CLS_gMaestraInfo
@@ -103,8 +103,8 @@ Partial Public Class BulkXmlImportForm
 
 
                 ' When MoveXML is False, an empty error folder is passed to ImportDocument.
-                Dim su As String = IIf(MoveXML, ImportErrorPathButtonEdit.Text, String.Empty)
-                Dim sp As String = IIf(MoveXML, ImportProcesedPathButtonEdit.Text, String.Empty)
+                Dim ErrorPath As String = IIf(MoveXML, ImportErrorPathButtonEdit.Text, String.Empty)
+                Dim ProcessedPath As String = IIf(MoveXML, ImportProcesedPathButtonEdit.Text, String.Empty)
 
                 Dim GeneralConfigInfo As CLS_GeneralConfigInfo = New CLS_GeneralConfigBAL().GetGeneralConfig
 
@@ -120,7 +120,7 @@ Partial Public Class BulkXmlImportForm
                 Dim gr As New CLS_gRetencionesInfo
 
                 Dim xmlfile As String
-                Dim y As Integer = 1
+                Dim FileNumber As Integer = 1
                 Dim CollectionUUIDString As String = String.Empty
 
                 Dim CountError As Integer = 0
@@ -129,7 +129,7 @@ Partial Public Class BulkXmlImportForm
                 If Archivos.Count > 0 Then
                     ' This loop ends only through the exit test at the end of a batch. The For
                     ' inside it already walks every batch once.
-                    Do While Not do_While
+                    Do While Not Finished
 
                         ' Batches of 100. With 250 files the batches start at 0, 100 and 200,
                         ' and the last one holds 50 files.
@@ -235,7 +235,7 @@ Partial Public Class BulkXmlImportForm
                                 ' or a non-empty ResultMessage that is thrown just below, goes
                                 ' straight to the outer Catch. That ends the whole import, and
                                 ' the rows already built for this batch are never inserted.
-                                Dim rZalrevikValidation = ImportDocument(GeneralConfigInfo, CStr(rFile.Item("File")), su, NewBitacora)
+                                Dim rZalrevikValidation = ImportDocument(GeneralConfigInfo, CStr(rFile.Item("File")), ErrorPath, NewBitacora)
 
 
                                 If Not String.IsNullOrEmpty(rZalrevikValidation.Item("ResultMessage").ToString) Then
@@ -243,9 +243,9 @@ Partial Public Class BulkXmlImportForm
                                 End If
 
                                 Try
-                                    ' The progress text shows y against the total file count,
+                                    ' The progress text shows FileNumber against the total file count,
                                     ' including files that will be skipped.
-                                    SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1}", y, Archivos.Count))
+                                    SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1}", FileNumber, Archivos.Count))
 
                                     newPath = CStr(rFile.Item("File"))
 
@@ -764,7 +764,7 @@ Partial Public Class BulkXmlImportForm
                                     End If
                                 End Try
 
-                                y += 1
+                                FileNumber += 1
 
                             Next
 
@@ -778,14 +778,14 @@ Partial Public Class BulkXmlImportForm
                                 ValidarDocumentosBULK(gMaestraDT)
                             End If
 
-                            ' y - 1 counts the files handed to ImportDocument so far, and
+                            ' FileNumber - 1 counts the files handed to ImportDocument so far, and
                             ' CountError counts those skipped for lack of a UUID. The two add
                             ' up to Archivos.Length only after the last batch, and that sets
-                            ' do_While so the outer Do loop stops. y and CountError are never
+                            ' Finished so the outer Do loop stops. FileNumber and CountError are never
                             ' reset, so a second pass of the outer loop keeps counting from
                             ' where the first one ended.
-                            If (Archivos.Length - CountError = y - 1) Then
-                                do_While = True
+                            If (Archivos.Length - CountError = FileNumber - 1) Then
+                                Finished = True
                             End If
                         Next
                     Loop
