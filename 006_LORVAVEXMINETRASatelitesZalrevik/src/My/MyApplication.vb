@@ -42,7 +42,7 @@ Namespace My
                     ' Command-line sign-in is skipped when a user is already set.
                     If PROCNASA.GLOBAL.gUsuario Is Nothing OrElse PROCNASA.GLOBAL.gUsuario.Login.Trim = "" Then
                         If e.CommandLine.Count > 0 Then
-                            Dim gConfig = CType((New CoreFoundation.Estuder.DataLayer.CLS_CONFIG99).GetConfig(e.CommandLine(0)), CoreFoundation.Estuder.EntityObjects.CLS_EstuderConfigurationInfo)
+                            Dim gConfig = (New CoreFoundation.Estuder.DataLayer.CLS_CONFIG99).GetConfig(e.CommandLine(0))
                             If gConfig IsNot Nothing Then
                                 If PROCNASA.GLOBAL.Customization Is Nothing Then PROCNASA.GLOBAL.Customization = New PROCNASA.BusinessLayer.CLS_Customization
                                 ' Empty culture or theme values leave the current customization

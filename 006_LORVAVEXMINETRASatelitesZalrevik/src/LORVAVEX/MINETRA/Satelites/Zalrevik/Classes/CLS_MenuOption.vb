@@ -938,7 +938,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                 Dim PermissionBAL As New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.CLS_PermissionBAL
                 Dim ObjPermissions As PROCNASA.Classes.CLS_PERMISOS = Nothing
                 Dim EnableOption As Boolean = False
-                Select Case CInt(Satellite)
+                Select Case Satellite
                     Case Forms.xGDC260010.SatelliteId.Zalrevik
                         ObjPermissions = PermissionBAL.GetUserPermissionsOverZalrevik()
                         EnableOption = ObjPermissions IsNot Nothing AndAlso ObjPermissions.Item(4)
@@ -951,7 +951,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
 
                     Using FrmComproImportados As New Forms.xGDC260010
 
-                        FrmComproImportados.Satellite = CInt(Satellite)
+                        FrmComproImportados.Satellite = Satellite
 
                         FrmComproImportados.ShowDialog()
                     End Using
