@@ -61,8 +61,7 @@ Public Class xGDP110010
                 Dim path As String = DirectoryButtonEdit.Text
                 ' The path is copied while still on the UI thread, so the worker never reads the
                 ' control and uses the folder as it was at click time.
-                Dim newThread As New Threading.Thread(Sub() DIOTBAL.LoadFiles(path))
-                Callback.RunMethod(newThread)
+                Callback.RunMethod(New Threading.Thread(Sub() DIOTBAL.LoadFiles(path)))
             Else
                 MessageBox.Show(String.Format("Introduzca un directorio valido"))
             End If

@@ -62,8 +62,7 @@ Namespace My
                             ' For "login x OPT a b", OPT is the menu option and ParameterList gets
                             ' a and b in order; End follows, so the main form never opens.
                             If e.CommandLine.Count > 2 Then
-                                Dim mOption As String = e.CommandLine(2)
-                                Dim options As New Classes.CLS_MenuOption(mOption)
+                                Dim options As New Classes.CLS_MenuOption(e.CommandLine(2))
                                 If e.CommandLine.Count > 3 Then
                                     For index As Integer = 3 To e.CommandLine.Count - 1
                                         options.ParameterList.Add(e.CommandLine(index))

@@ -416,9 +416,8 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                     End If
                 End If
 
-                Dim strRFCEMISOR As String = RFCEMISOR
                 Dim ObjectsClient As New CLS_InvoicesPagos
-                ObjectsClient.ExportToExcelLinealZalrevik(dFechaHasta, strRFCEMISOR)
+                ObjectsClient.ExportToExcelLinealZalrevik(dFechaHasta, RFCEMISOR)
             End If
         End Sub
 
