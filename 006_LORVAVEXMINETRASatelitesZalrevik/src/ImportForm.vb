@@ -272,7 +272,7 @@ Public Class ImportForm
                         rows = DT.Select(String.Format("NUM_DOC = {0}", int), "", DataViewRowState.CurrentRows)
                         If Not rows Is Nothing AndAlso rows.Length > 0 Then
 
-                            ImportXmlPathButtonEdit.EditValue = CType(rows(0)("ImportFilePathCancel").ToString, String).ToString
+                            ImportXmlPathButtonEdit.EditValue = rows(0)("ImportFilePathCancel").ToString
                             Dim tb As DataTable = CType(ValidatedFilesGridControl.DataSource, DataTable)
                             ' Clears the previous branch's results. The cleared table is the same
                             ' one rows are added to.

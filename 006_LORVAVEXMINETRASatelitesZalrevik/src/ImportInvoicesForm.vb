@@ -351,7 +351,7 @@ Public Class ImportInvoicesForm
                         'Validamos que hayan datos
                         If SucursalRows IsNot Nothing AndAlso SucursalRows.Length > 0 Then
                             'Cargamos la información en los controles del programa
-                            ImportXmlPathButtonEdit.EditValue = SucursalRows(0).Item("ImportFilePath").ToString.ToString
+                            ImportXmlPathButtonEdit.EditValue = SucursalRows(0).Item("ImportFilePath").ToString
 
                             'Una vez asignados los valores, mandamos a cargar los archivos en el Grid
                             Dim sourceDataTable As DataTable = CType(ValidatedFilesGridControl.DataSource, DataTable)

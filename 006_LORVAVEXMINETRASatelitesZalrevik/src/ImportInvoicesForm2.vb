@@ -310,7 +310,7 @@ Public Class ImportInvoicesForm2
                             ' first match wins.
                             Dim Drs As DataRow() = DT.Select(String.Format("NUM_DOC = {0}", NumSucursal), "", DataViewRowState.CurrentRows)
                             If Drs IsNot Nothing AndAlso Drs.Length > 0 Then
-                                Me.ImportXmlPathButtonEdit.EditValue = Drs(0)("ImportFilePath").ToString.ToString() 'Esta path es el directorio donde estan los xml
+                                Me.ImportXmlPathButtonEdit.EditValue = Drs(0)("ImportFilePath").ToString() 'Esta path es el directorio donde estan los xml
                                 '*Se deben limpiar los datos del dataSource de lo contrario se generaran datos duplicados.
                                 Dim ItemSource As DataTable = CType(ValidatedFilesGridControl.DataSource, DataTable)
                                 ItemSource.Clear()

@@ -298,7 +298,7 @@ Public Class InvoiceImportForm
                         ' The id is an Integer, so the filter needs no quoting.
                         Dim _rows() As DataRow = SucursalesDT.Select(String.Format("NUM_DOC = {0}", sucursalId), "", DataViewRowState.CurrentRows)
                         If _rows IsNot Nothing AndAlso _rows.Length > 0 Then
-                            ImportXmlPathButtonEdit.EditValue = _rows(0)("ImportFilePath").ToString.ToString()
+                            ImportXmlPathButtonEdit.EditValue = _rows(0)("ImportFilePath").ToString()
                             'RECORREMOS DE NUEVO EL GRID TODA VEZ QUE YA CAMBIAMOS EL IMPORTPATH
                             Dim dt As DataTable = ValidatedFilesGridControl.DataSource
                             dt.Clear()

@@ -311,7 +311,7 @@ Public Class xGDC110113
                         Dim p_Rows() As DataRow = p_DataTable.Select(String.Format("NUM_DOC = {0}", NUM_DOC), "", DataViewRowState.CurrentRows)
 
                         If p_Rows IsNot Nothing AndAlso p_Rows.Length > 0 Then
-                            ImportXmlPathButtonEdit.EditValue = p_Rows(0).Item("ImportFilePath").ToString.ToString
+                            ImportXmlPathButtonEdit.EditValue = p_Rows(0).Item("ImportFilePath").ToString
 
 
                             Dim dt As DataTable = CType(ValidatedFilesGridControl.DataSource, DataTable)

@@ -45,7 +45,7 @@ Public Class xGDC140010
                 ' invoices.
                 If Not configSave Is Nothing Then
                     If Not String.IsNullOrEmpty(configSave.TipoFecha) Then
-                        If Not String.Equals(configSave.TipoFecha, CType(TipoFechaComboBoxEdit.SelectedItem, Object).ToString) Then
+                        If Not String.Equals(configSave.TipoFecha, TipoFechaComboBoxEdit.SelectedItem.ToString) Then
                             Dim ans As MsgBoxResult = MessageBox.Show("Se ha modificado la forma en que se almacenan los comprobantes, esto afectará la forma en que serán mostrados durante su visualización. ¿Desea continuar?", "Pregunta", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                             If ans = MsgBoxResult.Yes Then
                                 bCambio = True
@@ -91,7 +91,7 @@ Public Class xGDC140010
                 generalConfigInfo.ImportarEspirit = chkImportarEspirit.Checked
                 generalConfigInfo.IDProyEspirit = txtIDProyEspirit.Text.Trim
                 generalConfigInfo.ExportNameFormat = Me.ExportCustomNameButtonEdit.Text.Trim
-                generalConfigInfo.ValidarEstatusSAT = CType(Me.ChkEValidarEstatusSAT.Checked, Boolean)
+                generalConfigInfo.ValidarEstatusSAT = Me.ChkEValidarEstatusSAT.Checked
                 ' An empty lookup is saved as 0, the Id of the "Default" row built in
                 ' LoadConfiguration.
                 generalConfigInfo.LayoutToUse = CType(If(Me.LayoutImportLookUpEdit.EditValue IsNot Nothing, Me.LayoutImportLookUpEdit.EditValue, 0), Integer)
@@ -110,11 +110,11 @@ Public Class xGDC140010
 
     Private Sub ChangegMaestra()
         Try
-            If generalConfigInfo IsNot Nothing AndAlso Not String.IsNullOrEmpty(CType(Me.TipoFechaComboBoxEdit.SelectedItem, Object).ToString) Then
+            If generalConfigInfo IsNot Nothing AndAlso Not String.IsNullOrEmpty(Me.TipoFechaComboBoxEdit.SelectedItem.ToString) Then
                 If String.IsNullOrEmpty(generalConfigInfo.TipoFecha) Then
                     generalConfigInfo.TipoFecha = ""
                 End If
-                If String.Equals(generalConfigInfo.TipoFecha, CType(Me.TipoFechaComboBoxEdit.SelectedItem, Object).ToString) = False Then
+                If String.Equals(generalConfigInfo.TipoFecha, Me.TipoFechaComboBoxEdit.SelectedItem.ToString) = False Then
                     'Cambiar el tipo de fecha
                     Dim oDT As New List(Of CLS_gMaestraInfo)
                     Dim oBAL As New CLS_gMaestraBAL
@@ -131,7 +131,7 @@ Public Class xGDC140010
                     For Each oInfo As CLS_gMaestraInfo In oDT
                         processed += 1
                         SplashScreenManager1.SetWaitFormDescription($"Actualizando información de comprobantes: {processed} de {oDT.Count}")
-                        oBAL.CambiarTipoFecha(oInfo, CType(Me.TipoFechaComboBoxEdit.SelectedItem, Object).ToString)
+                        oBAL.CambiarTipoFecha(oInfo, Me.TipoFechaComboBoxEdit.SelectedItem.ToString)
                     Next
                 End If
             End If
