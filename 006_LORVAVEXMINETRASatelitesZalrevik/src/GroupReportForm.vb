@@ -180,10 +180,10 @@ Public Class GroupReportForm
                         ' ProgramSectionName "Reportes", IdConfiguracion = AgrupacionId), or the
                         ' saved report will not appear in this form's list.
                         Dim objButton As CLS_ButtonInfo = New CLS_ButtonInfo() With {
-                            .MinetraOptionType = 3,
+                            .MinetraOptionType = CLS_OptionTypeInfo.eMinetraElement.Report,
                             .IdConfiguracion = AgrupacionId,
                             .OptionTypeId = frm.ReportLookUpEdit.EditValue,
-                            .ProcessType = 3,
+                            .ProcessType = CLS_ButtonInfo.eType.PerformElement,
                             .ProgramName = "Zalrevik",
                             .ProgramSectionName = "Reportes",
                             .Prompt = frm.ButtonNameTextEdit.Text

@@ -69,7 +69,7 @@ Public Class InvoiceImportForm2
 
                 Try
                     'Revisamos si ya se ha hecho la configuración de servidor externo
-                    If Not CLS_InterfazSql_BAL.ConfigExists("ExternalServerConfig.xml", 1, "ZalrevikLayoutImport") Then
+                    If Not CLS_InterfazSql_BAL.ConfigExists("ExternalServerConfig.xml", LayoutImportConfigForm.ConfigId, "ZalrevikLayoutImport") Then
                         If MessageBox.Show("No se ha configurado el servidor para la importación BD a BD. ¿Abrir configuración?", "Información", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
                             Dim f As New LayoutImportConfigForm
                             f.ShowDialog()
@@ -79,7 +79,7 @@ Public Class InvoiceImportForm2
                     Dim objExternalTable_Info As CLS_ExternalTable_Info = Nothing
                     ' This is checked again because the configuration dialog above may have just
                     ' created the file.
-                    If CLS_InterfazSql_BAL.ConfigExists("ExternalServerConfig.xml", 1, "ZalrevikLayoutImport") Then
+                    If CLS_InterfazSql_BAL.ConfigExists("ExternalServerConfig.xml", LayoutImportConfigForm.ConfigId, "ZalrevikLayoutImport") Then
                         objExternalTable_Info = New CLS_ExternalTable_Info
                         objExternalTable_Info = objExternalTable_Info.LoadOrSaveFromFile("ExternalServerConfig.xml")
                     Else
@@ -88,8 +88,8 @@ Public Class InvoiceImportForm2
                         Exit Sub
                     End If
 
-                    ServerConfigInfo = objExternalTable_Info.ServerConfig.Find(Function(x) x.Id = 1 AndAlso x.Key = "ZalrevikLayoutImport")
-                    BindingFieldsInfo = objExternalTable_Info.BindingFields.Find(Function(x) x.ConfigId = 1 AndAlso x.ConfigKey = "ZalrevikLayoutImport")
+                    ServerConfigInfo = objExternalTable_Info.ServerConfig.Find(Function(x) x.Id = LayoutImportConfigForm.ConfigId AndAlso x.Key = "ZalrevikLayoutImport")
+                    BindingFieldsInfo = objExternalTable_Info.BindingFields.Find(Function(x) x.ConfigId = LayoutImportConfigForm.ConfigId AndAlso x.ConfigKey = "ZalrevikLayoutImport")
                     If BindingFieldsInfo Is Nothing Then
                         MessageBox.Show("No se encontró la relación de campos para la importación.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Me.Close()
@@ -101,7 +101,7 @@ Public Class InvoiceImportForm2
                         Dim oZalrevikSql_BAL As CLS_InterfazSql_BAL = New CLS_InterfazSql_BAL With {.ConnectionString = ConnectionString}
                         ' This checks the external layout against the configuration. A failure
                         ' closes the form before any search can run.
-                        oZalrevikSql_BAL.LayoutCheckConfig(objExternalTable_Info, 1, "ZalrevikLayoutImport")
+                        oZalrevikSql_BAL.LayoutCheckConfig(objExternalTable_Info, LayoutImportConfigForm.ConfigId, "ZalrevikLayoutImport")
                     Catch ex2 As Exception
                         MessageBox.Show(ex2.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Me.Close()
