@@ -257,7 +257,7 @@ Public Class ImportForm
                 Me.SetProgramMessage("Cargamos la configuración de la sucursal a importar...")
                 ' Rejects empty and non-numeric selections before CInt.
                 If (SucursalLookUpEdit.EditValue IsNot Nothing AndAlso IsNumeric(SucursalLookUpEdit.EditValue)) Then
-                    Dim int As Integer = CInt(SucursalLookUpEdit.EditValue)
+                    Dim sucursalId As Integer = CInt(SucursalLookUpEdit.EditValue)
 
                     Dim DT As DataTable = CType(SucursalLookUpEdit.Properties.DataSource, DataTable)
                     If Not DT Is Nothing AndAlso DT.Rows.Count > 0 Then
@@ -269,7 +269,7 @@ Public Class ImportForm
 
                         Dim rows() As DataRow
                         ' NUM_DOC is compared as a number, and only the first match is used.
-                        rows = DT.Select(String.Format("NUM_DOC = {0}", int), "", DataViewRowState.CurrentRows)
+                        rows = DT.Select(String.Format("NUM_DOC = {0}", sucursalId), "", DataViewRowState.CurrentRows)
                         If Not rows Is Nothing AndAlso rows.Length > 0 Then
 
                             ImportXmlPathButtonEdit.EditValue = rows(0)("ImportFilePathCancel").ToString
@@ -279,7 +279,7 @@ Public Class ImportForm
                             tb.Clear()
                             ' Rows created later take the branch number from this default, because
                             ' cargaSourceTable never sets Sucursal.
-                            tb.Columns("Sucursal").DefaultValue = int
+                            tb.Columns("Sucursal").DefaultValue = sucursalId
                             GetDirectoryFiles(ImportXmlPathButtonEdit.EditValue, True)
                         End If
                     End If
@@ -640,8 +640,8 @@ Public Class ImportForm
     Private Function cargaSourceTable(ByVal gMaestra As CLS_gMaestraInfo, ByVal DT As DataTable, ByVal FilePath As String) As DataRow
         Dim rowFill As DataRow
         rowFill = DT.NewRow
-        Dim Directory As FileInfo = New FileInfo(FilePath)
-        Dim fileName As String = Directory.Name
+        Dim xmlFileInfo As FileInfo = New FileInfo(FilePath)
+        Dim fileName As String = xmlFileInfo.Name
 
         Dim generalConfigBll As New CLS_GeneralConfigDAL
         Dim generalConfig As CLS_GeneralConfigInfo = generalConfigBll.GetEntityObjects()

@@ -622,7 +622,7 @@ Public Class InvoiceImportForm
         ErrorPath = ImportErrorPathButtonEdit.Text
         ProcessedPath = ImportProcesedPathButtonEdit.Text
 
-        Dim Counter2 As Integer = 0
+        Dim IdgMaestra As Integer = 0
         Try
 
             System.Windows.Forms.Application.DoEvents()
@@ -632,8 +632,8 @@ Public Class InvoiceImportForm
             If gMaestraInfo Is Nothing Then
                 gMaestraInfo = CreategMaestraObject(Row)
             Else
-                Counter2 = gMaestraInfo.ID
-                gComprobanteInfo = gComprobanteBAL.GetEntityObject(Counter2)
+                IdgMaestra = gMaestraInfo.ID
+                gComprobanteInfo = gComprobanteBAL.GetEntityObject(IdgMaestra)
             End If
 
             If gComprobanteInfo Is Nothing Then
@@ -658,9 +658,9 @@ Public Class InvoiceImportForm
                     gComprobanteInfo.Folio = CStr(Row("Folio"))
                     gComprobanteInfo.FormaDePago = CStr(Row("FormaDePago"))
                     ' The master record is saved only here, after the company check passes, so
-                    ' rejected rows leave no master. An existing master (Counter2 > 0) is reused
+                    ' rejected rows leave no master. An existing master (IdgMaestra > 0) is reused
                     ' instead of being saved again.
-                    gComprobanteInfo.IdgMaestra = CInt(If(Counter2 > 0, Counter2, gMaestraBAL.Save(gMaestraInfo, CStr(Row("FullFileName")), Nothing)))
+                    gComprobanteInfo.IdgMaestra = CInt(If(IdgMaestra > 0, IdgMaestra, gMaestraBAL.Save(gMaestraInfo, CStr(Row("FullFileName")), Nothing)))
                     gComprobanteInfo.NoCertificadoSAT = ""
                     gComprobanteInfo.ReceptorCalle = ""
                     gComprobanteInfo.ReceptorCodigoPostal = ""
@@ -692,7 +692,7 @@ Public Class InvoiceImportForm
                     Row("ResultMessage") = "El comprobante no fue emitido por ni para esta empresa"
                     ' IsValid 2 is the value RowStyle paints salmon.
                     Row("IsValid") = 2
-                    BitacoraInfo.IdgMaestra = Counter2
+                    BitacoraInfo.IdgMaestra = IdgMaestra
                     BitacoraInfo.Message = CStr(Row("ResultMessage"))
                     MoverArchivoExcepcion(ProcessedPath, ErrorPath, CStr(Row("FileName")))
                 End If
@@ -700,13 +700,13 @@ Public Class InvoiceImportForm
                 ' For an invoice already stored, only a change from not cancelled to cancelled is
                 ' written back.
                 If Not gMaestraInfo.Cancelado And Row("Cancelado") Then
-                    gMaestraBAL.UpdateStatus(Counter2, CBool(Row("Cancelado")))
+                    gMaestraBAL.UpdateStatus(IdgMaestra, CBool(Row("Cancelado")))
                     Row("ResultMessage") = String.Format("Se actualizo el proceso {0}-{1}", Row("Serie"), Row("Folio"))
                 Else
                     Row("ResultMessage") = String.Format("Ya existe el comprobante {0}-{1}", Row("Serie"), Row("Folio"))
                 End If
                 Row("IsValid") = 2
-                BitacoraInfo.IdgMaestra = Counter2
+                BitacoraInfo.IdgMaestra = IdgMaestra
                 BitacoraInfo.Message = CStr(Row("ResultMessage"))
                 MoverArchivoExcepcion(ProcessedPath, ErrorPath, CStr(Row("FileName")))
             End If

@@ -58,9 +58,9 @@ Public Class xGDC250010
         ' with a minus sign.
         format.CurrencyNegativePattern = 14
 
-        Dim Star1 As String = String.Format(format, "{0:C2}", e.Value)
+        Dim currencyText As String = String.Format(format, "{0:C2}", e.Value)
         If e.Column.FieldName = "Total" Or e.Column.FieldName = "Subtotal" Or e.Column.FieldName = "Iva" Then
-            e.DisplayText = Star1
+            e.DisplayText = currencyText
         End If
     End Sub
 

@@ -230,8 +230,8 @@ Public Class xGDC330010
 
                         Dim resultListXML = result.EX_LIST_XML
                         If resultListXML IsNot Nothing AndAlso resultListXML.Count() > 0 Then
-                            Dim result1 = New UTF8Encoding()
-                            MessageBox.Show(result1.GetString(resultListXML.First().XML))
+                            Dim utf8 = New UTF8Encoding()
+                            MessageBox.Show(utf8.GetString(resultListXML.First().XML))
                             Exit For
                         Else
                             MessageBox.Show("No se encontro resultados")
@@ -301,8 +301,8 @@ Public Class xGDC330010
                         Me.MessageSplashScreenManager.SetWaitFormDescription($"{row("Description")}-[{row("TypeDocument")}]")
                         Dim resultListXML = wsClient.SI_ListaXML_OB(String.Empty, listRefDates.ToArray, companiaInfo.Rfc, CStr(row("TypeDocument")))
                         If resultListXML IsNot Nothing AndAlso resultListXML.Count() > 0 Then
-                            Dim result = New UTF8Encoding()
-                            MessageBox.Show(result.GetString(resultListXML.First().XML))
+                            Dim utf8 = New UTF8Encoding()
+                            MessageBox.Show(utf8.GetString(resultListXML.First().XML))
                         Else
                             MessageBox.Show("No se encontro resultados")
                         End If

@@ -466,8 +466,8 @@ Public Class xGDC410010
         Dim gTrasladosBAL As New CLS_gTrasladosBAL()
         Dim gRetencionesBAL As New CLS_gRetencionesBAL()
         Dim ioXML As New CLS_IoXMLBAL()
-        Dim Ok As Integer
-        Dim Ok2 As Integer
+        Dim IdgMaestra As Integer
+        Dim IdComprobante As Integer
 
         Try
             System.Windows.Forms.Application.DoEvents() 'Damos el control al sistema para actualizar el GRID.
@@ -509,22 +509,22 @@ Public Class xGDC410010
                 End If
             End If
 
-            ' UUID is the duplicate key. Ok keeps the existing master ID and Ok2 the existing
-            ' comprobante ID; both stay 0 for a new invoice.
+            ' UUID is the duplicate key. IdgMaestra keeps the existing master ID and IdComprobante
+            ' the existing comprobante ID; both stay 0 for a new invoice.
             gMaestraInfo = gMaestraBAL.GetEntityObjectsByUUID(CStr(Row("UUID")))
             If gMaestraInfo Is Nothing Then
                 gMaestraInfo = CreategMaestraObject(Row)
             Else
-                Ok = gMaestraInfo.ID
-                gComprobanteInfo = gComprobanteBAL.GetEntityObject(Ok)
+                IdgMaestra = gMaestraInfo.ID
+                gComprobanteInfo = gComprobanteBAL.GetEntityObject(IdgMaestra)
                 ' Overwrite rebuilds the master from the row but keeps its ID, so the later Save
                 ' updates it instead of inserting.
                 If SobrescribirCheckEdit.Checked Then
                     gMaestraInfo = CreategMaestraObject(Row)
-                    gMaestraInfo.ID = Ok
+                    gMaestraInfo.ID = IdgMaestra
                 End If
                 If gComprobanteInfo IsNot Nothing Then
-                    Ok2 = gComprobanteInfo.Id
+                    IdComprobante = gComprobanteInfo.Id
                 End If
             End If
 
@@ -552,10 +552,11 @@ Public Class xGDC410010
                     gComprobanteInfo.FechaTimbrado = CDate(Row("FechaTimbrado"))
                     gComprobanteInfo.Folio = CStr(Row("Folio"))
                     gComprobanteInfo.FormaDePago = CStr(Row("FormaDePago"))
-                    ' IIf evaluates every argument, so gMaestraBAL.Save runs here even when Ok is
-                    ' above zero. In that case its return value is thrown away and Ok is used.
+                    ' IIf evaluates every argument, so gMaestraBAL.Save runs here even when IdgMaestra
+                    ' is above zero. In that case its return value is thrown away and IdgMaestra is
+                    ' used.
                     ' With Sobrescribir checked, the master is saved once more just below.
-                    gComprobanteInfo.IdgMaestra = CInt(IIf(Ok > 0, Ok, gMaestraBAL.Save(gMaestraInfo, Nothing, Nothing)))
+                    gComprobanteInfo.IdgMaestra = CInt(IIf(IdgMaestra > 0, IdgMaestra, gMaestraBAL.Save(gMaestraInfo, Nothing, Nothing)))
                     gComprobanteInfo.NoCertificadoSAT = ""
                     gComprobanteInfo.ReceptorCalle = ""
                     gComprobanteInfo.ReceptorCodigoPostal = ""
@@ -575,10 +576,10 @@ Public Class xGDC410010
                     ' in the lookup above.
                     gComprobanteInfo.UUID = Row("UUID").ToString.ToUpper
                     ' 0 when no comprobante was found for this master.
-                    gComprobanteInfo.Id = CInt(IIf(Ok2 > 0, Ok2, 0))
+                    gComprobanteInfo.Id = CInt(IIf(IdComprobante > 0, IdComprobante, 0))
                     gComprobanteInfo.Detalle = New List(Of CLS_gComprobanteDetalleInfo)
 
-                    If SobrescribirCheckEdit.Checked AndAlso Ok > 0 Then
+                    If SobrescribirCheckEdit.Checked AndAlso IdgMaestra > 0 Then
                         gMaestraBAL.Save(gMaestraInfo, Nothing, Nothing)
                     End If
 
@@ -593,7 +594,7 @@ Public Class xGDC410010
                     ' "2" is the marker RowStryle paints; cargaSourceTable only writes "0" or "1".
                     Row("IsValid") = 2
                     ''agrega para que los logueé en bitacora
-                    BitacoraInfo.IdgMaestra = Ok
+                    BitacoraInfo.IdgMaestra = IdgMaestra
                     BitacoraInfo.Message = CType(Row("ResultMessage"), String)
                 End If
 
@@ -602,7 +603,7 @@ Public Class xGDC410010
                 Row("ResultMessage") = String.Format("Ya existe el comprobante {0}-{1}", Row("Serie"), Row("Folio"))
                 Row("IsValid") = 2
 
-                BitacoraInfo.IdgMaestra = Ok
+                BitacoraInfo.IdgMaestra = IdgMaestra
                 BitacoraInfo.Message = CType(Row("ResultMessage"), String)
             End If
 
