@@ -168,21 +168,21 @@ Public Class GroupCreationForm
                 If Me.m_GrupoComprobanteInfo Is Nothing Then
                     ' Goes over the rows still in the grid, so rows dropped with the delete button
                     ' are not saved.
-                    For Each miden In GridControl1.DataSource
+                    For Each gMaestraItem In GridControl1.DataSource
                         ' Invoices already in the group are skipped, so saving again adds no
                         ' duplicates.
-                        If Not compañiaDAL.ExistInGroup(DirectCast(miden, CLS_gMaestraInfo).uuid, NombreTextEdit.EditValue) Then
+                        If Not compañiaDAL.ExistInGroup(DirectCast(gMaestraItem, CLS_gMaestraInfo).uuid, NombreTextEdit.EditValue) Then
                             Me.m_GrupoComprobanteInfo = New CLS_GruposComprobantesInfo
                             With Me.m_GrupoComprobanteInfo
                                 .GruposNombreId = NombreTextEdit.EditValue
-                                .gMaestraId = DirectCast(miden, CLS_gMaestraInfo).ID
-                                .UUID = DirectCast(miden, CLS_gMaestraInfo).uuid
-                                .Mes = DirectCast(miden, CLS_gMaestraInfo).Mes
-                                .Año = DirectCast(miden, CLS_gMaestraInfo).Año
+                                .gMaestraId = DirectCast(gMaestraItem, CLS_gMaestraInfo).ID
+                                .UUID = DirectCast(gMaestraItem, CLS_gMaestraInfo).uuid
+                                .Mes = DirectCast(gMaestraItem, CLS_gMaestraInfo).Mes
+                                .Año = DirectCast(gMaestraItem, CLS_gMaestraInfo).Año
                                 ' For "Clientes" rows the receptor's RFC is stored, otherwise the
                                 ' emisor's. IIf evaluates both arguments.
-                                .RFC = IIf(DirectCast(miden, CLS_gMaestraInfo).Origen.ToString.Trim = "Clientes", DirectCast(miden, CLS_gMaestraInfo).RFCReceptor, DirectCast(miden, CLS_gMaestraInfo).RFCEmisor)
-                                .Monto = DirectCast(miden, CLS_gMaestraInfo).Total
+                                .RFC = IIf(DirectCast(gMaestraItem, CLS_gMaestraInfo).Origen.ToString.Trim = "Clientes", DirectCast(gMaestraItem, CLS_gMaestraInfo).RFCReceptor, DirectCast(gMaestraItem, CLS_gMaestraInfo).RFCEmisor)
+                                .Monto = DirectCast(gMaestraItem, CLS_gMaestraInfo).Total
                             End With
                             compañiaDAL.Save(Me.m_GrupoComprobanteInfo)
                         End If
