@@ -147,7 +147,7 @@ Namespace OC
                 Dim UUID As String = TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(0), DataRowView)(UUIDGridColumn.FieldName)
                 Dim ProjectId As String = FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), ProjectIdGridColumn)
                 Dim ProjectKey As String = FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), ProjectKeyGridColumn)
-                Dim SessionId As Integer = CInt(SessionBal.getSessionId)
+                Dim SessionId As Integer = SessionBal.getSessionId
                 ' A null voucher folio in the grid becomes 0.
                 Dim FolioPoliza As Integer = If(IsDBNull(FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), FolioPolizaGridColumn)), 0, FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), FolioPolizaGridColumn))
 
@@ -178,7 +178,7 @@ Namespace OC
                 Dim UUID As String = TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(0), DataRowView)(UUIDGridColumn.FieldName)
                 Dim ProjectId As String = FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), ProjectIdGridColumn)
                 Dim ProjectKey As String = FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), ProjectKeyGridColumn)
-                Dim SessionId As Integer = CInt(SessionBal.getSessionId)
+                Dim SessionId As Integer = SessionBal.getSessionId
                 Dim FolioPoliza As Integer = If(IsDBNull(FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), FolioPolizaGridColumn)), 0, FacturasGridView.GetRowCellValue(TempGridCheckBoxRowSelection.GetSelectedHandler(0), FolioPolizaGridColumn))
 
                 ' Loading the voucher runs in ShowPoliza on a new thread started through Callback.

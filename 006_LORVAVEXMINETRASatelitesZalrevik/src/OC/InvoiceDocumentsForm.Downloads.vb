@@ -145,7 +145,7 @@ Namespace OC
                     ' because the project key of the first selected row supplies the connection
                     ' string for every invoice in the batch.
                     For idx = 0 To TempGridCheckBoxRowSelection.SelectedCount - 1
-                        Dim dr As DataRow = TryCast(TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(idx), DataRowView), DataRowView)?.Row
+                        Dim dr As DataRow = TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(idx), DataRowView)?.Row
 
                         If String.IsNullOrEmpty(empresa) Then
                             empresa = If(IsDBNull(dr), String.Empty, dr("Empresa").ToString())
@@ -253,7 +253,7 @@ Namespace OC
 
                     Dim empresa As String = String.Empty
                     For idx = 0 To TempGridCheckBoxRowSelection.SelectedCount - 1
-                        Dim dr As DataRow = TryCast(TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(idx), System.Data.DataRowView), System.Data.DataRowView)?.Row
+                        Dim dr As DataRow = TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(idx), System.Data.DataRowView)?.Row
 
                         If String.IsNullOrEmpty(empresa) Then
                             empresa = If(IsDBNull(dr), String.Empty, dr("Empresa").ToString())
@@ -310,7 +310,7 @@ Namespace OC
                             .MssgDet = $"{idx + 1} de {TempGridCheckBoxRowSelection.SelectedCount}"
                         })
 
-                        Dim relatedRow As System.Data.DataRow = TryCast(TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(idx), System.Data.DataRowView), System.Data.DataRowView).Row
+                        Dim relatedRow As System.Data.DataRow = TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(idx), System.Data.DataRowView).Row
                         Dim maestraInfo As Core.EntityObjects.CLS_gMaestraInfo = gMaestraBal.GetEntityObjects(relatedRow)
 
                         Dim fileOutputName As String = $"{gMaestraBal.GetMaestraOutputFileName(maestraInfo, confInfo.ExportNameFormat)}.PDF"
@@ -411,7 +411,7 @@ Namespace OC
 
                         Dim empresa As String = String.Empty
                         For idx = 0 To TempGridCheckBoxRowSelection.SelectedCount - 1
-                            Dim dr As DataRow = TryCast(TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(idx), DataRowView), DataRowView)?.Row
+                            Dim dr As DataRow = TryCast(TempGridCheckBoxRowSelection.GetSelectedRow(idx), DataRowView)?.Row
 
                             If String.IsNullOrEmpty(empresa) Then
                                 empresa = If(IsDBNull(dr), String.Empty, dr("Empresa").ToString())

@@ -333,7 +333,7 @@ Namespace OC
                         ' Payroll receipts use the GetRecibos report and everything else uses
                         ' GetComprobantes. The match ignores case and surrounding spaces in
                         ' Origen.
-                        If CStr(_gMaestraInfo.Origen.Trim()).Equals("Recibos de Nómina".Trim(), StringComparison.OrdinalIgnoreCase) Then
+                        If _gMaestraInfo.Origen.Trim().Equals("Recibos de Nómina".Trim(), StringComparison.OrdinalIgnoreCase) Then
                             _reporteInfo = reporteBAL.GetReport("GetRecibos")
                         Else
                             _reporteInfo = reporteBAL.GetReport("GetComprobantes")
@@ -341,7 +341,7 @@ Namespace OC
                         If _reporteInfo Is Nothing Then
                             Throw New Exception("No se ha encontrado el reporte.")
                         End If
-                        If (CStr(_gMaestraInfo.Origen.Trim()).Equals("Recibos de Nómina".Trim(), StringComparison.OrdinalIgnoreCase)) Then
+                        If (_gMaestraInfo.Origen.Trim().Equals("Recibos de Nómina".Trim(), StringComparison.OrdinalIgnoreCase)) Then
                             _reporteInfo = reporteBAL.GetReport("GetRecibos")
                         Else
                             _reporteInfo = reporteBAL.GetReport("GetComprobantes")
