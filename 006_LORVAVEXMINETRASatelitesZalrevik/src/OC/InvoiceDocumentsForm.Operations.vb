@@ -244,7 +244,7 @@ Partial Public Class InvoiceDocumentsForm
                     .ConnectionString = ConnectionString
                 }
                 Dim OrdenCompraInfo As CLS_gControlOrdenCompra_Info = OrdenCompraBAL.GetEntityObjectOCByPart(OrdenCompra, Partida)
-                OrdenCompraInfo.Estatus = 3
+                OrdenCompraInfo.Estatus = CLS_gControlOrdenCompra_Info.EstatusFactura.Registrada
                 ' CInt throws on a non-numeric folio. The outer Catch then reports ERROR, and Save
                 ' is not reached.
                 OrdenCompraInfo.CxpFolioPoliza = CInt(FolioPolizaSinf)
