@@ -57,7 +57,7 @@ Public Class PayrollTests
         Assert.Equal("O", maestra.TipoNomina)
         Assert.Equal("04", maestra.PeriodicidadPago)
         Assert.Equal(New Date(2026, 3, 15), maestra.FechaPago)
-        ' The import reads the receipt only when the data set holds the Nomina 1.2 table (XmlImportForm.Comprobante33, ComprobanteImportForm.5).
+        ' The import reads the receipt only when the data set holds the Nomina 1.2 table (XmlImportForm.Comprobante33, ComprobanteImportForm.Import33).
         Assert.True(ds.Tables.Contains("Nomina") AndAlso ds.Tables("Nomina").Rows(0)("Version").ToString() = "1.2",
                     "RemoveComplementosNode took the payroll complement out of the text the import reads")
     End Sub
