@@ -292,7 +292,7 @@ Partial Public Class CfdiImportForm
                         If If(IsDBNull(lgMaestra.AcuseCancelado), "", lgMaestra.AcuseCancelado) <> "" Then
                             Using Frm As New CancelAckForm
                                 Frm.gMaestraInfo = lgMaestra
-                                Dim result As DialogResult = Frm.ShowDialog()
+                                Frm.ShowDialog()
                             End Using
                         Else
                             MessageBox.Show("El comprobante no tiene Acuse de Cancelación.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -383,8 +383,7 @@ Partial Public Class CfdiImportForm
                                 loFile.FileName = lgMaestra.Serie & lgMaestra.Folio & ".pdf"
                                 loFile.FileData = System.IO.File.ReadAllBytes(openFileDialog1.FileName)
                                 loFile.ContentType = "PDF"
-                                Dim id As Integer = loFileBAL.Save(loFile)
-                                lgMaestra.IdPDF = id
+                                lgMaestra.IdPDF = loFileBAL.Save(loFile)
 
                                 Dim loMaestraBAL As New CLS_gMaestraBAL
 

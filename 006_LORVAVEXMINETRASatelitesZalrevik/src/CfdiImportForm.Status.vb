@@ -417,21 +417,17 @@ Partial Public Class CfdiImportForm
 
     Private Function GetNameLayout(ByVal Origen As String) As String
 
-        Dim localString As String = String.Empty
         ' Spaces are removed from the origin. For example, a form named CfdiImportForm with
         ' initials AB and origin "Recibos de Nómina" gives "CfdiImportFormABRecibosdeNómina".
-        localString = String.Format("{0}{1}{2}", Name, gUsuario.Iniciales, Origen.Replace(" ", ""))
-        Return localString
+        Return String.Format("{0}{1}{2}", Name, gUsuario.Iniciales, Origen.Replace(" ", ""))
     End Function
 
     Private Function GetPathFileLayout(ByVal Origen As String) As String
 
-        Dim localString As String = String.Empty
         ' VB does not escape backslashes, so "\\Temp\\" puts two literal backslashes on each side.
         ' The path depends on the current directory, not the executable's folder.
-        localString = String.Format("{0}{1}v{2}{3}{4}.xml", Environment.CurrentDirectory, "\\Temp\\", Name,
+        Return String.Format("{0}{1}v{2}{3}{4}.xml", Environment.CurrentDirectory, "\\Temp\\", Name,
                                     gUsuario.Iniciales, Origen.Replace(" ", ""))
-        Return localString
     End Function
 
     Private Sub ValidarVsSATBarButtonItem_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ValidarVsSATBarButtonItem.ItemClick

@@ -18,8 +18,7 @@ Partial Public Class CfdiImportForm2
             Dim index As Integer = 0
             For Each path In filePaths
                 Dim ZW08 As New ServiceReference1_LANTERO.ZW08_ST_LIST_XML
-                Dim XMLBytes As Byte() = Encoding.UTF8.GetBytes(File.ReadAllText(path))
-                ZW08.XML = XMLBytes
+                ZW08.XML = Encoding.UTF8.GetBytes(File.ReadAllText(path))
                 Lista(index) = ZW08
                 index += 1
             Next
@@ -46,9 +45,7 @@ Partial Public Class CfdiImportForm2
             End If
 
             If (Not File.Exists(NameFile)) Then
-                Dim archivo As FileStream
-                archivo = File.Create(NameFile)
-                archivo.Dispose()
+                File.Create(NameFile).Dispose()
             End If
             Dim sw As StreamWriter = File.AppendText(NameFile)
             sw.Write($"{DateTime.Now} [{type}]:{Message}")

@@ -561,8 +561,7 @@ Partial Public Class ComprobanteImportForm
         End If
 
         ' The sum is kept as Double and converted to Decimal only at the end.
-        Dim result As Decimal = New Decimal(descuento)
-        Return result
+        Return New Decimal(descuento)
     End Function
 
     ''' <summary>
@@ -570,8 +569,7 @@ Partial Public Class ComprobanteImportForm
     ''' </summary>
     Private Function GetDescuento32(Comprobante As cfdv3_2.Comprobante) As Decimal
         Dim descuento As Double = Convert.ToDouble(Comprobante.descuento)
-        Dim result As Decimal = New Decimal(descuento)
-        Return result
+        Return New Decimal(descuento)
     End Function
 
 End Class
