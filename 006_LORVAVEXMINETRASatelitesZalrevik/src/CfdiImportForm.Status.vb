@@ -619,7 +619,7 @@ Partial Public Class CfdiImportForm
             ' `And` does not short-circuit, so both conditions are evaluated. Any nonzero
             ' ImportSource disables the view and download buttons. A missing config or 0 leaves
             ' them as they are.
-            If Not IsDBNull(MyCfg.ImportSource) And MyCfg.ImportSource <> 0 Then
+            If Not IsDBNull(MyCfg.ImportSource) And MyCfg.ImportSource <> CLS_GeneralConfigInfo.OriginImportSource.ArchivosXML Then
                 VerXMLBarButtonItem.Enabled = False
                 DownloadPDFBarButtonItem.Enabled = False
                 DownloadXMLBarButtonItem.Enabled = False
