@@ -42,8 +42,8 @@ Partial Public Class ComprobanteImportForm
             ' the row that NEWROW appends for each file. Example: 5 existing rows means the first
             ' file is row 5.
             Dim i As Integer = Me.m_DataSource.Rows.Count
-            Dim acc As Integer = 0
-            Dim num As Integer = 0
+            Dim filesHandled As Integer = 0
+            Dim filesSincePause As Integer = 0
             Me.SetProgramMessage("Inicia el ciclo entre los documentos...")
 
             Bitacora.NumBuscados = ListFiles.Count
@@ -55,20 +55,20 @@ Partial Public Class ComprobanteImportForm
                 Dim BitacoraDetails As New CLS_BitacoraMultiempresa_Info.detailsInfo
                 Try
 
-                    ' num also counts failed files because it is incremented in Finally. The
-                    ' 5-second pause runs once num reaches 10001, just before the 10,002nd file,
+                    ' filesSincePause also counts failed files because it is incremented in Finally. The
+                    ' 5-second pause runs once filesSincePause reaches 10001, just before the 10,002nd file,
                     ' and then the count restarts.
-                    If num > 10000 Then
+                    If filesSincePause > 10000 Then
                         Me.saveLog(String.Format("Procesando cambios", New Object() {}), "INFO")
                         Thread.Sleep(5000)
-                        num = 0
+                        filesSincePause = 0
                     End If
                     ' Manual runs show the grid index i, which includes rows that were already
-                    ' there. Automatic runs show acc, the number of files handled so far.
+                    ' there. Automatic runs show filesHandled, the number of files handled so far.
                     If Not Me.IsAutomatic Then
                         Me.CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "MESSAGESPLASH", .MssgGral = String.Format("Importando: {0}", New Object() {RFC}), .MssgDet = String.Format("{0} de {1}", New Object() {i, ListFiles.Count})})
                     Else
-                        Me.CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "MESSAGESPLASH", .MssgGral = String.Format("Importando: {0}", New Object() {RFC}), .MssgDet = String.Format("{0} de {1}", New Object() {acc, ListFiles.Count})})
+                        Me.CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "MESSAGESPLASH", .MssgGral = String.Format("Importando: {0}", New Object() {RFC}), .MssgDet = String.Format("{0} de {1}", New Object() {filesHandled, ListFiles.Count})})
                     End If
 
 
@@ -129,7 +129,7 @@ Partial Public Class ComprobanteImportForm
                         BitacoraDetails.FechaCreacion = Date.Parse(Files.CreationTime)
                     End If
                 Finally
-                    num += 1
+                    filesSincePause += 1
                     Me.CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "FOCUSROW", .IntValue = i})
                     i += 1
                 End Try
@@ -138,7 +138,7 @@ Partial Public Class ComprobanteImportForm
                 Bitacora.NumImportados = cont
                 Bitacora.NumError = ContError
                 Bitacora.details = ListDeatilsToSend
-                acc += 1
+                filesHandled += 1
 
             Next
 
