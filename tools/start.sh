@@ -6,7 +6,7 @@ cd "$(dirname "$0")/.."
 ROOT=$PWD
 PORT=1433
 DATA=${ZALREVIK_DATA:-$HOME/.zalrevik-db}
-APP=006_LORVAVEXMINETRASatelitesZalrevik/src/bin/Debug/net48
+APP=LORVAVEX.MINETRA.Satelites.Zalrevik.Forms/src/bin/Debug/net48
 dotnet build stubs/SqlServer/SqlServerStandIn.csproj -c Release -nologo -v q
 dotnet build stubs/Services/Services.csproj -c Release -nologo -v q
 [ -f $APP/Zalrevik.exe ] || dotnet build Zalrevik.sln -nologo -v q

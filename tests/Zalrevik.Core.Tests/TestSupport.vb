@@ -36,7 +36,7 @@ Friend Module TestSupport
         While Not IO.File.Exists(IO.Path.Combine(dir.FullName, "Zalrevik.sln"))
             dir = dir.Parent
         End While
-        Call New Importacion.CLS_FieldsImport_BAL(IO.Path.Combine(dir.FullName, "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")) With {
+        Call New Importacion.CLS_FieldsImport_BAL(IO.Path.Combine(dir.FullName, "LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.Importacion", "src", "gFieldsImport.csv")) With {
             .ConnectionString = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString}.ImportarCSV()
     End Sub
 

@@ -7,7 +7,7 @@ Public Class DiotWorkbookTests
     Public Sub New()
         StartProgram("FormsResults")
         Call New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.Importacion.CLS_FieldsImport_BAL(
-            IO.Path.Combine(RepositoryRoot(), "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")).ImportarCSV()
+            IO.Path.Combine(RepositoryRoot(), "LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.Importacion", "src", "gFieldsImport.csv")).ImportarCSV()
     End Sub
 
     ''' <summary>Lets the screen's background work run to its end (its steps come back on this thread).</summary>

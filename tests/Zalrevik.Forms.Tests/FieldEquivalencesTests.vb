@@ -21,7 +21,7 @@ Public Class FieldEquivalencesTests
     <Fact>
     Public Sub GKC_LoadsTheChosenCsv_IntoTheFieldEquivalences()
         StartProgram("FormsGkc" & Date.Now.Ticks, Verify:=False)
-        Dim csv = IO.Path.Combine(RepositoryRoot(), "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")
+        Dim csv = IO.Path.Combine(RepositoryRoot(), "LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.Importacion", "src", "gFieldsImport.csv")
         Dim run = RunOption("GKC", Function(f)
                                        If f.GetType().Name <> "DialogForm" Then Return False
                                        f.BeginInvoke(New Action(Sub() ChooseFile(f, csv)))

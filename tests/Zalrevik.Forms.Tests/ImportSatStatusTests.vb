@@ -7,7 +7,7 @@ Public Class ImportSatStatusTests
     Public Sub GAB_WithTheSatCheckSaved_SendsTheStatusQueryForTheImportedVoucher()
         StartProgram("FormsSatStatus")
         Call New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.Importacion.CLS_FieldsImport_BAL(
-            IO.Path.Combine(RepositoryRoot(), "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")) With {
+            IO.Path.Combine(RepositoryRoot(), "LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.Importacion", "src", "gFieldsImport.csv")) With {
             .ConnectionString = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString}.ImportarCSV()
         Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Sat" & Date.Now.Ticks)
         WriteCfdi(folder, Guid.NewGuid().ToString().ToUpper)

@@ -7,7 +7,7 @@ Public Class ReportFiguresTests
         StartProgram("FormsResults")
         ' The field equivalences GAB writes through, as option GKC loads them from the CSV that ships.
         Call New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.Importacion.CLS_FieldsImport_BAL(
-            IO.Path.Combine(RepositoryRoot(), "004_LORVAVEXMINETRASatelitesZalrevik", "src", "gFieldsImport.csv")).ImportarCSV()
+            IO.Path.Combine(RepositoryRoot(), "LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.Importacion", "src", "gFieldsImport.csv")).ImportarCSV()
     End Sub
 
     <Fact>

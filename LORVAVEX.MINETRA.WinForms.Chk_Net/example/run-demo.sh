@@ -6,9 +6,9 @@ set -e
 root=$(cd "$(dirname "$0")/../.." && pwd)
 work=$(mktemp -d)
 dotnet build "$root/stubs/Services/Services.csproj" -nologo -v q -clp:NoSummary
-dotnet build "$root/001_LORVAVEXMINETRAWinFormsChkNet/example/ChkNetExample.vbproj" -nologo -v q -clp:NoSummary
+dotnet build "$root/LORVAVEX.MINETRA.WinForms.Chk_Net/example/ChkNetExample.vbproj" -nologo -v q -clp:NoSummary
 mkdir -p "$work/data" "$work/app"
-cp -r "$root/001_LORVAVEXMINETRAWinFormsChkNet/example/bin/Debug/net48/." "$work/app/"
+cp -r "$root/LORVAVEX.MINETRA.WinForms.Chk_Net/example/bin/Debug/net48/." "$work/app/"
 dotnet "$root/stubs/Services/bin/Debug/net10.0/Services.dll" 8085 "$work/data" > "$work/services.log" 2>&1 &
 services=$!
 trap 'kill $services' EXIT
