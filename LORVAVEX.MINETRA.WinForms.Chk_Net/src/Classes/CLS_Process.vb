@@ -216,7 +216,7 @@ Public Class CLS_Process
     Public Sub AddMessageToStep(paso As CLS_Process.StepType, ErrorMessage As String)
         'Modificamos el estatus
         ProcessTable.Rows(paso - 1).BeginEdit()
-        ProcessTable.Rows(paso - 1)("Mensaje") = String.Format("{0} {1}", ProcessTable.Rows.Find(paso)("Mensaje").ToString, ErrorMessage)
+        ProcessTable.Rows(paso - 1)("Mensaje") = String.Format("{0} {1}", ProcessTable.Rows(paso - 1)("Mensaje").ToString, ErrorMessage)
         ProcessTable.Rows(paso - 1).EndEdit()
     End Sub
 
