@@ -148,8 +148,8 @@ Public Class CLS_ProductsProcess
     End Function
 
     ''' <summary>
-    ''' Every failure, including a service error, is swallowed and returns Nothing, so callers
-    ''' cannot tell a missing installer from a failed call.
+    ''' Returns Nothing when the service has no installer for the version; a failed call throws,
+    ''' so callers can tell a missing installer from a failed call.
     ''' </summary>
     Public Shared Function GetURLBySatelliteVersion(Satellite As String, Version As String) As CLS_InstalacionInfo
         GetURLBySatelliteVersion = Nothing
@@ -164,7 +164,8 @@ Public Class CLS_ProductsProcess
             If Temp IsNot Nothing Then
                 Return Temp
             End If
-        Catch
+        Catch ex As Exception
+            Throw New Exception(String.Format("GetURLBySatelliteVersion: {0}", ex.Message))
         End Try
     End Function
 
