@@ -21,7 +21,7 @@ Public Class CLS_RIJNDAEL
         ' CreateEncryptor throws.
         InitVectorBytes = Encoding.ASCII.GetBytes(InitVector)
         SaltValueBytes = Encoding.ASCII.GetBytes(SaltValue)
-        PlainTextBytes = Encoding.ASCII.GetBytes(PlainText)
+        PlainTextBytes = Encoding.UTF8.GetBytes(PlainText)
         Dim Password As New PasswordDeriveBytes(PassPhrase,
         SaltValueBytes, HashAlgorithm, PasswordIterations)
         Dim KeyBytes As Byte()
