@@ -28,6 +28,7 @@ Public Class xCNC270010
             If Not CLS_ProductsProcess.IsConectedToInternet Then
                 MessageBox.Show("No se ha establecido conexión con www.proveedor.example", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.Close()
+                Exit Sub
             End If
             ProcessClass.ChangeStep(CLS_Process.StepType.SearchSatellite, CLS_Process.StatusStepType._Processing, CLS_Process.StepType.SearchSatellite, "Buscando Satellite")
             RefreshView(CLS_Process.StepType.SearchSatellite)
@@ -199,6 +200,7 @@ Public Class xCNC270010
                 CHKproceso.Start()
 
                 CHKproceso.WaitForExit()
+                If CHKproceso.ExitCode <> 0 Then outputResult = CHKproceso.ExitCode.ToString()
 
             End Using
 
@@ -226,9 +228,7 @@ Public Class xCNC270010
             RefreshView(CLS_Process.StepType.DeleteZip)
 
             If Directory.Exists(CLS_Process.PathFiles.DownloadFullFolderName) Then
-                Dim DirectoryInfo = New DirectoryInfo(CLS_Process.PathFiles.DownloadFullFolderName)
-                Dim fi = DirectoryInfo.GetFiles()
-                File.Delete(fi(0).FullName)
+                File.Delete(CLS_Process.PathFiles.DownloadFullFileName)
                 ProcessClass.SetProgressToStep(CLS_Process.StepType.DeleteZip, 1)
                 ProcessGridView.SetRowCellValue(5, ProcesoGridColumn, 1)
                 Application.DoEvents()
@@ -378,7 +378,7 @@ Public Class xCNC270010
         ProcessClass.SetMessageToStep(CLS_Process.StepType.DownloadSatellite, "Descarga Finalizada")
         ProcessGridView.SetRowCellValue(1, ProcesoGridColumn, 100)
 
-        If (File.Exists(CLS_Process.PathFiles.DownloadFullFileName)) AndAlso (New FileInfo(CLS_Process.PathFiles.DownloadFullFileName).Length > 0) Then
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso (File.Exists(CLS_Process.PathFiles.DownloadFullFileName)) AndAlso (New FileInfo(CLS_Process.PathFiles.DownloadFullFileName).Length > 0) Then
             unZipFile()
         Else
             tryReDownload()
