@@ -205,7 +205,7 @@ Public Class CLS_gControlOrdenCompra_BAL
                 Button = CfdByOC(0)
             End If
 
-            If CfdByOC Is Nothing OrElse CfdByOC.Count < 0 Then
+            If CfdByOC Is Nothing OrElse CfdByOC.Count = 0 Then
                 With Button
                     .IdConfiguracion = IntegradorId
                     .ProgramName = CLS_ButtonInfo.eProgramName.gControlOrdenCompra.ToString
@@ -227,10 +227,12 @@ Public Class CLS_gControlOrdenCompra_BAL
 
                 IconPath = MyFunct.GetResourceIcon_Path("BtnOC")
                 If Not String.IsNullOrEmpty(IconPath) AndAlso File.Exists(IconPath) Then
-                    BtnNewSale.UploadIconImageFile(IdButton, IconPath, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Iniciales)
                     Button.IconPath = IconPath
                 End If
                 IdButton = BtnNewSale.Save(Button)
+                If Not String.IsNullOrEmpty(IconPath) AndAlso File.Exists(IconPath) Then
+                    BtnNewSale.UploadIconImageFile(IdButton, IconPath, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Iniciales)
+                End If
             End If
 
 
@@ -247,7 +249,7 @@ Public Class CLS_gControlOrdenCompra_BAL
                 Button = CfdByOC(0)
             End If
 
-            If CfdByOC Is Nothing OrElse CfdByOC.Count < 0 Then
+            If CfdByOC Is Nothing OrElse CfdByOC.Count = 0 Then
                 With Button
                     .IdConfiguracion = IntegradorId
                     .ProgramName = CLS_ButtonInfo.eProgramName.gControlOrdenCompra.ToString
@@ -266,10 +268,12 @@ Public Class CLS_gControlOrdenCompra_BAL
 
                 IconPath = MyFunct.GetResourceIcon_Path("BtnOCE")
                 If Not String.IsNullOrEmpty(IconPath) AndAlso File.Exists(IconPath) Then
-                    BtnNewSale.UploadIconImageFile(IdButton, IconPath, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Iniciales)
                     Button.IconPath = IconPath
                 End If
                 IdButton = BtnNewSale.Save(Button)
+                If Not String.IsNullOrEmpty(IconPath) AndAlso File.Exists(IconPath) Then
+                    BtnNewSale.UploadIconImageFile(IdButton, IconPath, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Iniciales)
+                End If
             End If
 
         End If
@@ -452,7 +456,7 @@ Public Class CLS_gControlOrdenCompra_BAL
             If Not LstTemplate_FieldsCollectionInfo Is Nothing AndAlso LstTemplate_FieldsCollectionInfo.Count > 0 Then
 
                 TemplateFieldsBal = LstTemplate_FieldsCollectionInfo(0)
-                TemplateFieldsBal.HelpId = GetOrCreateHelpFacturas()
+                TemplateFieldsBal.HelpId = GetOrCreateHelpOC()
                 TemplateFieldsBal.Save()
 
             End If
