@@ -212,7 +212,7 @@ Public Class CLS_OCMultiempresa_DAL
             Dim datalayer As New CLS_MAESTRA With {.ConnectionString = EconnectionString}
             Dim dbFilesUploaded = datalayer.GetHeaderTableName("dbFilesUploaded")
 
-            Dim sql As String = $"SELECT TOP 1 * FROM dbFilesUploaded WHERE Campo = '{Replace(NumeroDocumento, "'", "''")}' AND Enc_Det = '{Replace(NUM_DOC, "'", "''")}'"
+            Dim sql As String = $"SELECT TOP 1 * FROM {dbFilesUploaded} WHERE Campo = '{Replace(NumeroDocumento, "'", "''")}' AND Enc_Det = '{Replace(NUM_DOC, "'", "''")}'"
             Dim dt As DataTable = SqlHelper.ExecuteDatatable(sql, EconnectionString)
             If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then Return dt.Rows(0)
             Return Nothing
