@@ -591,7 +591,7 @@ Public Class CLS_gControlOrdenCompra_DAL
 
 
             Dim DtSetOC As New DataSet
-            Dim DttenInsp As DataTable = Nothing
+            Dim DttenInsp As DataTable = New DataTable("DET")
 
 
             Dim TablePartidas As String = mDAL.GetHeaderTableName("COM_Partidas")
@@ -889,7 +889,7 @@ Public Class CLS_gControlOrdenCompra_DAL
             strSelect.AppendLine("SET @SQL ='INSERT INTO #TMP2'+ CHAR(13)")
             strSelect.AppendLine("SET @SQL= @SQL + 'SELECT NumeroOrdenCompra,NumeroPartida,FechaAceptacion ,Moneda,GranTotal FROM '+@COM_PARTIDA+' P '+ CHAR(13)")
             strSelect.AppendLine("SET @SQL= @SQL + 'LEFT OUTER JOIN '+@GORDENESCOMPRA+' C ON P.NUMEROORDENCOMPRA = C.NODEORDEN AND P.NUMEROPARTIDA = C.NODEPEDIDO AND C.NUM_DOC >0 '+ CHAR(13)")
-            strSelect.AppendLine("SET @SQL= @SQL + 'WHERE P.NUM_DOC > 0 AND P.NUMEROORDENCOMPRA =C.NODEORDEN  AND P.GRANTOTAL <>99864.63 AND ISNULL(P.UUIDFactura,'''')='''' AND C.NODEPEDIDO IS NULL'+ CHAR(13)")
+            strSelect.AppendLine(String.Format("SET @SQL= @SQL + 'WHERE P.NUM_DOC > 0 AND P.GRANTOTAL <> {0} AND ISNULL(P.UUIDFactura,'''')='''' AND C.NODEPEDIDO IS NULL'+ CHAR(13)", Total))
             strSelect.AppendLine("EXECUTE SP_EXECUTESQL @SQL")
             strSelect.AppendLine("")
             ' Items that already have an exact-amount invoice candidate are dropped from #TMP2.
