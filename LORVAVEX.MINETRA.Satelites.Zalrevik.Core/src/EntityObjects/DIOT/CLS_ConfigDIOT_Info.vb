@@ -35,9 +35,9 @@ Public Class CLS_ConfigDIOT_Info
     Public Shared Function Serialize(path As String, configInfo As Object) As Boolean
         Try
             Dim serializer As New XmlSerializer(GetType(CLS_ConfigDIOT_Info))
-            Dim fs As Stream = File.Create(path)
-            serializer.Serialize(fs, configInfo)
-            fs.Close()
+            Using fs As Stream = File.Create(path)
+                serializer.Serialize(fs, configInfo)
+            End Using
             Return True
         Catch ex As Exception
             Throw New Exception(String.Format("Deserialize: {0}", ex.Message))
