@@ -57,8 +57,8 @@ Public Class ComprobanteAddenda
             ' would return an empty string.
             oStream.Seek(0, SeekOrigin.Begin)
             ' StreamReader picks the encoding from a byte order mark if one is present and
-            ' otherwise reads UTF-8.
-            sReader = New StreamReader(oStream)
+            ' otherwise reads the requested encoding.
+            sReader = New StreamReader(oStream, encoding)
             Return sReader.ReadToEnd()
         Finally
             If sReader IsNot Nothing Then : sReader.Dispose() : End If
@@ -138,9 +138,9 @@ Public Class ComprobanteAddenda
         Dim xmlString As String = Serialize(encoding)
         Dim xmlFile As StreamWriter = Nothing
         Try
-            ' False overwrites an existing file. The file bytes are always UTF-8; the encoding
-            ' argument reaches only Serialize.
-            xmlFile = New StreamWriter(fileName, False, System.Text.Encoding.UTF8)
+            ' False overwrites an existing file. The file bytes use the same encoding that the
+            ' XML declaration names.
+            xmlFile = New StreamWriter(fileName, False, encoding)
             ' WriteLine adds a line break after the document.
             xmlFile.WriteLine(xmlString)
             xmlFile.Close()
