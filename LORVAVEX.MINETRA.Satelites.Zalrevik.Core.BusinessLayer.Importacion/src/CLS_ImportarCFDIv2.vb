@@ -149,18 +149,19 @@ Public Class CLS_ImportarCFDIv2
             Me.Message.Title = "Leyendo información del directorio..."
             Me.Message.Total = indexLimit
             Dim dif As Integer = 0
+            Dim batchLimit As Integer = LIMIT_XML
 
             ' Splits the files into lists of LIMIT_XML paths. With 2,500 files and a limit of
             ' 1,000, the batches hold 1,000, 1,000 and 500 paths. An empty directory yields no
             ' batch, so only the additional books step runs.
             For Each file As FileInfo In files
-                If counter = LIMIT_XML Then
+                If counter = batchLimit Then
                     countOfLists.Add(lstcount)
                     lstcount = New List(Of String)
                     counter = 0
                     dif = indexLimit - i
-                    If dif < LIMIT_XML Then
-                        LIMIT_XML = dif
+                    If dif < batchLimit Then
+                        batchLimit = dif
                     End If
                 End If
                 lstcount.Add(file.FullName.Trim)
@@ -276,7 +277,7 @@ Public Class CLS_ImportarCFDIv2
         Next
 
         ' Runs once after all batches, on its own connections, outside the batch transactions.
-        ImportBooksAdicionales(loader.GetDsAditionals(), ConnectionString)
+        message &= ImportBooksAdicionales(loader.GetDsAditionals(), ConnectionString)
         Return message
     End Function
 
@@ -298,6 +299,7 @@ Public Class CLS_ImportarCFDIv2
             curentFolioSegundaParte As Integer = 0, curentFolioRecibo As Integer = 0, curentFolioNumOrden As Integer = 0, curentFolioComerExt As Integer = 0, curentFolioComerExtMerc As Integer = 0,
             curentFolioDescEsp As Integer = 0, curentFolioValesDeDespensaEnc As Integer = 0, curentFolioValesDeDespensaDet As Integer = 0, curentFolioCuentaCombustible As Integer = 0,
             curentFolioACuentaTerceros As Integer = 0, curentFolioTipoRelacionCFDI As Integer = 0, curentFolioUUIDRelacionadoCFDI As Integer = 0, curentFolioPagosImpuestos As Integer = 0
+        Dim pagosImpuestosAsignados As Boolean = False
 
         ' Cases run in the order of _ConfigFields, and a child table adds the offset its
         ' parent case left behind. If the parent table comes later in that list or has no
@@ -371,6 +373,7 @@ Public Class CLS_ImportarCFDIv2
                     Case "ComplementosPagosImpuestos"
                         curentFolioPagosImpuestos = _gMaestraDAL.GetFolioOnly(config.BookDestino, connection, transacConnection)
                         curentFolioPagosImpuestos -= 1
+                        pagosImpuestosAsignados = True
                         For Each row As DataRow In dataToImport.Tables("ComplementosPagosImpuestos").Rows
                             row("NUM_DOC") = curentFolioPagosImpuestos + Convert.ToInt32(row("NUM_DOC").ToString())
                             row("OperacionId") = curentFolioOperation + Convert.ToInt32(row("OperacionId").ToString())
@@ -381,16 +384,16 @@ Public Class CLS_ImportarCFDIv2
                         For Each row As DataRow In dataToImport.Tables("ComplementosPagosTraslado").Rows
                             row("NUM_DOC") = curentFolioPrimeraParte + Convert.ToInt32(row("NUM_DOC").ToString())
                             ' OperacionId is shifted by the ComplementosPagosImpuestos offset
-                            ' when that case ran with a folio above 0, and by the
+                            ' when that case ran, and by the
                             ' ComplementosPagosPago offset otherwise.
-                            row("OperacionId") = If(curentFolioPagosImpuestos > 0, curentFolioPagosImpuestos, curentFolioOperation) + Convert.ToInt32(row("OperacionId").ToString())
+                            row("OperacionId") = If(pagosImpuestosAsignados, curentFolioPagosImpuestos, curentFolioOperation) + Convert.ToInt32(row("OperacionId").ToString())
                         Next
                     Case "ComplementosPagosRetencion"
                         curentFolioSegundaParte = _gMaestraDAL.GetFolioOnly(config.BookDestino, connection, transacConnection)
                         curentFolioSegundaParte -= 1
                         For Each row As DataRow In dataToImport.Tables("ComplementosPagosRetencion").Rows
                             row("NUM_DOC") = curentFolioSegundaParte + Convert.ToInt32(row("NUM_DOC").ToString())
-                            row("OperacionId") = If(curentFolioPagosImpuestos > 0, curentFolioPagosImpuestos, curentFolioOperation) + Convert.ToInt32(row("OperacionId").ToString())
+                            row("OperacionId") = If(pagosImpuestosAsignados, curentFolioPagosImpuestos, curentFolioOperation) + Convert.ToInt32(row("OperacionId").ToString())
                         Next
                     Case "ComplementosPagosTotales"
                         curentFolioRecibo = _gMaestraDAL.GetFolioOnly(config.BookDestino, connection, transacConnection)
@@ -414,7 +417,7 @@ Public Class CLS_ImportarCFDIv2
                         For Each row As DataRow In dataToImport.Tables("AddendaNumOrden").Rows
                             ' A null NUM_DOC counts as 0, so with a folio of 200 that row gets
                             ' 199.
-                            row("NUM_DOC") = curentFolioNumOrden + If(row("NUM_DOC") <> DBNull.Value, Convert.ToInt32(row("NUM_DOC").ToString()), 0)
+                            row("NUM_DOC") = curentFolioNumOrden + If(row("NUM_DOC") IsNot DBNull.Value, Convert.ToInt32(row("NUM_DOC").ToString()), 0)
                         Next
                     Case "ComercioExterior"
                         curentFolioComerExt = _gMaestraDAL.GetFolioOnly(config.BookDestino, connection, transacConnection)
@@ -476,6 +479,7 @@ Public Class CLS_ImportarCFDIv2
                         Next
                     Case "UUIDRelacionadoCFDI"
                         curentFolioUUIDRelacionadoCFDI = _gMaestraDAL.GetFolioOnly(config.BookDestino, connection, transacConnection)
+                        curentFolioUUIDRelacionadoCFDI -= 1
                         For Each row As DataRow In dataToImport.Tables("UUIDRelacionadoCFDI").Rows
                             row("NUM_DOC") = curentFolioUUIDRelacionadoCFDI + Convert.ToInt32(row("NUM_DOC").ToString())
                             row("IdTipo") = curentFolioTipoRelacionCFDI + Convert.ToInt32(row("IdTipo").ToString())
@@ -721,7 +725,7 @@ Public Class CLS_ImportarCFDIv2
                             ' Must run before the command is built: it rewrites Fields in the
                             ' row found by BookName, and @p3 reads Fields afterwards.
                             CreateBookTemp(dr("Book").ToString(), dr("TableTemp").ToString(), _dsAditionals, connection)
-                            Dim strMessage As String = InsertTable(GetDataTempByBookName((dr("Book").ToString()), _dsAditionals), dr("TableTemp").ToString(), connection)
+                            Dim strMessage As String = InsertTable(GetColumnsOfTemp(GetDataTempByBookName((dr("Book").ToString()), _dsAditionals), dr("Fields").ToString()), dr("TableTemp").ToString(), connection)
                             If String.IsNullOrEmpty(strMessage) Then
                                 Dim dt As New DataTable
                                 Using command As New SqlCommand("EXEC [dbo].[SP_BulkInsertToTables] @p0, @p1, @p2, @p3, @p4, @p5", connection)
@@ -738,7 +742,7 @@ Public Class CLS_ImportarCFDIv2
                                 ' The procedure reports failure through the first cell of its
                                 ' result; any non-empty value there is raised as this book's
                                 ' error.
-                                If (dt IsNot Nothing AndAlso dt.Rows.Count > 0 AndAlso (dt.Rows.Item(0).Item(0) <> DBNull.Value AndAlso Not (String.IsNullOrEmpty(dt.Rows.Item(0).Item(0).ToString())))) Then
+                                If (dt IsNot Nothing AndAlso dt.Rows.Count > 0 AndAlso (dt.Rows.Item(0).Item(0) IsNot DBNull.Value AndAlso Not (String.IsNullOrEmpty(dt.Rows.Item(0).Item(0).ToString())))) Then
                                     Throw New Exception(dt.Rows.Item(0).Item(0).ToString())
                                 End If
                             Else
@@ -758,7 +762,7 @@ Public Class CLS_ImportarCFDIv2
             End If
             Return message
         Catch ex As Exception
-            Return String.Empty
+            Return message & String.Format("{0}|", ex.Message)
         End Try
     End Function
 
@@ -830,6 +834,11 @@ Public Class CLS_ImportarCFDIv2
                 dtResult = Nothing
         End Select
         Return dtResult
+    End Function
+
+    Private Function GetColumnsOfTemp(dt As DataTable, fields As String) As DataTable
+        If dt Is Nothing OrElse String.IsNullOrEmpty(fields) Then Return dt
+        Return dt.DefaultView.ToTable(False, fields.Split(","c))
     End Function
 
     ''' <summary>
