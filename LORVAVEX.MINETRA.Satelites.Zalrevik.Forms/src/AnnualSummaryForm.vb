@@ -55,7 +55,7 @@ Public Class AnnualSummaryForm
             If String.Compare(e.DataField.Caption, "Total", True) = 0 OrElse String.Compare(e.DataField.Caption, "Iva", True) = 0 OrElse String.Compare(e.DataField.Caption, "SubTotal", True) = 0 Then
                 If Not e.Value Is Nothing Then
                     If Not IsDBNull(e.Value) Then
-                        If Convert.ToInt64(e.Value) < 0 Then
+                        If Convert.ToDecimal(e.Value) < 0 Then
                             e.Appearance.ForeColor = Color.Red
                         End If
                     End If
