@@ -56,6 +56,7 @@ Partial Public Class BulkXmlImportForm
                 End If
                 Me.Close()
                 Me.Dispose()
+                Exit Sub
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -243,8 +244,7 @@ Partial Public Class BulkXmlImportForm
     ''' </summary>
     Private Sub ImportXmlPathButtonEdit_ButtonClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles ImportProcesedPathButtonEdit.ButtonClick, ImportXmlPathButtonEdit.ButtonClick, ImportErrorPathButtonEdit.ButtonClick
         Try
-            FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 TryCast(sender, ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
             End If
         Catch ex As Exception
