@@ -196,7 +196,7 @@ Partial Public Class BulkXmlImportForm
         Dim gmaestraBAL As New Core.BusinessLayer.CLS_gMaestraBAL
         Dim gmaestraInfo As Core.EntityObjects.CLS_gMaestraInfo = Core.BusinessLayer.CLS_IoXMLBAL.CreategMaestraObject(Row)
         ' num_doc must be non-null and fit in an Int32, or CInt throws.
-        gmaestraInfo.ID = CInt(Row("num_doc"))
+        If gmaestraInfo IsNot Nothing Then gmaestraInfo.ID = CInt(Row("num_doc"))
 
         Dim errores As Integer = 0
         Dim validos As Integer = 0
