@@ -17,8 +17,8 @@ Partial Public Class BulkXmlImportForm
 
     ''' <summary>
     ''' Imports a single XML file. It checks for duplicates, builds all rows in memory, logs the
-    ''' attempt and inserts everything in one call at the end. Every exception ends in the empty
-    ''' outer handler, so callers get no failure signal. Results are reported through
+    ''' attempt and inserts everything in one call at the end. Every exception ends in the
+    ''' outer handler, which saves a log entry with its message. Results are reported through
     ''' ResultMessage on the import row and through the log.
     ''' </summary>
     Private Sub ImportarXMLBULKNormal(FilePath As String, MoveXML As Boolean)
@@ -145,8 +145,8 @@ Partial Public Class BulkXmlImportForm
                 Dim odoXMLBAL As New CLS_IoXMLBAL() With {.FacturakInfo = oFacturakInfo}
                 Dim ocgDR As DataRow = ImportDocument(oGeneralConfigInfo, FilePath, ErrorPath, oBitacoraInfo)
                 ' An error from ImportDocument is thrown before the inner Try, so its Finally
-                ' does not run and no log entry is saved for this file. The outer handler
-                ' discards the exception.
+                ' does not run. The outer handler saves a log entry with the exception
+                ' message.
                 If Not String.IsNullOrEmpty(ocgDR("ResultMessage").ToString()) Then
                     Throw New Exception(ocgDR("ResultMessage").ToString())
                 End If
@@ -207,13 +207,13 @@ Partial Public Class BulkXmlImportForm
                             ogValesDeDespensa = GetComplementoValesDeDespensa(oMaestraInfo)
                         End If
 
-                        TrasladosList = If(oVersionCm = "3.2", oMaestraBaseDAL.GetImpuestosTrasladados32G(ocomprobante_3_2), oMaestraBaseDAL.GetImpuestosTrasladados33G(occ_3_3))
-                        RetencionesList = If(oVersionCm = "3.2", oMaestraBaseDAL.GetImpuestosRetenidos32G(ocomprobante_3_2), oMaestraBaseDAL.GetImpuestosRetenidos33G(occ_3_3))
+                        TrasladosList = If(oVersionCm <> "3.3", oMaestraBaseDAL.GetImpuestosTrasladados32G(ocomprobante_3_2), oMaestraBaseDAL.GetImpuestosTrasladados33G(occ_3_3))
+                        RetencionesList = If(oVersionCm <> "3.3", oMaestraBaseDAL.GetImpuestosRetenidos32G(ocomprobante_3_2), oMaestraBaseDAL.GetImpuestosRetenidos33G(occ_3_3))
                         ' 3.2 files have no payment complement, so ogPagosList is Nothing for
                         ' them, and only the 3.3 branch reads its Count.
                         Dim ogPagosList As List(Of CLS_Pago) = If(oVersionCm = "3.3", oMaestraBaseDAL.GetPagosG(oFullXMLPath), Nothing)
 
-                        If (oVersionCm = "3.2") Then
+                        If (oVersionCm <> "3.3") Then
                             MessageError = oMaestraDAL.BuildDataBooksG(oMaestraInfo, ocgComprobanteInfo, TrasladosList, RetencionesList, ogPagosList, ComplementoComercioExterior, oFullXMLPath, ogAddendaNumOrden, ogValesDeDespensa)
                             If Not String.IsNullOrEmpty(MessageError) Then
                                 Throw New Exception(MessageError)
@@ -581,6 +581,8 @@ Partial Public Class BulkXmlImportForm
                         Catch ex As Exception
                             'If this fails, do not tire.
                         End Try
+                    Else
+                        Throw New Exception("El archivo no es un comprobante válido")
                     End If
 
                 Catch ex As Exception
@@ -643,6 +645,11 @@ Partial Public Class BulkXmlImportForm
                 ' was recorded. An empty return is taken as success and gates the status check
                 ' with the tax authority.
                 Dim ocgmXML As String = If(oListaUUID.Count > 0, oMaestraDAL.InsertBooksG(), String.Empty)
+                If Not String.IsNullOrEmpty(ocgmXML) Then
+                    ocgDR("ResultMessage") = ocgmXML
+                    oBitacoraInfo.Message = ocgmXML
+                    oBitacoraBAL.Save(oBitacoraInfo)
+                End If
                 If String.IsNullOrEmpty(ocgmXML) AndAlso ChkEValidaEstatusSAT.Checked Then
                     'Se inserta valida esstatus SAT
                     ValidarDocumentosBULK(oMaestraDT)
@@ -651,7 +658,21 @@ Partial Public Class BulkXmlImportForm
             End If
 
         Catch ex As Exception
-
+            Try
+                Dim oErrorBitacoraInfo As New CLS_BitacoraInfo
+                oErrorBitacoraInfo.FileName = If(String.IsNullOrEmpty(FilePath), "Archivo Invalido", Path.GetFileName(FilePath))
+                oErrorBitacoraInfo.FechaImportacion = Now.Date
+                oErrorBitacoraInfo.XML = "No se reconoce como archivo válido."
+                oErrorBitacoraInfo.FullFileName = If(String.IsNullOrEmpty(FilePath), "Archivo Invalido", FilePath)
+                oErrorBitacoraInfo.Origen = "Desconocido"
+                oErrorBitacoraInfo.FechaDeEvento = Now.Date
+                oErrorBitacoraInfo.Message = sqlEscape(ex.Message.StringLimit(100, "..."))
+                oErrorBitacoraInfo.Usuario = gUsuario.Login
+                oErrorBitacoraInfo.Evento = "Importación"
+                Dim oErrorBitacoraBAL As New CLS_BitacoraBAL
+                oErrorBitacoraBAL.Save(oErrorBitacoraInfo)
+            Catch
+            End Try
         End Try
 
     End Sub
