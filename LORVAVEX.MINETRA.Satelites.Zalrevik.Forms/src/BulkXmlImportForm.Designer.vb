@@ -219,7 +219,7 @@ Partial Class BulkXmlImportForm
         '
         Me.DirectoryBarButtonItem.Caption = "Directorio"
         Me.DirectoryBarButtonItem.Id = 13
-        Me.DirectoryBarButtonItem.ImageOptions.LargeImageIndex = 6
+        Me.DirectoryBarButtonItem.ImageOptions.LargeImageIndex = 5
         Me.DirectoryBarButtonItem.Name = "DirectoryBarButtonItem"
         '
         'RibbonPageGroup3
