@@ -347,16 +347,19 @@ Partial Public Class CfdiImportForm
                             ' The PDF opens through the file association of the temp file.
                             ' WaitForExit blocks this form until the viewer process ends, so the
                             ' file is deleted only after the viewer is closed.
+                            ' When an already running viewer takes the file, no process is
+                            ' attached and the file stays in the temp directory.
                             lobjProc.StartInfo.FileName = lsFileNameTemp
-                            lobjProc.Start()
-                            lobjProc.WaitForExit()
+                            If lobjProc.Start() Then
+                                lobjProc.WaitForExit()
 
-                            ' A failed delete is ignored on purpose so the view still completes.
-                            ' The file then stays in the temp directory.
-                            Try
-                                File.Delete(lsFileNameTemp)
-                            Catch ex As Exception
-                            End Try
+                                ' A failed delete is ignored on purpose so the view still completes.
+                                ' The file then stays in the temp directory.
+                                Try
+                                    File.Delete(lsFileNameTemp)
+                                Catch ex As Exception
+                                End Try
+                            End If
 
                         End If
                     Else
@@ -463,16 +466,18 @@ Partial Public Class CfdiImportForm
                                                        2)
                     End If
 
-                    Dim loReport As New WinForms.eBook.CLS_Report
-                    If loFileAttach IsNot Nothing AndAlso loFileAttach.Id > 0 Then
-                        loReport.PerformReport(loDocFormatInfo.Id, larrIds, 0, loFileAttach.Id)
-                    Else
-                        loReport.PerformReport(loDocFormatInfo.Id, larrIds, 0)
-                    End If
-
-                    ' This must pass the same 98 and ID used in BuildAndInsertQRCode above, or the
-                    ' inserted QR record stays behind.
-                    QRCodeBAL.DeleteQRCode(98, lgMaestra.ID)
+                    Try
+                        Dim loReport As New WinForms.eBook.CLS_Report
+                        If loFileAttach IsNot Nothing AndAlso loFileAttach.Id > 0 Then
+                            loReport.PerformReport(loDocFormatInfo.Id, larrIds, 0, loFileAttach.Id)
+                        Else
+                            loReport.PerformReport(loDocFormatInfo.Id, larrIds, 0)
+                        End If
+                    Finally
+                        ' This must pass the same 98 and ID used in BuildAndInsertQRCode above, or the
+                        ' inserted QR record stays behind.
+                        QRCodeBAL.DeleteQRCode(98, lgMaestra.ID)
+                    End Try
                 End If
             Catch e1 As Exception
                 MessageBox.Show(e1.Message & vbNewLine & e1.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
