@@ -35,6 +35,9 @@ Imports ImportCore.BusinessLayer
 Partial Public Class CfdiImportForm
     Inherits eBookGeneralRibbonForm
 
+    ' Payroll records whose Total has already been converted with the exchange rate.
+    Private ReadOnly m_NominaConvertidas As New System.Runtime.CompilerServices.ConditionalWeakTable(Of CLS_gMaestraInfo, Object)
+
     Private Sub CambiarañoBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles CambiarañoBarButtonItem.ItemClick
         ' bEnableEvents keeps this handler from running again while a dialog or a long action is
         ' in progress. The Finally block always restores it.
@@ -141,9 +144,9 @@ Partial Public Class CfdiImportForm
             ' Downloads run only for a partial selection. With every row selected, nothing is
             ' written and no message is shown.
             If Not TempGridCheckMarksSelection Is Nothing AndAlso TempGridCheckMarksSelection.SelectedCount > 0 AndAlso TempGridCheckMarksSelection.IsSelectedAll = False Then
-                FolderBrowserDialog1.ShowDialog()
+                Dim dlgResult As DialogResult = FolderBrowserDialog1.ShowDialog()
 
-                If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+                If dlgResult = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
 
                     For xRecord = 0 To TempGridCheckMarksSelection.SelectedCount - 1
                         Dim ZalrevikInfo As CLS_gMaestraInfo = TryCast(TempGridCheckMarksSelection.GetSelectedRow(xRecord), CLS_gMaestraInfo)
@@ -325,7 +328,10 @@ Partial Public Class CfdiImportForm
                                     ' 20 becomes -2000. These assignments change the objects held
                                     ' in m_gMaestraList, so the new values remain when another
                                     ' group is selected later.
-                                    tmpInfo.Total = tmpInfo.Total * If(tmpInfo.TipoDeCambio > 0, tmpInfo.TipoDeCambio, 1) * -1
+                                    If Not m_NominaConvertidas.TryGetValue(tmpInfo, Nothing) Then
+                                        tmpInfo.Total = tmpInfo.Total * If(tmpInfo.TipoDeCambio > 0, tmpInfo.TipoDeCambio, 1) * -1
+                                        m_NominaConvertidas.Add(tmpInfo, Nothing)
+                                    End If
                                 Else 'Facturas Proveedores
                                     ' Supplier amounts are forced negative and this branch can run
                                     ' repeatedly without changing the result: 150 becomes -150,
