@@ -156,6 +156,7 @@ Partial Public Class CfdiImportForm2
 #Region "Eventos Barras"
 
     Private Sub ImportDayBarButtonItem_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ImportDayBarButtonItem.ItemClick
+        If WSBackgroundWorker.IsBusy Then Exit Sub
         Try
             If bEnableEvents Then
                 bEnableEvents = False
@@ -231,8 +232,9 @@ Partial Public Class CfdiImportForm2
         Handles WSBarButtonItem.ItemClick
 
         Try
-            Dim frm As New xGDC330010
-            frm.ShowDialog()
+            Using frm As New xGDC330010
+                frm.ShowDialog()
+            End Using
         Catch ex As Exception
             MessageBox.Show(String.Format("WSBarButtonItem_ItemClick: {0}", ex.Message),
                             "Información",
@@ -348,7 +350,7 @@ Partial Public Class CfdiImportForm2
                 End If
             Next
         Catch ex As Exception
-
+            Throw
         End Try
 
         'Si no se encuentra ninguna conexion buscara en la conexion por defecto
@@ -356,21 +358,23 @@ Partial Public Class CfdiImportForm2
             Import(Row, BitacoraInfo)
         End If
 
-        'Importacion para la Base del Emisor
-        If Conn <> "" Then
-            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = Conn
-            Import(Row, BitacoraInfo)
+        Try
+            'Importacion para la Base del Emisor
+            If Conn <> "" Then
+                LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = Conn
+                Import(Row, BitacoraInfo)
 
-        End If
+            End If
 
-        'Importacion para la base del Receptor
-        If Conn2 <> "" Then
-            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = Conn2
-            Import(Row, BitacoraInfo)
-        End If
-
-        'Regresa al valor por defecto
-        LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = Str
+            'Importacion para la base del Receptor
+            If Conn2 <> "" Then
+                LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = Conn2
+                Import(Row, BitacoraInfo)
+            End If
+        Finally
+            'Regresa al valor por defecto
+            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = Str
+        End Try
     End Sub
 
 #End Region
