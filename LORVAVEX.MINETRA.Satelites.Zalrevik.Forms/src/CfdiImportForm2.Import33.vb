@@ -110,15 +110,15 @@ Partial Public Class CfdiImportForm2
         dsComprobante.ReadXml(xmlReader1)
 
         _gMaestraInfo = CLS_IoXMLBAL.CreategMaestraObject(Row)
-        ' Keeps the UUID as read. Both loops below overwrite _gMaestraInfo.uuid with suffixed
-        ' values and build every suffix from this base.
-        uuid = _gMaestraInfo.uuid
 
         Comprobante33 = cfdv3_3.Comprobante.LoadFromFile(Row("FullFileName"))
 
         If _gMaestraInfo Is Nothing Then
             Throw New Exception("No he podido crear el objeto gMaestraInfo")
         Else
+            ' Keeps the UUID as read. Both loops below overwrite _gMaestraInfo.uuid with suffixed
+            ' values and build every suffix from this base.
+            uuid = _gMaestraInfo.uuid
             _gMaestraInfo.Descuento = Me.GetDescuento33(Comprobante33)
         End If
 
@@ -455,9 +455,9 @@ Partial Public Class CfdiImportForm2
         Dim gMaestraInfo As CLS_gMaestraInfo
 
         gMaestraInfo = CLS_IoXMLBAL.CreategMaestraObject(Row)
-        gMaestraInfo.ID = Row("IdgMaestra")
 
         If Not gMaestraInfo Is Nothing Then
+            gMaestraInfo.ID = Row("IdgMaestra")
             Dim IsValid As Boolean = True
             Dim IsCancelled As Boolean = False
             Dim valid_docs As Integer = 0
