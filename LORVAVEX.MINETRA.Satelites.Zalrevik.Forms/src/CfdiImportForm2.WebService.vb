@@ -62,21 +62,27 @@ Partial Public Class CfdiImportForm2
             Me.XMLALEN = New List(Of ListaXML)
 
             Me.ErrorQuery = New List(Of Date)
-            Me.CancelBarButtonItem.Enabled = True
-            Me.ImportDayBarButtonItem.Enabled = False
+            Dim Fini As Date
+            Dim Ffin As Date
+            Me.Invoke(New MethodInvoker(Sub()
+                                            Me.CancelBarButtonItem.Enabled = True
+                                            Me.ImportDayBarButtonItem.Enabled = False
+                                            Fini = Convert.ToDateTime(Me.FiniTextEdit.EditValue)
+                                            Ffin = Convert.ToDateTime(Me.FfinTextEdit.EditValue)
+                                        End Sub))
             Me.SplashScreenManager2.ShowWaitForm()
             Me.SplashScreenManager2.SetWaitFormCaption($"Obteniendo información")
-            Dim Fini As Date = Convert.ToDateTime(Me.FiniTextEdit.EditValue)
-            Dim Ffin As Date = Convert.ToDateTime(Me.FfinTextEdit.EditValue)
             Me.gConfiguracionWSBAL = New CLS_gConfiguracionWS_BAL
             Dim gConfiguracionWS As CLS_gConfiguracionWS_Info = Me.gConfiguracionWSBAL.GetEntityObject
             If (gConfiguracionWS Is Nothing) Then Throw New Exception($"No se ha encontrado la configuración del Web service")
             Dim tryQuery As Integer = 0
-            While Fini <= Ffin
+            While Fini <= Ffin AndAlso Not CancelImport AndAlso Not WSBackgroundWorker.CancellationPending
                 Dim SI_ListaXML_OB As ServiceReference1_LANTERO.SI_ListaXML_OBClient = ConnectionWS()
+                If SI_ListaXML_OB Is Nothing Then Exit While
                 If Me.TipoDocumentoLookUpEdit.EditValue = "ALL" Then
                     Try
                         For Each item As System.Data.DataRow In dsTiposDocumentos.HeaderTable.Rows
+                            If CancelImport OrElse WSBackgroundWorker.CancellationPending Then Exit For
                             Try
                                 If (Not item("TypeDocument").Equals("ALL")) Then
                                     Dim rsdsselopt As New List(Of ServiceReference1_LANTERO.RSDSSELOPT)
@@ -147,6 +153,7 @@ Partial Public Class CfdiImportForm2
                     End Try
 
                 End If
+                If SI_ListaXML_OB IsNot Nothing Then SI_ListaXML_OB.Abort()
             End While
 
         Catch ex As System.Threading.ThreadAbortException
