@@ -80,7 +80,7 @@ Public Class xGDC220010
 
             Select Case e.Response.StepCustom
                 Case "ERROR"
-                    MessageBox.Show(e.Response.StrValue, "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    MessageBox.Show(e.Response.MssgError, "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Case "CANCELLED"
                     MessageBox.Show(e.Response.StrValue, "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Case "SHOWLOADING"
