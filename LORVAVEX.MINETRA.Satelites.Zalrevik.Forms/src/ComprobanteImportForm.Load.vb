@@ -74,10 +74,12 @@ Partial Public Class ComprobanteImportForm
                         SearchBarButtonItem.PerformClick()
                     End If
                 Catch ex As Exception
-                    ' In automatic runs errors are dropped silently, so no dialog can block an
-                    ' unattended import.
+                    ' In automatic runs errors go to the import log instead of a dialog, so no
+                    ' dialog can block an unattended import.
                     If Not IsAutomatic Then
                         MessageBox.Show(ex.Message + vbNewLine + ex.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Else
+                        saveLog(ex.Message, "ERROR")
                     End If
                 Finally
                     bStart = True
