@@ -156,6 +156,7 @@ Partial Public Class ComprobanteImportForm
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
+            Dim bThreadStarted As Boolean = False
 
 
             Try
@@ -184,18 +185,23 @@ Partial Public Class ComprobanteImportForm
                     If Not String.IsNullOrEmpty(FfinTextEdit.Text) Then Ffin = Date.Parse(FfinTextEdit.EditValue)
 
                     ' The Finally below runs as soon as the thread is handed to CallBack, not when
-                    ' the import ends, so bEnableEvents is true again and the cursor is reset
-                    ' while the folder is still being processed.
+                    ' the import ends, so the cursor is reset while the folder is still being
+                    ' processed. bEnableEvents stays false until the thread finishes.
                     CallBack.RunMethod(New System.Threading.Thread(Sub()
-                                                                       Dim ImportXMLBAL As New CLS_IoXMLBAL With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.CONN_STRING_BOOK}
-                                                                       ' This still reads
-                                                                       ' ValidatedFilesGridControl.DataSource from the
-                                                                       ' worker thread, so that table is filled off the UI
-                                                                       ' thread.
-                                                                       ImportXMLBAL.ProcesaVariosDocumentosLibremete(generalConfigInfo, filepath, ProcesedPath, ErrorPath, ValidatedFilesGridControl.DataSource, Fsucursal, SucursalText, ProgramName, Finicio, Ffin)
-                                                                       SetProgramMessage("")
-                                                                       MsgBox("Proceso Terminado", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Informacion")
+                                                                       Try
+                                                                           Dim ImportXMLBAL As New CLS_IoXMLBAL With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.CONN_STRING_BOOK}
+                                                                           ' This still reads
+                                                                           ' ValidatedFilesGridControl.DataSource from the
+                                                                           ' worker thread, so that table is filled off the UI
+                                                                           ' thread.
+                                                                           ImportXMLBAL.ProcesaVariosDocumentosLibremete(generalConfigInfo, filepath, ProcesedPath, ErrorPath, ValidatedFilesGridControl.DataSource, Fsucursal, SucursalText, ProgramName, Finicio, Ffin)
+                                                                           SetProgramMessage("")
+                                                                           MsgBox("Proceso Terminado", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Informacion")
+                                                                       Finally
+                                                                           bEnableEvents = True
+                                                                       End Try
                                                                    End Sub))
+                    bThreadStarted = True
 
                 End If
 
@@ -203,7 +209,7 @@ Partial Public Class ComprobanteImportForm
             Catch ex As Exception
                 MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
-                bEnableEvents = True
+                If Not bThreadStarted Then bEnableEvents = True
                 Me.Cursor = Cursors.Default
                 If SplashScreenManager2.IsSplashFormVisible Then
                     SplashScreenManager2.CloseWaitForm()
@@ -245,10 +251,12 @@ Partial Public Class ComprobanteImportForm
 
     Private Sub PreviewBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles PreviewBarButtonItem.ItemClick
 
+        Dim bOwner As Boolean = False
         Try
 
             If bEnableEvents Then
                 bEnableEvents = False
+                bOwner = True
                 Me.Cursor = Cursors.WaitCursor
                 ValidatedFilesGridControl.ShowPrintPreview()
 
@@ -257,8 +265,10 @@ Partial Public Class ComprobanteImportForm
 
         Catch ex As Exception
         Finally
-            bEnableEvents = True
-            Me.Cursor = Cursors.Default
+            If bOwner Then
+                bEnableEvents = True
+                Me.Cursor = Cursors.Default
+            End If
         End Try
     End Sub
 
@@ -275,6 +285,7 @@ Partial Public Class ComprobanteImportForm
 
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             bEnableEvents = True
             Me.Cursor = Cursors.Default
@@ -314,8 +325,7 @@ Partial Public Class ComprobanteImportForm
     ''' </summary>
     Private Sub ImportXmlPathButtonEdit_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles ImportProcesedPathButtonEdit.ButtonClick, ImportXmlPathButtonEdit.ButtonClick, ImportErrorPathButtonEdit.ButtonClick
         Try
-            FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
             End If
         Catch ex As Exception
