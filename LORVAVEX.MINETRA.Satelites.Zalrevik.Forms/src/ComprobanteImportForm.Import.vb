@@ -128,6 +128,7 @@ Partial Public Class ComprobanteImportForm
             ' These are three separate checks, not ElseIf. When both issuer and receiver are
             ' registered companies, Import runs twice for the same row, once per match.
             If ConnEntidad = "" AndAlso ConnOtraEntidad = "" Then
+                CONFIG.SystemConnectionString = SelectedConnectionString
                 Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
             End If
             If ConnEntidad <> "" Then
@@ -138,6 +139,7 @@ Partial Public Class ComprobanteImportForm
                 CONFIG.SystemConnectionString = ConnOtraEntidad
                 Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
             End If
+            CONFIG.SystemConnectionString = SelectedConnectionString
 
         Catch
 
@@ -145,11 +147,7 @@ Partial Public Class ComprobanteImportForm
 
     End Sub
     Private Sub Import(Row As DataRow, Counter As Integer, BitacoraInfo As CLS_BitacoraInfo, ProcessedPath As String, ErrorPath As String)
-        ' From here on the global connection always equals SelectedConnectionString, and every BAL
-        ' created below takes that value.
-        If SelectedConnectionString <> CONFIG.SystemConnectionString Then
-            CONFIG.SystemConnectionString = SelectedConnectionString
-        End If
+        ' The caller sets the global connection, and every BAL created below takes that value.
         Dim gMaestraBAL As New CLS_gMaestraBAL With {.ConnectionString = CONFIG.SystemConnectionString}
         Dim gComprobanteBAL As New CLS_gComprobanteBAL With {.ConnectionString = CONFIG.SystemConnectionString}
         Dim gTrasladosBAL As New CLS_gTrasladosBAL With {.ConnectionString = CONFIG.SystemConnectionString}
