@@ -61,11 +61,11 @@ Partial Public Class ComprobanteImportForm
 
             '/Datos referentes al Encabezado
             Dim gMaestraObject As CLS_gMaestraInfo = CLS_IoXMLBAL.CreategMaestraObject(Row, [GLOBAL].CONFIG.SystemConnectionString)
+            If gMaestraObject Is Nothing Then Throw New Exception("No he podido crear el objeto gMaestraInfo")
             Dim xUUID As String = gMaestraObject.uuid
             ' Loaded straight from the file, so this object still has the nodes that were stripped
             ' from CFDXML above.
             Dim Comprobante As cfdv3_3.Comprobante = cfdv3_3.Comprobante.LoadFromFile(Row("FullFileName"))
-            If gMaestraObject Is Nothing Then Throw New Exception("No he podido crear el objeto gMaestraInfo")
 
             'El descuento siempre debe poblarse del xml y no de la tabla de cat productos
             gMaestraObject.Descuento = GetDescuento33(Comprobante)
@@ -420,8 +420,7 @@ Partial Public Class ComprobanteImportForm
         Try
             ' The dialog is shared by both import edits. SelectedPath is empty only until a folder
             ' has been chosen once.
-            FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 ' sender is the ButtonEdit whose button was pressed, so the path goes to whichever
                 ' edit raised the event.
                 TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
@@ -436,8 +435,7 @@ Partial Public Class ComprobanteImportForm
         Handles ImportXMLRecibosEdit.ButtonClick
 
         Try
-            FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
             End If
         Catch ex As Exception
@@ -463,9 +461,9 @@ Partial Public Class ComprobanteImportForm
         }
 
         Dim gMaestraInfo As CLS_gMaestraInfo = BusinessLayer.CLS_IoXMLBAL.CreategMaestraObject(Row)
-        gMaestraInfo.ID = Row("IdgMaestra")
-
         If gMaestraInfo Is Nothing Then Exit Sub
+
+        gMaestraInfo.ID = Row("IdgMaestra")
 
         Dim ValidateResult As Boolean = True
         Dim CancelationResult As Boolean = False
