@@ -39,7 +39,7 @@ Partial Public Class ComprobanteImportForm
             Dim oCompaniaBal As New CLS_CompaniaBAL
             CompanyInfo = oCompaniaBal.GetCompaniaInfo
             If CompanyInfo Is Nothing Then
-                If MessageBox.Show(String.Format("Configure los datos de la compañia antes de continuar.{0}¿Abrir configuración?", vbCrLf), _
+                If Not IsAutomatic AndAlso MessageBox.Show(String.Format("Configure los datos de la compañia antes de continuar.{0}¿Abrir configuración?", vbCrLf), _
                                     "", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
                     Dim book As New CLS_BookInfo
                     ' Replaces the instance created on the line above with the book looked up
@@ -182,9 +182,12 @@ Partial Public Class ComprobanteImportForm
                 ' A single selected company scans only the Emitidas folder; Recibidas and
                 ' Recibos are read only in the all-companies branch.
                 If ProjectId > 0 Then
-                    ' The result is not checked. If the switch returns False, CONFIG keeps the
-                    ' previous project's settings and the import below runs against them.
-                    ChangeConfig99Connection(ProjectId)
+                    ' If the switch returns False, CONFIG may still hold the previous
+                    ' project's settings, so nothing is imported unless that project is
+                    ' already the active one.
+                    If Not ChangeConfig99Connection(ProjectId) AndAlso CONFIG.ProjectCode <> ProjectId Then
+                        Throw New Exception(String.Format("No se pudo cambiar al proyecto {0}", ProjectId))
+                    End If
                     CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "CAPTIONFORM", .MssgGral = String.Format("{0} - {1}", strRFC, [GLOBAL].CONFIG.ProjectName)})
 
                     Me.OrganizeFiles.GetFiles(Me.CallBack, Emitidas, fechaInicio, fechaFin)
@@ -220,7 +223,10 @@ Partial Public Class ComprobanteImportForm
                                     ' Must run before the caption and the import so that
                                     ' ImportListFiles writes into this company's database and
                                     ' the caption shows its ProjectName.
-                                    ChangeConfig99Connection(itemEstate.IdProject)
+                                    If Not ChangeConfig99Connection(itemEstate.IdProject) AndAlso CONFIG.ProjectCode <> itemEstate.IdProject Then
+                                        saveLog(String.Format("Proyecto: {0} - No se pudo cambiar la conexión", itemEstate.IdProject), "ERROR")
+                                        Continue For
+                                    End If
                                     CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "CAPTIONFORM", .MssgGral = String.Format("{0} - {1}", itemEstate.RFC, [GLOBAL].CONFIG.ProjectName)})
                                     Dim logInfo As New CLS_BitacoraMultiempresa_Info With {.FechaEjecucion = Date.Now, .FechaInicio = IIf(fechaInicio = Nothing, fechaInicio.AddYears(2000), fechaInicio), _
                                 .FechaFin = fechaFin, .RFC = itemEstate.RFC}
@@ -257,7 +263,10 @@ Partial Public Class ComprobanteImportForm
 
                             For Each itemEstate As CLS_gConfigMultiempresa_Info In EmpresasProjectsConfig
                                 If itemEstate.IdProject > 0 Then
-                                    ChangeConfig99Connection(itemEstate.IdProject)
+                                    If Not ChangeConfig99Connection(itemEstate.IdProject) AndAlso CONFIG.ProjectCode <> itemEstate.IdProject Then
+                                        saveLog(String.Format("Proyecto: {0} - No se pudo cambiar la conexión", itemEstate.IdProject), "ERROR")
+                                        Continue For
+                                    End If
                                     CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "CAPTIONFORM", .MssgGral = String.Format("{0} - {1}", itemEstate.RFC, [GLOBAL].CONFIG.ProjectName)})
                                     Dim logInfo As New CLS_BitacoraMultiempresa_Info With {.FechaEjecucion = Date.Now, .FechaInicio = IIf(fechaInicio = Nothing, fechaInicio.AddYears(2000), fechaInicio), _
                                 .FechaFin = fechaFin, .RFC = itemEstate.RFC}
@@ -288,7 +297,10 @@ Partial Public Class ComprobanteImportForm
 
                             For Each itemEstate As CLS_gConfigMultiempresa_Info In EmpresasProjectsConfig
                                 If itemEstate.IdProject > 0 Then
-                                    ChangeConfig99Connection(itemEstate.IdProject)
+                                    If Not ChangeConfig99Connection(itemEstate.IdProject) AndAlso CONFIG.ProjectCode <> itemEstate.IdProject Then
+                                        saveLog(String.Format("Proyecto: {0} - No se pudo cambiar la conexión", itemEstate.IdProject), "ERROR")
+                                        Continue For
+                                    End If
                                     CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "CAPTIONFORM", .MssgGral = String.Format("{0} - {1}", itemEstate.RFC, [GLOBAL].CONFIG.ProjectName)})
                                     Dim logInfo As New CLS_BitacoraMultiempresa_Info With {.FechaEjecucion = Date.Now, .FechaInicio = IIf(fechaInicio = Nothing, fechaInicio.AddYears(2000), fechaInicio), _
                                 .FechaFin = fechaFin, .RFC = itemEstate.RFC}
