@@ -104,11 +104,11 @@ Namespace DIOT
                                         End If
 
                                         Dim sum As Decimal = (ValveDiot + ValueFact)
-                                        ' A tax cell is written only while the running total is
-                                        ' above zero. A supplier whose amounts add to zero keeps
-                                        ' an empty cell instead of 0. A total that drops to zero
-                                        ' or below keeps the last positive value.
-                                        If (sum > 0D) Then
+                                        ' A tax cell is written once the running total is not
+                                        ' zero. A supplier whose running total has always been
+                                        ' zero keeps an empty cell instead of 0. A total that
+                                        ' later drops to zero or below is written as it is.
+                                        If (sum <> 0D OrElse ValveDiot <> 0D) Then
                                             row(_item.ToUpper()) = sum
                                         End If
                                     End If
@@ -117,35 +117,34 @@ Namespace DIOT
 
                             dtDiot.Rows.Add(row)
                         Next
-
-                        ' Agregar los datos de Comercio Exterior
-                        rows = dsComercioExterior.Tables(0).Select("Aplica = True")
-
-                        ' Import declarations are added only inside the branch that found applied
-                        ' invoices. With no applied invoice, applied declarations are left out
-                        ' too.
-                        If Not rows Is Nothing AndAlso rows.Length > 0 Then
-                            For Each item As DataRow In rows
-                                Dim CountryCode As String = DIOT_BAL.GetCountryCode(item("PaisFacturacion"))
-                                Dim row As DataRow = dtDiot.NewRow()
-                                row("TIPOTERCERO") = "04"
-                                row("TIPOOPERACION") = "85"
-                                row("IDFISCAL") = item("IndentFiscalProveedor")
-                                row("NOMBREEXTRANJERO") = item("ProveedorMercancia")
-                                row("PAISRESIDENCIA") = CountryCode
-                                row("NACIONALIDAD") = CountryCode
-                                ' The import VAT is divided by the 16% rate to get the taxed base,
-                                ' so an IvaImportacion of 1,600 gives a value of 10,000. The 0.16
-                                ' literal is a Double, so the division runs in Double before it is
-                                ' stored.
-                                row("VALORACTOSBYS16%") = Convert.ToDecimal(item("IvaImportacion")) / 0.16
-                                dtDiot.Rows.Add(row)
-                            Next
-                        End If
                     Else
                         Callback.FireEvent(New LORVAVEX.PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {
                                            .StepCustom = "FINISHED",
                                            .MssgGral = "No se encontrarón Facturas validas para generar el reporte"})
+                    End If
+
+                    ' Agregar los datos de Comercio Exterior
+                    rows = dsComercioExterior.Tables(0).Select("Aplica = True")
+
+                    ' Import declarations are added whether or not applied invoices were
+                    ' found.
+                    If Not rows Is Nothing AndAlso rows.Length > 0 Then
+                        For Each item As DataRow In rows
+                            Dim CountryCode As String = DIOT_BAL.GetCountryCode(item("PaisFacturacion"))
+                            Dim row As DataRow = dtDiot.NewRow()
+                            row("TIPOTERCERO") = "04"
+                            row("TIPOOPERACION") = "85"
+                            row("IDFISCAL") = item("IndentFiscalProveedor")
+                            row("NOMBREEXTRANJERO") = item("ProveedorMercancia")
+                            row("PAISRESIDENCIA") = CountryCode
+                            row("NACIONALIDAD") = CountryCode
+                            ' The import VAT is divided by the 16% rate to get the taxed base,
+                            ' so an IvaImportacion of 1,600 gives a value of 10,000. The 0.16
+                            ' literal is a Double, so the division runs in Double before it is
+                            ' stored.
+                            row("VALORACTOSBYS16%") = Convert.ToDecimal(item("IvaImportacion")) / 0.16
+                            dtDiot.Rows.Add(row)
+                        Next
                     End If
                     ' This runs even after the "no invoices" FINISHED message, so the grid always
                     ' receives dtDiot, possibly without new rows.
@@ -327,15 +326,20 @@ Namespace DIOT
                                         lParameters.Add("@gMaestraIds", gMaestra.ID.ToString)
                                         Dim rptReport As CrystalDecisions.CrystalReports.Engine.ReportDocument = _
                                             LORVAVEX.MINETRA.WinForms.eBook.CLS_Report.LoadRPT(rptFileName, lParameters, LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
-                                        rptReport.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, outputFileName)
+                                        Try
+                                            rptReport.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, outputFileName)
+                                        Finally
+                                            rptReport.Close()
+                                            rptReport.Dispose()
+                                        End Try
                                     End If
                                 End If
                             End If
                             index += 1
                         Next
-                        ' With an empty selection in this branch no FINISHED event is sent.
-                        Callback.FireEvent(New LORVAVEX.PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED", .MssgGral = "Proceso Finalizado"})
                     End If
+                    ' The FINISHED event is sent in this branch whether or not rows were selected.
+                    Callback.FireEvent(New LORVAVEX.PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED", .MssgGral = "Proceso Finalizado"})
                 Else
                     Callback.FireEvent(New LORVAVEX.PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "SHOWSPLASH",
                                        .MssgGral = "Por favor, espere un momento...",
