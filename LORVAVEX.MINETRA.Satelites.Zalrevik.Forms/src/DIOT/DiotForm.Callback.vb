@@ -216,6 +216,7 @@ Partial Public Class DiotForm
 
         Dim mForm As New DiotThirdPartyAccountsForm
         mForm.ShowDialog()
+        mForm.Dispose()
     End Sub
 
 #End Region
