@@ -60,12 +60,6 @@ Namespace DIOT
                                                                        Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATE", .TableValue = dtFacturasDiot})
                                                                        Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATECOMERCIO", .TableValue = dsComercioExterior.Tables(0)})
                                                                        Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATEDIOT", .TableValue = dtDiot})
-                                                                       ' AndAlso binds tighter than OrElse, so this reads
-                                                                       ' as "dtDiot has rows, or dtFacturasDiot has rows".
-                                                                       ' EnabledButtons then checks dtDiot again, so the
-                                                                       ' export buttons only come on when dtDiot has rows.
-                                                                       ' Invoices alone do not enable them.
-                                                                       If Not dtDiot Is Nothing AndAlso dtDiot.Rows.Count > 0 OrElse Not dtFacturasDiot Is Nothing AndAlso dtFacturasDiot.Rows.Count > 0 Then EnabledButtons()
                                                                    Else
                                                                        dtFacturasDiot = DIOT_BAL.GetFacturasDIOT(fechaFin, Periodo, year, month)
                                                                    End If
@@ -395,9 +389,10 @@ Namespace DIOT
         ''' </summary>
         Private Sub settingsBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles settingsBarButtonItem.ItemClick
             Try
-                Dim ctrl = New DiotSettingsForm
+                Using ctrl As New DiotSettingsForm
 
-                ctrl.ShowDialog()
+                    ctrl.ShowDialog()
+                End Using
                 ' The configuration is reread after the settings dialog closes, whatever its
                 ' result, so the next XML view or preview uses the new origin.
                 GetConfig()
@@ -477,7 +472,7 @@ Namespace DIOT
 
         Private Sub TipoComprobantePivotGridField_SummaryTypeChanged(sender As Object, e As EventArgs) Handles TipoComprobantePivotGridField.SummaryTypeChanged
             Dim s = sender
-            MessageBox.Show(s)
+            MessageBox.Show(Convert.ToString(s))
         End Sub
 
         ''' <summary>
