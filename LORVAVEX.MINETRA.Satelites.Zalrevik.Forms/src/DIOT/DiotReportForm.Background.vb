@@ -374,7 +374,10 @@ Namespace DIOT
                 If configInfo.configGeneral.OriginCFDI = defaultOrigin Then
                     Dim dbReport As New CLS_ReportBAL()
                     Dim gMaestraBAL As New Core.BusinessLayer.CLS_gMaestraBAL()
-                    If selected Is Nothing OrElse selected.Length = 0 Then Exit Sub
+                    If selected Is Nothing OrElse selected.Length = 0 Then
+                        Callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "FINISHED", .MssgGral = "Debe seleccionar por lo menos un registro"})
+                        Exit Sub
+                    End If
                     Dim RutaDescarga As String = CLS_Directory.SelectPath()
                     For Each Item As Integer In selected
                         If Not FacturasGridView.IsGroupRow(Item) Then
@@ -403,7 +406,12 @@ Namespace DIOT
                                     Dim Parameters As New Hashtable()
                                     Parameters.Add("@gMaestraIds", gMaestra.ID.ToString())
                                     Dim rDocument = CLS_Report.LoadRPT(RPTFilePath, Parameters, CONFIG.SystemConnectionString)
-                                    rDocument.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, strPDFFilePath)
+                                    Try
+                                        rDocument.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, strPDFFilePath)
+                                    Finally
+                                        rDocument.Close()
+                                        rDocument.Dispose()
+                                    End Try
                                 End If
                             End If
                         End If
