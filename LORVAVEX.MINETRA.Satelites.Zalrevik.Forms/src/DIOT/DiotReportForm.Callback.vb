@@ -223,8 +223,8 @@ Partial Public Class DiotReportForm
             ds1.Tables.Add(dt)
             ds1.Tables.Add(ds.Tables(1).Copy)
             ' Both sides of the relation must have these columns. Without UUID in the drill-down
-            ' data the relation constructor throws, and the exception is only written to the
-            ' console.
+            ' data the relation constructor throws, and the exception is shown in an error
+            ' message.
             Dim parentKeychildColumns As DataColumn = ds1.Tables(0).Columns("UUID")
             Dim parentKeyParentColumns As DataColumn = ds1.Tables(1).Columns("UUIDDoctoRel")
             ' createConstraints is False, so no unique key is put on UUID. Duplicate invoice UUIDs
@@ -238,7 +238,7 @@ Partial Public Class DiotReportForm
             FacturasGridView.ExpandAllGroups()
 
         Catch ex As Exception
-            Console.WriteLine(ex.Message)
+            MessageBox.Show(String.Format("FacturasPivotGridControl_CellDoubleClick: {0}", ex.Message), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
