@@ -68,6 +68,7 @@ Public Class DiotThirdPartyAccountsForm
                 bEnableEvents = True
             End If
         Catch ex As Exception
+            bEnableEvents = True
             MessageBox.Show(String.Format("AddSimpleButton_Click: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
@@ -99,6 +100,7 @@ Public Class DiotThirdPartyAccountsForm
                 bEnableEvents = True
             End If
         Catch ex As Exception
+            bEnableEvents = True
             MessageBox.Show(String.Format("RemoveSimpleButton_Click: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
@@ -247,19 +249,23 @@ Public Class DiotThirdPartyAccountsForm
 
             For Each accountSupplier In AccountsSuppliers
                 dtAccountsSuppliers.Rows.Add(accountSupplier.ItemArray)
+                accountSupplier.Delete()
             Next
+            dtAccounts.AcceptChanges()
 
             Dim cuentasResto = dtAccounts.Select(String.Format("CodigoAgrupador Not In ('{0}') ", String.Join("','", Me.CuentasTerceros.CuentasTerceros)))
 
-            ' If every account matched the codes, dtAccounts is left unchanged.
+            ' If every account matched the codes, the matched rows were already removed from dtAccounts.
             If cuentasResto IsNot Nothing AndAlso cuentasResto.Length > 0 Then
                 dtAccounts = cuentasResto.CopyToDataTable
+                CuentasOrigenTreeList.DataSource = dtAccounts
             End If
 
             Console.WriteLine()
         Catch ex As Exception
-            ' Errors here are only written to the console; no message is shown to the user.
+            ' Errors here are written to the console and shown to the user.
             Console.WriteLine(ex.Message)
+            MessageBox.Show(String.Format("AddAccountsBarButtonItem_ItemClick: {0}", ex.Message), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 End Class
