@@ -128,6 +128,7 @@ Public Class xGDP110010
                     End If
                     Me.Cursor = Cursors.Default
                     bEnableEvents = True
+                    LoadBarButtonItem.Enabled = True
                     MessageBox.Show(e.Response.MssgError, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Case "UPDATEROW"
                     ' IntValue is the index of the row in DtFiles, so DtFiles must still be the
@@ -135,7 +136,7 @@ Public Class xGDP110010
                     DtFiles.Rows(e.Response.IntValue).Item("Status") = e.Response.MssgGral
                     FilesGridControl.DataSource = DtFiles
                     FilesGridControl.RefreshDataSource()
-                    FilesGridView.FocusedRowHandle = e.Response.IntValue
+                    FilesGridView.FocusedRowHandle = FilesGridView.GetRowHandle(e.Response.IntValue)
                     ' Both buttons stay off while an import reports rows, so no second load or
                     ' import can start during a run.
                     LoadBarButtonItem.Enabled = False
