@@ -114,10 +114,10 @@ Public Class DatabaseMigrationForm
 
             If Not String.IsNullOrEmpty(finicial) AndAlso
                         Not String.IsNullOrEmpty(ffinal) Then
-                ' dateadd(dd, datediff(dd, 0, x), 0) cuts a value to midnight, so both bounds
-                ' become the start of their day. A row stamped at midnight of the final day is
-                ' included, but one stamped later that same day is not.
-                Filter &= String.Format(" AND {0} BETWEEN dateadd(dd, datediff(dd, 0, '{1}'), 0) and dateadd(dd, datediff(dd, 0, '{2}'), 0)", InfoFechaPDF.BindingFieldName, finicial, ffinal)
+                ' dateadd(dd, datediff(dd, 0, x), 0) cuts a value to midnight, so the lower bound
+                ' is the start of the initial day and the excluded upper bound is the start of the
+                ' day after the final day. Every row stamped on the final day is included.
+                Filter &= String.Format(" AND {0} >= dateadd(dd, datediff(dd, 0, '{1}'), 0) and {0} < dateadd(dd, datediff(dd, 0, '{2}') + 1, 0)", InfoFechaPDF.BindingFieldName, finicial, ffinal)
             End If
 
             ' The total is counted once, so rows added to the source table during the run do not
@@ -219,6 +219,8 @@ Public Class DatabaseMigrationForm
                                     CurrentImport += 1
                                 End Try
                             Next
+                        Else
+                            Exit While
                         End If
 
                         Dim changed As New List(Of String)
@@ -442,7 +444,9 @@ Public Class DatabaseMigrationForm
         Catch ex As Exception
             ' A PDF failure is only shown and the method returns empty, so the XML import for that
             ' row carries on.
-            MessageBox.Show(String.Format("GetFilePDF: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If Not IsAutomatic Then
+                MessageBox.Show(String.Format("GetFilePDF: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
         End Try
 
         Return String.Empty
@@ -507,8 +511,8 @@ Public Class DatabaseMigrationForm
                 Case "ERROR"
                     Me.bEnableEvents = True
 
-                    If Not LoadingSplash.Visible Then
-                        LoadingSplash.Show()
+                    If LoadingSplash.Visible Then
+                        LoadingSplash.Hide()
                     End If
 
                     If Not IsAutomatic Then
@@ -547,7 +551,6 @@ Public Class DatabaseMigrationForm
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace, "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            Me.bEnableEvents = True
             Me.Cursor = Cursors.Default
         End Try
     End Sub
