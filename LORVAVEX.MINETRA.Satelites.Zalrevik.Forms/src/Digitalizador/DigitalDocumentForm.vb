@@ -82,9 +82,9 @@ Public Class DigitalDocumentForm
                 Return False
             End If
 
-            ' A description of only spaces passes this check and is saved as an empty string after
-            ' the Trim.
-            If String.IsNullOrEmpty(TextEditDescripcion.Text) Then
+            ' A description of only spaces fails this check, so the saved description is never
+            ' empty after the Trim.
+            If String.IsNullOrWhiteSpace(TextEditDescripcion.Text) Then
                 MessageBox.Show("Favor de capturar la descripción", "Informacion")
                 Return False
             End If
