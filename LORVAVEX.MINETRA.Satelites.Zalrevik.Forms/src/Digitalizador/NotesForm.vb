@@ -29,7 +29,7 @@ Public Class NotesForm
         TempGridCheckMarksSelection = New WinForms.Common.GridCheckBoxRowSelector(GridViewNotas)
     End Sub
 
-    Private Sub NotesForm_Activated(sender As Object, e As EventArgs) Handles MyBase.Activated
+    Private Sub NotesForm_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         Try
             ' The layout key comes from Me.Name, which the designer sets to "xGDC510010". Restore
             ' and save must use the same key, or saved column layouts are not found.
@@ -37,7 +37,7 @@ Public Class NotesForm
             Dim obj As New MINETRA.WinForms.Common.Classes.CLS_xtraGridControl
             obj.RestoreDevexpressLayout(sLayoutName, GridViewNotas)
         Catch ex As Exception
-            MessageBox.Show(String.Format("NotesForm_Activated: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show(String.Format("NotesForm_Shown: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End Try
     End Sub
@@ -123,6 +123,7 @@ Public Class NotesForm
     End Sub
 
     Private Sub DeleteNote()
+        Dim bDeleted As Boolean = False
         Try
             Dim objNotas As New Core.BusinessLayer.Digitalizador.CLS_gNotasBAL
             ' The For limit is read once, so the count shown as "de {1}" and the rows visited come
@@ -138,12 +139,13 @@ Public Class NotesForm
             Dim DT As New DataTable
             DT = objNotas.GetListNote(DocId, NewConnectionString)
             Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "LOADGRIDCONTROL", .TableValue = DT})
+            bDeleted = True
         Catch ex As Exception
             Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgError = String.Format("DeleteNote: {0}", ex.Message)})
         Finally
-            ' This sits in Finally, so it also runs after ERROR. Its non-empty MssgGral makes the
-            ' handler show a "Notas Eliminadas." box.
-            Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED", .MssgGral = "Eliminar", .MssgDet = "Notas Eliminadas."})
+            ' This sits in Finally, so it also runs after ERROR. MssgGral is set only when every
+            ' deletion succeeded, so only then does the handler show a "Notas Eliminadas." box.
+            Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED", .MssgGral = If(bDeleted, "Eliminar", ""), .MssgDet = "Notas Eliminadas."})
         End Try
     End Sub
 
@@ -176,7 +178,7 @@ Public Class NotesForm
                     If Splash.Visible Then Splash.Hide()
                     Me.Cursor = Cursors.Default
                     Me.bEnableEvents = False
-                    ' Only a FINISHED with a caption opens a box. Delete sends one; load does not.
+                    ' Only a FINISHED with a caption opens a box. Delete sends one on success; load does not.
                     If Not String.IsNullOrEmpty(e.Response.MssgGral) Then MessageBox.Show(e.Response.MssgDet, e.Response.MssgGral, MessageBoxButtons.OK)
                 Case "LOADGRIDCONTROL"
                     GridControlNotas.DataSource = e.Response.TableValue
