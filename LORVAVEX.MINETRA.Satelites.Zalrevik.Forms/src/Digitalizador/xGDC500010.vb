@@ -33,6 +33,7 @@ Public Class xGDC500010
     Private Splash As CTRL_LoadingSplash
     Dim TempGridCheckMarksSelection As GridCheckBoxRowSelector
     Private ListDig As New CLS_Digitalizador_BAL
+    Private LayoutRestored As Boolean
     Property DocId As Integer
     Property UUID As String
     ''' <summary>
@@ -72,15 +73,17 @@ Public Class xGDC500010
 #Region "FUNCIONES"
 
     ''' <summary>
-    ''' Activated fires every time the form regains focus, so the saved layout is reapplied each
-    ''' time. This replaces column changes made since the last save.
+    ''' Activated fires every time the form regains focus; the saved layout is applied only the
+    ''' first time, so column changes made later are kept.
     ''' </summary>
     Private Sub xGDC500010_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Try
+            If LayoutRestored Then Exit Sub
             'Restaura el layout
             Dim LayoutName As String = CLS_xtraGridControl.GetLayoutName(Name, Nothing)
             Dim GridLayout As New CLS_xtraGridControl()
             GridLayout.RestoreDevexpressLayout(LayoutName, GridViewRegistros)
+            LayoutRestored = True
         Catch ex As Exception
             MessageBox.Show(String.Format("{0}: {1}", "xGDC500010_Activated", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
@@ -273,12 +276,14 @@ Public Class xGDC500010
         Catch ex As Exception
             Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgError = String.Format("{0}: {1}", "OpenDocumentFile", ex.Message)})
         Finally
+            Process.Dispose()
             Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED"})
         End Try
     End Sub
 
     'Borrado de Registro Seleccionado
     Private Sub DeleteDoc()
+        Dim Eliminado As Boolean = False
         Try
 
             Dim BAL As New CLS_Digitalizador_BAL
@@ -289,7 +294,7 @@ Public Class xGDC500010
 
                 Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "SHOWSPLASH", .MssgGral = "Por favor, espere un momento...", .MssgDet = String.Format("Eliminando documento {0} de {1}", ItemsEliminados, TempGridCheckMarksSelection.SelectedCount)})
                 Dim iId As Integer = CInt(TryCast(TempGridCheckMarksSelection.GetSelectedRow(iRow), DataRowView)("NUM_DOC"))
-                oDig = BAL.GetEntityObject(iId, "")
+                oDig = BAL.GetEntityObject(iId, NewConnectionString)
                 ' The entity is read before the row is deleted, so its FileDataId is still
                 ' available. If the lookup returns Nothing, the row is deleted but the attachment
                 ' stays.
@@ -298,6 +303,7 @@ Public Class xGDC500010
                     BAL.DeleteAttachFile(oDig.FileDataId, NewConnectionString)
                 End If
             Next
+            Eliminado = True
 
             ' The list is reloaded once, after the loop. If a deletion throws, the documents
             ' already removed stay deleted and the grid is not refreshed.
@@ -307,9 +313,9 @@ Public Class xGDC500010
         Catch ex As Exception
             Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgError = String.Format("{0}: {1}", "DeleteNote", ex.Message)})
         Finally
-            ' MssgGral is set, so the FINISHED case shows this message box. Being in Finally, it
-            ' appears whether or not every deletion succeeded.
-            Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED", .MssgGral = "Eliminar", .MssgDet = "Archivos Eliminados."})
+            ' MssgGral is set only when every deletion succeeded, so the FINISHED case shows this
+            ' message box only then.
+            Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED", .MssgGral = If(Eliminado, "Eliminar", ""), .MssgDet = "Archivos Eliminados."})
         End Try
     End Sub
 
