@@ -144,6 +144,9 @@ Partial Public Class ExternalTableConfigForm
                                 .RFC = RFCTextEdit.Text,
                                 .ProjectId = CInt(ProjectIdTextEdit.Text)})
 
+                GuardarConfiguracionMultiempresa(ProjectList)
+                ProjectsGridControl.RefreshDataSource()
+
             Catch ex As Exception
                 MessageBox.Show(String.Format("OkSimpleButton_Click: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Finally
@@ -180,6 +183,7 @@ Partial Public Class ExternalTableConfigForm
             ' text is always accepted.
             If Not String.IsNullOrEmpty(sMsg) Then
                 e.Cancel = True
+                MessageBox.Show(sMsg, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         End If
 
@@ -299,7 +303,7 @@ Partial Public Class ExternalTableConfigForm
             Return List
 
         Catch ex As Exception
-            Throw New Exception($"CargarConfiguracionMultiempresa")
+            Throw New Exception($"CargarConfiguracionMultiempresa: {ex.Message}", ex)
         Finally
             If ConfigSet IsNot Nothing Then
                 ConfigSet.Dispose()
@@ -684,7 +688,7 @@ Partial Public Class ExternalTableConfigForm
             ColumnsReset()
 
         Catch ex As Exception
-            Throw New Exception($"DataBaseComboBoxEdit_SelectedIndexChanged: {ex.Message}")
+            MessageBox.Show($"DataBaseComboBoxEdit_SelectedIndexChanged: {ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
     End Sub
@@ -697,7 +701,7 @@ Partial Public Class ExternalTableConfigForm
             GetDataBases()
 
         Catch ex As Exception
-            Throw New Exception($"DataBaseComboBoxEdit_Enter: {ex.Message}")
+            MessageBox.Show($"DataBaseComboBoxEdit_Enter: {ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
