@@ -168,37 +168,39 @@ Public Class GroupReportForm
             Try
                 Me.Cursor = Cursors.WaitCursor
 
-                Dim frm As xGDC210010 = New xGDC210010
+                If AgrupacionId > 0 Then
+                    Dim frm As xGDC210010 = New xGDC210010
 
-                frm.dtReports = ReportNameRepositoryItemLookUpEdit.DataSource
+                    frm.dtReports = ReportNameRepositoryItemLookUpEdit.DataSource
 
-                ' The dialog is disposed at End Using, so its control values must be read inside
-                ' this block.
-                Using frm
-                    If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                        ' These values must match the filter in LoadData (ProgramName "Zalrevik",
-                        ' ProgramSectionName "Reportes", IdConfiguracion = AgrupacionId), or the
-                        ' saved report will not appear in this form's list.
-                        Dim objButton As CLS_ButtonInfo = New CLS_ButtonInfo() With {
-                            .MinetraOptionType = CLS_OptionTypeInfo.eMinetraElement.Report,
-                            .IdConfiguracion = AgrupacionId,
-                            .OptionTypeId = frm.ReportLookUpEdit.EditValue,
-                            .ProcessType = CLS_ButtonInfo.eType.PerformElement,
-                            .ProgramName = "Zalrevik",
-                            .ProgramSectionName = "Reportes",
-                            .Prompt = frm.ButtonNameTextEdit.Text
-                        }
+                    ' The dialog is disposed at End Using, so its control values must be read inside
+                    ' this block.
+                    Using frm
+                        If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                            ' These values must match the filter in LoadData (ProgramName "Zalrevik",
+                            ' ProgramSectionName "Reportes", IdConfiguracion = AgrupacionId), or the
+                            ' saved report will not appear in this form's list.
+                            Dim objButton As CLS_ButtonInfo = New CLS_ButtonInfo() With {
+                                .MinetraOptionType = CLS_OptionTypeInfo.eMinetraElement.Report,
+                                .IdConfiguracion = AgrupacionId,
+                                .OptionTypeId = frm.ReportLookUpEdit.EditValue,
+                                .ProcessType = CLS_ButtonInfo.eType.PerformElement,
+                                .ProgramName = "Zalrevik",
+                                .ProgramSectionName = "Reportes",
+                                .Prompt = frm.ButtonNameTextEdit.Text
+                            }
 
-                        Dim objBtn As CLS_Button = New CLS_Button()
-                        objBtn.Save(objButton)
-                        CLS_BitacoraBAL.PushBitacora("Publicacion de reporte", objButton.Description, "", 0, " OK", "", "")
+                            Dim objBtn As CLS_Button = New CLS_Button()
+                            objBtn.Save(objButton)
+                            CLS_BitacoraBAL.PushBitacora("Publicacion de reporte", objButton.Description, "", 0, " OK", "", "")
 
-                        MessageBox.Show("Reporte guardado correctamente.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show("Reporte guardado correctamente.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-                        LoadData()
+                            LoadData()
 
-                    End If
-                End Using
+                        End If
+                    End Using
+                End If
 
             Catch ex As Exception
                 MessageBox.Show(String.Format("AddReportBarButtonItem_ItemClick: {0}", ex.Message))
