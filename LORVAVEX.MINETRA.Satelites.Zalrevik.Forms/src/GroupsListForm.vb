@@ -162,18 +162,20 @@ Public Class GroupsListForm
                             Dim xFilePath As String = String.Empty
                             xFilePath = System.IO.Path.Combine(gSystemConfig.TempDirectory, xFileAttachInfo.FileName)
                             LORVAVEX.PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(xFilePath, xFileAttachInfo.FileData)
-                            Dim xProcess = New Process
-                            xProcess.StartInfo.FileName = xFilePath
-                            xProcess.Start()
-                            ' This blocks the form until the viewer process exits, so the file is
-                            ' not deleted while it is still open.
-                            xProcess.WaitForExit()
-                            Try
-                                ' A failed delete is ignored, and the file then stays in the temp
-                                ' directory.
-                                File.Delete(xFilePath)
-                            Catch ex As Exception
-                            End Try
+                            Using xProcess = New Process
+                                xProcess.StartInfo.FileName = xFilePath
+                                If xProcess.Start() Then
+                                    ' This blocks the form until the viewer process exits, so the file is
+                                    ' not deleted while it is still open.
+                                    xProcess.WaitForExit()
+                                    Try
+                                        ' A failed delete is ignored, and the file then stays in the temp
+                                        ' directory.
+                                        File.Delete(xFilePath)
+                                    Catch ex As Exception
+                                    End Try
+                                End If
+                            End Using
 
 
                         End If
@@ -307,7 +309,7 @@ Public Class GroupsListForm
 
         Try
 
-            If TempGridCheckMarksSelection.SelectedCount = 0 Then
+            If TempGridCheckMarksSelection Is Nothing OrElse TempGridCheckMarksSelection.SelectedCount = 0 Then
                 MessageBox.Show("Ninguna factura seleccionada", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
