@@ -240,13 +240,17 @@ Public Class ImportConfigEditForm
                         oRelInfo.Detalle.Add(oRelDetInfo)
                     Next
                 Else
-                    ' Stored detail rows are matched to the grid by Destination_Field. A matched
-                    ' row gets its origin updated in place. A row with no match is collected in
+                    ' Stored detail rows are matched to the grid by Destination_Field and
+                    ' Origin_Field. A matched row is kept. A row with no match is collected in
                     ' olddRelInfo for deletion.
                     oRelInfo = oRelBAL.GetEntityObject(m_IdConf)
+                    oBookInfo = oBookBAL.GetBook(ComboBoxEditBooksVirtuales.EditValue)
+                    oRelInfo.Origin_Book = ComboBoxEditBooksVirtuales.EditValue
+                    oRelInfo.Book_ID_Origin = oBookInfo.Id
+                    oRelInfo.Procedure_Name = TextEditNombre.EditValue
                     olddRelInfo.Detalle = New List(Of CLS_gConf_ImportVirtualDETInfo)
                     For Each rowolds As CLS_gConf_ImportVirtualDETInfo In oRelInfo.Detalle
-                        Dim rows As DataRow() = dtFields.Select(String.Format("Destination_Field='{0}'", rowolds.Destination_Field))
+                        Dim rows As DataRow() = dtFields.Select(String.Format("Destination_Field='{0}' and Origin_Field='{1}'", rowolds.Destination_Field, rowolds.Origin_Field))
                         If rows.Length > 0 Then
                             rowolds.Origin_Field = rows(0)("Origin_Field").ToString
                         Else
@@ -259,7 +263,7 @@ Public Class ImportConfigEditForm
                         oRelInfo.Detalle.Remove(deleteDet)
 
                         'buscamos el id para eliminar ese detalle
-                        Dim rows As DataRow() = dtFieldsOrigen.Select(String.Format("Destination_Field='{0}'", deleteDet.Destination_Field))
+                        Dim rows As DataRow() = dtFieldsOrigen.Select(String.Format("Destination_Field='{0}' and Origin_Field='{1}'", deleteDet.Destination_Field, deleteDet.Origin_Field))
                         If rows.Length > 0 Then
                             deleteDet.Id = rows(0)("IdDet")
                         End If
@@ -268,10 +272,10 @@ Public Class ImportConfigEditForm
 
                     'VALIDAMOS SI EXISTE EL CAMPO O NO, PARA AGREGARLO
                     For Each RowNew As DataRow In dtFields.Rows
-                        ' A row is added only when the store has no detail for that destination.
-                        ' Rows that already exist were updated in the loop above.
+                        ' A row is added only when the store has no detail for that destination
+                        ' and origin pair. Rows that already exist were kept in the loop above.
                         oRelDetInfo = oRelBAL.GetEntityObjectDET(m_IdConf, RowNew("Destination_Field"))
-                        If oRelDetInfo Is Nothing Then
+                        If oRelDetInfo Is Nothing OrElse dtFieldsOrigen.Select(String.Format("Destination_Field='{0}' and Origin_Field='{1}'", RowNew("Destination_Field"), RowNew("Origin_Field"))).Length = 0 Then
                             oRelDetInfo = New CLS_gConf_ImportVirtualDETInfo
                             oRelDetInfo.Destination_Field = RowNew("Destination_Field")
                             oRelDetInfo.Origin_Field = RowNew("Origin_Field")
@@ -304,7 +308,7 @@ Public Class ImportConfigEditForm
     End Sub
 
     ''' <summary>
-    ''' Errors are swallowed here, which leaves the gMaestra list empty.
+    ''' Errors are shown to the user here, and the gMaestra list stays empty.
     ''' </summary>
     Private Sub GetFieldsgMaestra()
         Try
@@ -324,6 +328,7 @@ Public Class ImportConfigEditForm
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub GetBookVirtuales()
@@ -339,6 +344,7 @@ Public Class ImportConfigEditForm
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub loadDtFields()
