@@ -93,7 +93,7 @@ Public Class ImportConfigurationForm
         Try
             Dim objBAL As New CLS_ImportTHFromView_BAL
             If isParamConnectioValid() AndAlso
-                objBAL.TestConnection(cmbProtocolo.Text.Trim(), txtservidor.Text.Trim(), txtPuerto.Text.Trim(), txtNombreServicio.Text.Trim(), txtDB.Text.Trim(), txtpassword.Text.Trim()) Then
+                objBAL.TestConnection(cmbProtocolo.Text.Trim(), txtservidor.Text.Trim(), txtPuerto.Text.Trim(), txtNombreServicio.Text.Trim(), txtDB.Text.Trim(), txtpassword.Text) Then
                 MessageBox.Show("La conexión se realizó correctamente.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.ImportLayoutControlGroup.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                 Me.GuardarBarButtonItem.Enabled = True
