@@ -50,6 +50,7 @@ Public Class ImportForm
 
                 Me.Close()
                 Me.Dispose()
+                Exit Sub
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -332,8 +333,8 @@ Public Class ImportForm
             Application.DoEvents()
         Next
 
-        ' Returns the whole grid table, not only the rows from this file. Callers looping over the
-        ' result also revisit rows added by earlier files.
+        ' Returns the whole grid table, not only the rows from this file. The folder import starts
+        ' at the row count it read before the call, so earlier files' rows are not revisited.
         Return TryCast(ValidatedFilesGridControl.DataSource, DataTable)
     End Function
 
@@ -481,12 +482,14 @@ Public Class ImportForm
                     Dim src As DataTable
                     Dim counter2 As Integer = 0
                     Dim BitacoraInfo3 As CLS_BitacoraInfo = Nothing
+                    Dim firstNewRow As Integer = TryCast(ValidatedFilesGridControl.DataSource, DataTable).Rows.Count
                     ' A fresh general configuration is read per call, apart from the one loaded at
                     ' start.
                     src = ImportDocument(m_generalConfigInfo, File.FullName, importProcessed, importError, BitacoraInfo3)
 
-                    For Each r As DataRow In src.Rows
-                        SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Comprobantes", counter2, src.Rows.Count.ToString))
+                    For rowIndex As Integer = firstNewRow To src.Rows.Count - 1
+                        Dim r As DataRow = src.Rows(rowIndex)
+                        SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Comprobantes", counter2, (src.Rows.Count - firstNewRow).ToString))
                         ImportComprobante(r, counter, BitacoraInfo3, importProcessed, importError)
                         counter2 += 1
                     Next
@@ -546,21 +549,24 @@ Public Class ImportForm
         ' When a company with the issuer's RFC has its own connection, the global system
         ' connection string is swapped to it for this one Import call. Import then reads and
         ' writes that company's database.
-        If cadena <> "" Then
-            [GLOBAL].CONFIG.SystemConnectionString = cadena
-            Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
-        End If
+        Try
+            If cadena <> "" Then
+                [GLOBAL].CONFIG.SystemConnectionString = cadena
+                Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
+            End If
 
-        ' Runs again against the receiver's database. A row whose issuer and receiver both have
-        ' entries is therefore processed and logged twice.
-        If cadena2 <> "" Then
-            [GLOBAL].CONFIG.SystemConnectionString = cadena2
-            Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
-        End If
+            ' Runs again against the receiver's database. A row whose issuer and receiver both have
+            ' entries is therefore processed and logged twice.
+            If cadena2 <> "" Then
+                [GLOBAL].CONFIG.SystemConnectionString = cadena2
+                Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
+            End If
 
-        ' Puts back the connection captured on entry so the next row starts from the system
-        ' database. Every path through the swaps above must reach this line.
-        [GLOBAL].CONFIG.SystemConnectionString = oldConString
+        Finally
+            ' Puts back the connection captured on entry so the next row starts from the system
+            ' database. Every path through the swaps above must reach this line.
+            [GLOBAL].CONFIG.SystemConnectionString = oldConString
+        End Try
 
     End Sub
 
@@ -629,8 +635,8 @@ Public Class ImportForm
             BitacoraInfo.Message = CStr(Row.Item("ResultMessage"))
         Finally
             Application.DoEvents()
-            ' Counter is 1-based. For example, Counter 3 focuses row handle 1.
-            ValidateFiles1GridView.FocusedRowHandle = Counter - 2
+            ' Counter is 1-based. For example, Counter 3 focuses row handle 2.
+            ValidateFiles1GridView.FocusedRowHandle = Counter - 1
             ' Runs in Finally, so each row leaves one log entry whether it was updated, missing or
             ' failed.
             BitacoraBAL.Save(BitacoraInfo)
@@ -744,7 +750,7 @@ Public Class ImportForm
         Dim destFile As String = Path.Combine(ErrorPath, FileName)
 
         ' File.Move throws if the destination exists, so an earlier copy is deleted first.
-        If System.IO.File.Exists(destFile) Then
+        If System.IO.File.Exists(sourceFile) AndAlso System.IO.File.Exists(destFile) Then
             System.IO.File.Delete(destFile)
         End If
         'move the file.
