@@ -104,6 +104,7 @@ Public Class ImportInvoicesForm
                 ' every import compares against CompanyInfo.Rfc.
                 Me.Close()
                 Me.Dispose()
+                Return
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("ImportInvoicesForm_Load: {0}", ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Information))
@@ -241,23 +242,27 @@ Public Class ImportInvoicesForm
     ''' skipped. The grid table is not reset here.
     ''' </summary>
     Private Sub SearchBarButtonItem_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles SearchBarButtonItem.ItemClick
-        'Validamos que el directorio a importar no este vacio y que exista
-        If Not String.IsNullOrEmpty(ImportXmlPathButtonEdit.Text) AndAlso Directory.Exists(ImportXmlPathButtonEdit.Text) Then
-            'Para hacer la busqueda de los xml en el directorio, estos se deben convertir a información del posible comprobante.
-            GetDirectoryFiles(ImportXmlPathButtonEdit.Text, True)
-        End If
-        ' Skipped when equal to the issued folder, so the same files are not read twice. The
-        ' comparison is on the text, so a different case or a trailing backslash counts as another
-        ' folder.
-        If Not String.IsNullOrEmpty(ImportXMLRecibidasEdit.Text) AndAlso ImportXMLRecibidasEdit.Text <> ImportXmlPathButtonEdit.Text AndAlso Directory.Exists(ImportXMLRecibidasEdit.Text) Then
-            'Para hacer la busqueda de los xml en el directorio, estos se deben convertir a información del posible comprobante.
-            GetDirectoryFiles(ImportXMLRecibidasEdit.Text, True)
-        End If
-        ' Same rule, checked against both earlier folders.
-        If Not String.IsNullOrEmpty(ImportXMLRecibosEdit.Text) AndAlso ImportXMLRecibosEdit.Text <> ImportXmlPathButtonEdit.Text AndAlso ImportXMLRecibosEdit.Text <> ImportXMLRecibidasEdit.Text AndAlso Directory.Exists(ImportXMLRecibosEdit.Text) Then
-            'Para hacer la busqueda de los xml en el directorio, estos se deben convertir a información del posible comprobante.
-            GetDirectoryFiles(ImportXMLRecibosEdit.Text, True)
-        End If
+        Try
+            'Validamos que el directorio a importar no este vacio y que exista
+            If Not String.IsNullOrEmpty(ImportXmlPathButtonEdit.Text) AndAlso Directory.Exists(ImportXmlPathButtonEdit.Text) Then
+                'Para hacer la busqueda de los xml en el directorio, estos se deben convertir a información del posible comprobante.
+                GetDirectoryFiles(ImportXmlPathButtonEdit.Text, True)
+            End If
+            ' Skipped when equal to the issued folder, so the same files are not read twice. The
+            ' comparison is on the text, so a different case or a trailing backslash counts as another
+            ' folder.
+            If Not String.IsNullOrEmpty(ImportXMLRecibidasEdit.Text) AndAlso ImportXMLRecibidasEdit.Text <> ImportXmlPathButtonEdit.Text AndAlso Directory.Exists(ImportXMLRecibidasEdit.Text) Then
+                'Para hacer la busqueda de los xml en el directorio, estos se deben convertir a información del posible comprobante.
+                GetDirectoryFiles(ImportXMLRecibidasEdit.Text, True)
+            End If
+            ' Same rule, checked against both earlier folders.
+            If Not String.IsNullOrEmpty(ImportXMLRecibosEdit.Text) AndAlso ImportXMLRecibosEdit.Text <> ImportXmlPathButtonEdit.Text AndAlso ImportXMLRecibosEdit.Text <> ImportXMLRecibidasEdit.Text AndAlso Directory.Exists(ImportXMLRecibosEdit.Text) Then
+                'Para hacer la busqueda de los xml en el directorio, estos se deben convertir a información del posible comprobante.
+                GetDirectoryFiles(ImportXMLRecibosEdit.Text, True)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
 
 
     End Sub
@@ -469,15 +474,15 @@ Public Class ImportInvoicesForm
                 ' be the same DataTable. A row made by one table cannot be added to another. Every
                 ' reset in this form assigns the new table to both.
                 Dim itemRow As DataRow = cargaSourceTable(GMaestratItem, m_DataSource, FilePath)
-                TryCast(ValidatedFilesGridControl.DataSource, DataTable).Rows.Add(itemRow)
+                If itemRow IsNot Nothing Then TryCast(ValidatedFilesGridControl.DataSource, DataTable).Rows.Add(itemRow)
                 ' Keeps the wait form and grid repainting. Meanwhile, handlers that check
                 ' bEnableEvents ignore clicks.
                 Application.DoEvents()
 
             Next
 
-            ' The whole grid table is returned, not only the rows read from FilePath. Callers loop
-            ' over every row it currently holds.
+            ' The whole grid table is returned, not only the rows read from FilePath. Callers skip
+            ' the rows it held before the call.
             Return TryCast(ValidatedFilesGridControl.DataSource, DataTable)
 
         Catch ex As Exception
@@ -634,22 +639,24 @@ Public Class ImportInvoicesForm
             For Each TxtFile In TxtFiles
                 'Haremos un filtro por las fechas de creación de los archivos.
 
-                If FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue <> "" AndAlso FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue <> "" Then 'Filtro por cualquier fecha
+                If FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue.ToString <> "" AndAlso FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue.ToString <> "" Then 'Filtro por cualquier fecha
                     ' Both bounds are inclusive. A date picked without a time is midnight, so
                     ' files created later on the end date fall outside the range.
                     If TxtFile.CreationTime < FiniTextEdit.DateTime Or TxtFile.CreationTime > FfinTextEdit.DateTime Then Continue For
                 Else
 
-                    If FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue <> "" AndAlso TxtFile.CreationTime < FiniTextEdit.DateTime Then Continue For 'Filtro por fecha de inicio
-                    If FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue <> "" AndAlso TxtFile.CreationTime > FfinTextEdit.DateTime Then Continue For 'Filtro por fecha de fin
+                    If FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue.ToString <> "" AndAlso TxtFile.CreationTime < FiniTextEdit.DateTime Then Continue For 'Filtro por fecha de inicio
+                    If FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue.ToString <> "" AndAlso TxtFile.CreationTime > FfinTextEdit.DateTime Then Continue For 'Filtro por fecha de fin
                 End If
                 ' The total counts every .txt found, including files the date filter skips. Count
                 ' advances only for files that pass the filter.
                 SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Arhivos", Count, TxtFiles.Count))
                 Dim BitacoraInfo As CLS_BitacoraInfo = Nothing
+                Dim FirstRow As Integer = TryCast(ValidatedFilesGridControl.DataSource, DataTable).Rows.Count
                 Dim ItemDataSource As DataTable = ImportDocument(ConfigInfo, TxtFile.FullName, ProcessedPath, ErrorPath, BitacoraInfo)
                 Dim row As Integer = 0
-                For Each LoadDataSourceRow As DataRow In ItemDataSource.Rows
+                For Index As Integer = FirstRow To ItemDataSource.Rows.Count - 1
+                    Dim LoadDataSourceRow As DataRow = ItemDataSource.Rows(Index)
                     SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Comprobantes", row, ItemDataSource.Rows.Count))
                     ' The file counter, not the record counter, is passed on for focusing rows.
                     ImportComprobante(LoadDataSourceRow, Count, BitacoraInfo, ProcessedPath, ErrorPath)
@@ -775,7 +782,7 @@ Public Class ImportInvoicesForm
                     gComprobanteInfo.Folio = Row("Folio")
                     gComprobanteInfo.FormaDePago = Row("FormaDePago")
                     'IMPORT0001
-                    gComprobanteInfo.IdgMaestra = IIf(IdgMaestra > 0, IdgMaestra, gMaestraBAL.Save(gMaestraInfo, Row("FullFileName"), Nothing))
+                    gComprobanteInfo.IdgMaestra = If(IdgMaestra > 0, IdgMaestra, gMaestraBAL.Save(gMaestraInfo, Row("FullFileName"), Nothing))
                     gComprobanteInfo.NoCertificadoSAT = ""
                     gComprobanteInfo.ReceptorCalle = ""
                     gComprobanteInfo.ReceptorCodigoPostal = ""
@@ -916,7 +923,7 @@ Public Class ImportInvoicesForm
                 row("Mes") = mes
                 row("Moneda") = .Moneda
                 row("TipoCambio") = .TipoDeCambio
-                row("Sucursal") = "" 'Se asigna la sucursal hasta en la importación
+                row("Sucursal") = If(IsDBNull(DT.Columns("Sucursal").DefaultValue), "", DT.Columns("Sucursal").DefaultValue) 'Sucursal elegida en el combo (valor por omisión de la columna)
                 row("Version") = .Version
                 row("FormaDePago") = .FormaDePago
                 row("MetodoDePago") = .MetodoDePago
@@ -1024,7 +1031,7 @@ Public Class ImportInvoicesForm
                     ' record's own type, then "egreso" when the row type is Nomina, then
                     ' "ingreso". If no grouping is found, AgrupacionId is not set.
                     AgrupacionInfo = AgrupacionesBAL.GetAgrupacionSinClasificar(.Origen, .TipoComprobante)
-                    If Trim(Row("TipoComprobante")) = "Nomina" AndAlso AgrupacionInfo Is Nothing Then
+                    If String.Equals(Trim(Row("TipoComprobante")), "Nomina", StringComparison.OrdinalIgnoreCase) AndAlso AgrupacionInfo Is Nothing Then
                         'Buscamos tambien como egreso en las agrupaciones sin clasificar
                         AgrupacionInfo = AgrupacionesBAL.GetAgrupacionSinClasificar(.Origen, "egreso")
                     End If
