@@ -59,6 +59,7 @@ Public Class ImportInvoicesForm2
                 ' was opened.
                 Me.Close()
                 Me.Dispose()
+                Exit Sub
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("xGDC110015_Load: {0}", ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Information))
@@ -128,6 +129,7 @@ Public Class ImportInvoicesForm2
                     ' BitacoraInfo is passed as Nothing; ImportComprobante creates a new log entry
                     ' for each row.
                     Dim dt As DataTable = ImportDocument(m_GeneralConfigInfo, FilePath, ProcessedPath, ErrorPath, BitacoraInfo)
+                    If dt Is Nothing Then Exit Sub
 
                     For Each dr As DataRow In dt.Rows
                         SplashScreenManager2.SetWaitFormCaption("Importando comprobantes")
@@ -278,10 +280,9 @@ Public Class ImportInvoicesForm2
     Private Sub ImportXmlPathButtonEdit_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles ImportXmlPathButtonEdit.ButtonClick, ImportProcesedPathButtonEdit.ButtonClick, ImportErrorPathButtonEdit.ButtonClick
 
         Try
-            Me.FolderBrowserDialog1.ShowDialog()
-            ' The result of ShowDialog is not checked, and the dialog keeps its last SelectedPath.
-            ' Cancelling therefore still writes the previous folder, possibly one picked for
-            ' another edit, since every path edit shares this dialog.
+            If Me.FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+            ' The dialog keeps its last SelectedPath and every path edit shares this dialog, so
+            ' only a confirmed choice is written.
             If (Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath)) Then TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -548,11 +549,16 @@ Public Class ImportInvoicesForm2
                 SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Arhivos", Counter, files.Count))
 
                 Dim BitacoraInfo As CLS_BitacoraInfo = Nothing
+                ' ImportDocument returns the whole grid table, so only the rows added for this file
+                ' are imported here.
+                Dim FirstRow As Integer = TryCast(ValidatedFilesGridControl.DataSource, DataTable).Rows.Count
                 Dim dt As DataTable = ImportDocument(GeneralConfigInfo, File.FullName, ProcessedPath, ErrorPath, BitacoraInfo)
+                If dt Is Nothing Then Continue For
 
                 Dim row As Integer = 0
-                For Each dr As DataRow In dt.Rows
-                    SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Comprobantes", row, dt.Rows.Count))
+                For i As Integer = FirstRow To dt.Rows.Count - 1
+                    Dim dr As DataRow = dt.Rows(i)
+                    SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Comprobantes", row, dt.Rows.Count - FirstRow))
                     ImportComprobante(dr, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
                     row += 1
                 Next
@@ -581,12 +587,12 @@ Public Class ImportInvoicesForm2
     Private Sub ImportComprobante(ByVal Row As DataRow, ByVal Counter As Integer,
                                   ByVal BitacoraInfo As LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects.CLS_BitacoraInfo,
                                   ByVal ProcessedPath As String, ByVal ErrorPath As String)
+        ' Import works against whatever LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString
+        ' holds. The global is switched per company below and set back to the value saved
+        ' here, so the next row starts from the same connection.
+        Dim savedConnectionString As String = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString
         Try
 
-            ' Import works against whatever LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString
-            ' holds. The global is switched per company below and set back to the value saved
-            ' here, so the next row starts from the same connection.
-            Dim savedConnectionString As String = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString
 
             ' This is a fresh log entry for each row. The caller's BitacoraInfo is passed ByVal,
             ' so the caller never sees this object. Both Import calls below share it.
@@ -632,10 +638,10 @@ Public Class ImportInvoicesForm2
                 Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
             End If
 
-            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = savedConnectionString
-
         Catch ex As Exception
             MessageBox.Show(String.Format("ImportComprobante: {0}", ex.Message, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information))
+        Finally
+            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = savedConnectionString
         End Try
     End Sub
 
@@ -700,7 +706,7 @@ Public Class ImportInvoicesForm2
                         .FechaTimbrado = CDate(Row("FechaTimbrado")),
                         .Folio = CStr(Row("Folio")),
                         .FormaDePago = CStr(Row("FormaDePago")),
-                        .IdgMaestra = CInt(IIf(IdgMaestra > 0, IdgMaestra, gMaestraBAL.SavePreFacturas(gMaestra, CStr(Row("FullFileName")), Nothing))),
+                        .IdgMaestra = CInt(If(IdgMaestra > 0, IdgMaestra, gMaestraBAL.SavePreFacturas(gMaestra, CStr(Row("FullFileName")), Nothing))),
                         .NoCertificadoSAT = "",
                         .ReceptorCalle = "",
                         .ReceptorCodigoPostal = "",
@@ -841,7 +847,7 @@ Public Class ImportInvoicesForm2
                 DataRow("Mes") = Month
                 DataRow("Moneda") = .Moneda
                 DataRow("TipoCambio") = .TipoDeCambio
-                DataRow("Sucursal") = ""
+                DataRow("Sucursal") = If(IsDBNull(DT.Columns("Sucursal").DefaultValue), "", DT.Columns("Sucursal").DefaultValue)
                 DataRow("Version") = .Version
                 DataRow("FormaDePago") = .FormaDePago
                 DataRow("MetodoDePago") = .MetodoDePago
