@@ -79,6 +79,7 @@ Public Class ImportVirtualBookConfigForm
                 End If
 
             Catch ex As Exception
+                MessageBox.Show(ex.Message, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
                 If SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.CloseWaitForm()
                 bEnableEvents = True
@@ -109,7 +110,6 @@ Public Class ImportVirtualBookConfigForm
                 End If
 
                 Dim itmBook As ListViewItem = Me.lsvVirtualBooks.SelectedItems.Item(0)
-                Dim mylistViewItem As New frmProgressBar
                 SetProgramMessage("Actualizando el book virtual...")
                 System.Windows.Forms.Application.DoEvents()
                 bEnableEvents = False
