@@ -53,6 +53,7 @@ Public Class InvoiceImportForm2
                 End If
                 Me.Close()
                 Me.Dispose()
+                Exit Sub
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -779,8 +780,8 @@ Public Class InvoiceImportForm2
         Dim SysCnReceptor As String = ""
         Try
             itemsCC = oCompConBAL.GetEntityObjects
-            ' A failure loading the company connections is swallowed. The record then goes to the
-            ' default connection as if none were configured.
+            ' A failure loading the company connections is passed on to the caller, so the record
+            ' is logged as failed instead of going to the default connection.
             For Each item As CLS_CompConInfo In itemsCC
                 'Obtenemos la cadena de conexión del emisor
                 If item.RFC = Row("RFCEmisor") Then
@@ -792,6 +793,7 @@ Public Class InvoiceImportForm2
                 End If
             Next
         Catch ex As Exception
+            Throw
         End Try
         'Si no se encontro en la configuración ninguna de las dos RFCS se toma la cadena predeterminada
         If SysCnEmisor = "" AndAlso SysCnReceptor = "" Then
