@@ -264,7 +264,9 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                                 dFechaAlta = Me.ParameterList.Item(0)
                             End If
 
-                            strRFCEMISOR = Me.ParameterList.Last
+                            If Me.ParameterList.Count > 1 Then
+                                strRFCEMISOR = Me.ParameterList.Last
+                            End If
                             Me.ExportLineal(dFechaAlta, strRFCEMISOR)
                         Else
                             MsgBox("No ha seleccionado ningún documento")
@@ -992,6 +994,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                 End Using
 
             Catch ex As Exception
+                MessageBox.Show(String.Format("PerformParamZalrevik: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End Try
         End Sub
 
@@ -1038,6 +1041,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                     Throw New Exception("El archivo ParametrosZalrevik.xml no tiene registros.")
                 End If
             Catch ex As Exception
+                Throw
             End Try
 
             Return tDT
