@@ -213,14 +213,14 @@ Public Class CLS_OrganizeFiles
                 Dim TargetFile As String = IO.Path.Combine(TargetDirectory, TargetName)
                 Dim PDFSource As String = String.Empty, PDFTarget As String = String.Empty
                 If PDF Then
-                    ' The companion PDF path replaces each lowercase "xml" in the path with "pdf".
-                    PDFSource = FilePath.Replace("xml", "pdf")
-                    PDFTarget = IO.Path.Combine(TargetDirectory, TargetName.Replace("xml", "pdf"))
+                    ' The companion PDF path is the same path with its extension changed to "pdf".
+                    PDFSource = IO.Path.ChangeExtension(FilePath, "pdf")
+                    PDFTarget = IO.Path.Combine(TargetDirectory, IO.Path.ChangeExtension(TargetName, "pdf"))
                 End If
 
-                ' Nothing happens when the source already is the target. The compare is
-                ' case-sensitive.
-                If String.Compare(FilePath, TargetFile) <> 0 Then
+                ' Nothing happens when the source already is the target. The compare uses full
+                ' paths and ignores case.
+                If String.Compare(IO.Path.GetFullPath(FilePath), IO.Path.GetFullPath(TargetFile), StringComparison.OrdinalIgnoreCase) <> 0 Then
                     ' An existing target is deleted first because File.Move throws when the target
                     ' exists.
                     If IO.File.Exists(TargetFile) Then
@@ -257,7 +257,7 @@ Public Class CLS_OrganizeFiles
                     PDFTarget = IO.Path.Combine(TargetDirectory, TargetName.Replace("xml", "pdf"))
                 End If
 
-                If String.Compare(FilePath, TargetFile) <> 0 Then
+                If String.Compare(IO.Path.GetFullPath(FilePath), IO.Path.GetFullPath(TargetFile), StringComparison.OrdinalIgnoreCase) <> 0 Then
                     ' File.Copy without overwrite throws on an existing target, hence the delete.
                     If IO.File.Exists(TargetFile) Then
                         IO.File.Delete(TargetFile)
@@ -281,7 +281,7 @@ Public Class CLS_OrganizeFiles
             If Not String.IsNullOrEmpty(FilePath) Then
                 ' The PDF path is derived before deleting. Errors are swallowed, so a file that
                 ' cannot be deleted stays in place without notice.
-                Dim PDFPath As String = FilePath.Replace("xml", "pdf")
+                Dim PDFPath As String = IO.Path.ChangeExtension(FilePath, "pdf")
                 If IO.File.Exists(FilePath) Then
                     IO.File.Delete(FilePath)
                 End If
