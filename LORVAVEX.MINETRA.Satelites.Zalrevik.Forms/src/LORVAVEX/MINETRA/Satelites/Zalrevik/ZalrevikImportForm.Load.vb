@@ -41,6 +41,7 @@ Partial Public Class ZalrevikImportForm
                     ' Events were switched off when the load started, so every way out of the load
                     ' has to switch them back on.
                     Me.bEnableEvents = True
+                    Me.FormCtrL_GeneralAgrupaciones.PivotGridControl1.Enabled = True
                 Case "MESSAGE"
                     SetProgramMessage(e.Response.StrValue)
                 Case "FINISHED"
@@ -398,7 +399,7 @@ Partial Public Class ZalrevikImportForm
                     Exit Sub
                 End If
 
-                If String.IsNullOrEmpty(Me.MonthComboBoxEdit.SelectedItem.ToString()) Then
+                If Me.MonthComboBoxEdit.SelectedItem Is Nothing OrElse String.IsNullOrEmpty(Me.MonthComboBoxEdit.SelectedItem.ToString()) Then
                     MessageBox.Show("Debe establecer un mes.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     bEnableEvents = True
                     Exit Sub
@@ -454,13 +455,14 @@ Partial Public Class ZalrevikImportForm
                 Next
 
                 If rowList.Count > 0 Then
-                    Dim nGroup As New GroupCreationForm
-                    nGroup.gMaestraList = rowList
-                    ' Read from the controls as they are now, not from
-                    ' MesSeleccionado/AnioSeleccionado captured at the last search.
-                    nGroup.MesProceso = MonthComboBoxEdit.SelectedIndex + 1
-                    nGroup.AnioProceso = Convert.ToInt32(AnioSpinEdit.EditValue)
-                    nGroup.ShowDialog()
+                    Using nGroup As New GroupCreationForm
+                        nGroup.gMaestraList = rowList
+                        ' Read from the controls as they are now, not from
+                        ' MesSeleccionado/AnioSeleccionado captured at the last search.
+                        nGroup.MesProceso = MonthComboBoxEdit.SelectedIndex + 1
+                        nGroup.AnioProceso = Convert.ToInt32(AnioSpinEdit.EditValue)
+                        nGroup.ShowDialog()
+                    End Using
                     ' Selection is cleared after the dialog closes, whatever the dialog result.
                     TempGridCheckMarkSelection.ClearSelection()
                 End If
@@ -478,8 +480,9 @@ Partial Public Class ZalrevikImportForm
         If bEnableEvents Then
             bEnableEvents = False
             Try
-                Dim nGroups As New GroupsListForm
-                nGroups.ShowDialog()
+                Using nGroups As New GroupsListForm
+                    nGroups.ShowDialog()
+                End Using
             Catch ex As Exception
                 MessageBox.Show(String.Format("VerGruposBarButtonItem_ItemClick: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Finally
