@@ -198,6 +198,8 @@ Partial Class ZalrevikImportForm
     End Sub
 
     Private Sub ValidateVersusSATBarButtonItem_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ValidateVersusSATBarButtonItem.ItemClick
+        If Not bEnableEvents Then Exit Sub
+        bEnableEvents = False
         Try
 
             Dim canceladosSAT As Integer = 0
