@@ -91,7 +91,7 @@ Partial Public Class ZalrevikImportForm
                                 Dim MaestraInfo As Core.EntityObjects.CLS_gMaestraInfo = TryCast(Me.TempGridCheckMarkSelection.GetSelectedRow(index), Core.EntityObjects.CLS_gMaestraInfo)
                                 If MaestraInfo IsNot Nothing Then
                                     Try
-                                        Me.SplashScreenManager1.SetWaitFormCaption(String.Format("Exportando [{0} de {1}]", index, Me.TempGridCheckMarkSelection.SelectedCount))
+                                        Me.SplashScreenManager1.SetWaitFormCaption(String.Format("Exportando [{0} de {1}]", index + 1, Me.TempGridCheckMarkSelection.SelectedCount))
                                         Me.SplashScreenManager1.SetWaitFormDescription(String.Format("Exportando [{0}] ...", MaestraInfo.uuid))
                                         Dim XMLFile As String = CurrentSettings.m_gMaestraBAL.GetGenericXML(MaestraInfo.uuid)
                                         ' This collapses whitespace between tags, so ">\r\n    <"
@@ -170,59 +170,64 @@ Partial Public Class ZalrevikImportForm
                             ' The same size must be passed to BuildAndInsertQRCode and
                             ' DeleteQRCode for each invoice.
                             Dim QRSize As Integer = 98
-                            For index As Integer = 0 To Me.TempGridCheckMarkSelection.SelectedCount - 1
-                                Me.SplashScreenManager1.SetWaitFormDescription(String.Format("{0} de {1}", index + 1, Me.TempGridCheckMarkSelection.SelectedCount))
-                                Dim MaestraInfo As Core.EntityObjects.CLS_gMaestraInfo = TryCast(Me.TempGridCheckMarkSelection.GetSelectedRow(index), Core.EntityObjects.CLS_gMaestraInfo)
-                                Dim PDFFileName As String = String.Format("{0}.PDF", CurrentSettings.m_gMaestraBAL.GetMaestraOutputFileName(MaestraInfo, CurrentSettings.OutputNameFormat))
-                                Dim FullPDFPath As String = IO.Path.Combine(dirName, PDFFileName)
+                            Try
+                                For index As Integer = 0 To Me.TempGridCheckMarkSelection.SelectedCount - 1
+                                    Me.SplashScreenManager1.SetWaitFormDescription(String.Format("{0} de {1}", index + 1, Me.TempGridCheckMarkSelection.SelectedCount))
+                                    Dim MaestraInfo As Core.EntityObjects.CLS_gMaestraInfo = TryCast(Me.TempGridCheckMarkSelection.GetSelectedRow(index), Core.EntityObjects.CLS_gMaestraInfo)
+                                    Dim PDFFileName As String = String.Format("{0}.PDF", CurrentSettings.m_gMaestraBAL.GetMaestraOutputFileName(MaestraInfo, CurrentSettings.OutputNameFormat))
+                                    Dim FullPDFPath As String = IO.Path.Combine(dirName, PDFFileName)
 
-                                Dim QRCodeBAL As New Core.BusinessLayer.CLS_QRCodeBAL
+                                    Dim QRCodeBAL As New Core.BusinessLayer.CLS_QRCodeBAL
 
-                                Dim ComprobantesInfo As New Core.EntityObjects.CLS_gComprobanteInfo
-                                ComprobantesInfo = CurrentSettings.ComprobanteBAL.GetEntityObject(MaestraInfo.ID)
-                                If (ComprobantesInfo IsNot Nothing) Then
-                                    ' The QR code is built before the PDF is produced and deleted
-                                    ' at the end of each iteration, whichever branch runs.
-                                    QRCodeBAL.BuildAndInsertQRCode(QRSize, MaestraInfo.ID, MaestraInfo.Total, MaestraInfo.TipoDeCambio, MaestraInfo.VersionCFDI, ComprobantesInfo.SelloCFD, MaestraInfo.RFCEmisor, MaestraInfo.RFCReceptor, MaestraInfo.uuid, 2)
-                                End If
-
-                                ' La generación local del PDF se omite siempre que el comprobante ya
-                                ' cuente con su propio PDF.
-                                If (MaestraInfo.IdPDF > 0) Then
-                                    Dim FileAttachInfo As New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_FileAttachInfo
-                                    FileAttachInfo = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_FileAttach().GetFileAttach(MaestraInfo.IdPDF, True)
-
-                                    ' If the attachment is missing or has Id 0, no file is written
-                                    ' and no error is recorded for that invoice.
-                                    If (FileAttachInfo IsNot Nothing) AndAlso (FileAttachInfo.Id > 0) Then
-                                        LORVAVEX.PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(FullPDFPath, FileAttachInfo.FileData)
-                                        Core.BusinessLayer.CLS_BitacoraBAL.PushBitacora("Descargas de PDF", String.Format("{0}{1}.xml", MaestraInfo.Serie, MaestraInfo.Folio), "", 0, "Descarga OK", MaestraInfo.TipoComprobante, "")
+                                    Dim ComprobantesInfo As New Core.EntityObjects.CLS_gComprobanteInfo
+                                    ComprobantesInfo = CurrentSettings.ComprobanteBAL.GetEntityObject(MaestraInfo.ID)
+                                    If (ComprobantesInfo IsNot Nothing) Then
+                                        ' The QR code is built before the PDF is produced and deleted
+                                        ' at the end of each iteration, whichever branch runs.
+                                        QRCodeBAL.BuildAndInsertQRCode(QRSize, MaestraInfo.ID, MaestraInfo.Total, MaestraInfo.TipoDeCambio, MaestraInfo.VersionCFDI, ComprobantesInfo.SelloCFD, MaestraInfo.RFCEmisor, MaestraInfo.RFCReceptor, MaestraInfo.uuid, 2)
                                     End If
-                                Else
-                                    Dim GeneralReportFinal As CrystalDecisions.CrystalReports.Engine.ReportDocument = Nothing
-                                    ' Payroll receipts use the payroll report, and every other
-                                    ' origin uses the general invoice report.
-                                    If (String.Equals(MaestraInfo.Origen.Trim(), "Recibos de Nómina".Trim())) Then
-                                        GeneralReportFinal = GeneralReportNomina
-                                    Else
-                                        GeneralReportFinal = GeneralReport
-                                    End If
-                                    ' The report is filtered to a single invoice ID, so each PDF
-                                    ' holds exactly one invoice.
-                                    GeneralReportFinal.SetParameterValue("@gMaestraIds", MaestraInfo.ID.ToString())
-                                    GeneralReportFinal.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, FullPDFPath)
-                                End If
+                                    Try
 
-                                QRCodeBAL.DeleteQRCode(QRSize, MaestraInfo.ID)
-                            Next
+                                        ' La generación local del PDF se omite siempre que el comprobante ya
+                                        ' cuente con su propio PDF.
+                                        If (MaestraInfo.IdPDF > 0) Then
+                                            Dim FileAttachInfo As New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_FileAttachInfo
+                                            FileAttachInfo = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_FileAttach().GetFileAttach(MaestraInfo.IdPDF, True)
 
-                            GeneralReportNomina.Close()
-                            GeneralReportNomina.Dispose()
-                            GeneralReportNomina = Nothing
+                                            ' If the attachment is missing or has Id 0, no file is written
+                                            ' and no error is recorded for that invoice.
+                                            If (FileAttachInfo IsNot Nothing) AndAlso (FileAttachInfo.Id > 0) Then
+                                                LORVAVEX.PROCNASA.BusinessLayer.CLS_FileAccess.WriteFile(FullPDFPath, FileAttachInfo.FileData)
+                                                Core.BusinessLayer.CLS_BitacoraBAL.PushBitacora("Descargas de PDF", String.Format("{0}{1}.xml", MaestraInfo.Serie, MaestraInfo.Folio), "", 0, "Descarga OK", MaestraInfo.TipoComprobante, "")
+                                            End If
+                                        Else
+                                            Dim GeneralReportFinal As CrystalDecisions.CrystalReports.Engine.ReportDocument = Nothing
+                                            ' Payroll receipts use the payroll report, and every other
+                                            ' origin uses the general invoice report.
+                                            If (String.Equals(MaestraInfo.Origen.Trim(), "Recibos de Nómina".Trim())) Then
+                                                GeneralReportFinal = GeneralReportNomina
+                                            Else
+                                                GeneralReportFinal = GeneralReport
+                                            End If
+                                            ' The report is filtered to a single invoice ID, so each PDF
+                                            ' holds exactly one invoice.
+                                            GeneralReportFinal.SetParameterValue("@gMaestraIds", MaestraInfo.ID.ToString())
+                                            GeneralReportFinal.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, FullPDFPath)
+                                        End If
 
-                            GeneralReport.Close()
-                            GeneralReport.Dispose()
-                            GeneralReport = Nothing
+                                    Finally
+                                        QRCodeBAL.DeleteQRCode(QRSize, MaestraInfo.ID)
+                                    End Try
+                                Next
+                            Finally
+                                GeneralReportNomina.Close()
+                                GeneralReportNomina.Dispose()
+                                GeneralReportNomina = Nothing
+
+                                GeneralReport.Close()
+                                GeneralReport.Dispose()
+                                GeneralReport = Nothing
+                            End Try
 
                             If Me.SplashScreenManager1.IsSplashFormVisible Then
                                 Me.SplashScreenManager1.CloseWaitForm()
@@ -281,12 +286,13 @@ Partial Public Class ZalrevikImportForm
                                         ' The file name uses the same format as the XML download.
                                         ' Saving both into one folder makes the receipt replace
                                         ' the invoice XML.
-                                        Dim FullStream As StreamWriter = New StreamWriter(IO.Path.Combine(dirName, String.Format("{0}.xml", CurrentSettings.m_gMaestraBAL.GetMaestraOutputFileName(MaestraInfo, CurrentSettings.OutputNameFormat))))
-                                        FullStream.Write(XMLFile)
-                                        FullStream.Close()
+                                        Using FullStream As StreamWriter = New StreamWriter(IO.Path.Combine(dirName, String.Format("{0}.xml", CurrentSettings.m_gMaestraBAL.GetMaestraOutputFileName(MaestraInfo, CurrentSettings.OutputNameFormat))))
+                                            FullStream.Write(XMLFile)
+                                            FullStream.Close()
+                                        End Using
                                         Core.BusinessLayer.CLS_BitacoraBAL.PushBitacora("Descargas de XML", String.Format("{0}-{1}.xml", MaestraInfo.Serie, MaestraInfo.Folio), "", 0, "Descarga OK", MaestraInfo.Origen, "")
                                     Catch ex As Exception
-                                        MensajeError = String.Format("La factura con UUID [{0}] no contiene Acuse de Cancelación", MaestraInfo.uuid)
+                                        MensajeError = String.Format("La factura con UUID [{0}] no contiene Acuse de Cancelación. {1}", MaestraInfo.uuid, ex.Message)
                                     End Try
                                 End If
                             Next
