@@ -314,6 +314,10 @@ Public Class LayoutImportConfigForm
     ''' </summary>
     Private Sub TableNameComboBoxEdit_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TableNameComboBoxEdit.SelectedIndexChanged
 
+        If TableNameComboBoxEdit.SelectedIndex < 0 Then
+            Return
+        End If
+
         Cursor = Cursors.WaitCursor
 
         Dim splashScreenManager As SplashScreenManager
