@@ -71,13 +71,13 @@ Partial Public Class InvoiceDocumentsForm
             ' restored on the next open.
             gridClass.SaveDevexpressLayout(layoutName, FacturasGridView)
 
-            '' Cerramos la Session
-            SessionBal.closeSession()
-
         Catch ex As Exception
-            ' Errors are only shown here. e.Cancel is never set, so the form still closes. If
-            ' saving the layout throws, closeSession is skipped.
+            ' Errors are only shown here. e.Cancel is never set, so the form still closes. The
+            ' session is closed in Finally even if saving the layout throws.
             MessageBox.Show(String.Format("xGDC490010_Activated: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Finally
+            '' Cerramos la Session
+            If SessionBal IsNot Nothing Then SessionBal.closeSession()
         End Try
 
     End Sub
