@@ -203,37 +203,38 @@ Namespace OC
 
                     If result = DialogResult.No Then Exit Sub
 
-                    Dim openDialog = New OpenFileDialog
+                    Using openDialog As New OpenFileDialog
 
-                    openDialog.Filter = "Pdf files (*.pdf)|*.pdf"
-                    openDialog.RestoreDirectory = True
+                        openDialog.Filter = "Pdf files (*.pdf)|*.pdf"
+                        openDialog.RestoreDirectory = True
 
-                    If openDialog.ShowDialog() = DialogResult.OK Then
-                        Dim FileAttachBAL = New CoreFoundation.eBook.BusinessLayer.CLS_FileAttach() With {.ConnectionString = connectionString}
-                        Dim fileAttach = New CoreFoundation.eBook.EntityObjects.CLS_FileAttachInfo
-                        With fileAttach
-                            .AttachDate = Date.Today
-                            .IdSec = gComprobante.ID
-                            .ProgramSec = "ZalrevikPDF"
-                            ' The stored name is built from Serie and Folio, not from the chosen
-                            ' file, e.g. Serie "A" and Folio "123" give "A123.pdf".
-                            .FileName = String.Format("{0}{1}.pdf", gComprobante.Serie, gComprobante.Folio)
-                            .FileData = IO.File.ReadAllBytes(openDialog.FileName)
-                            .ContentType = "PDF"
-                        End With
+                        If openDialog.ShowDialog() = DialogResult.OK Then
+                            Dim FileAttachBAL = New CoreFoundation.eBook.BusinessLayer.CLS_FileAttach() With {.ConnectionString = connectionString}
+                            Dim fileAttach = New CoreFoundation.eBook.EntityObjects.CLS_FileAttachInfo
+                            With fileAttach
+                                .AttachDate = Date.Today
+                                .IdSec = gComprobante.ID
+                                .ProgramSec = "ZalrevikPDF"
+                                ' The stored name is built from Serie and Folio, not from the chosen
+                                ' file, e.g. Serie "A" and Folio "123" give "A123.pdf".
+                                .FileName = String.Format("{0}{1}.pdf", gComprobante.Serie, gComprobante.Folio)
+                                .FileData = IO.File.ReadAllBytes(openDialog.FileName)
+                                .ContentType = "PDF"
+                            End With
 
-                        ' The attachment is saved first so its returned id can be stored in IdPDF.
-                        ' Saving gComprobante before this would store the old IdPDF.
-                        gComprobante.IdPDF = FileAttachBAL.Save(fileAttach)
+                            ' The attachment is saved first so its returned id can be stored in IdPDF.
+                            ' Saving gComprobante before this would store the old IdPDF.
+                            gComprobante.IdPDF = FileAttachBAL.Save(fileAttach)
 
-                        gComprobanteBAL.Save(gComprobante, Nothing, Nothing)
+                            gComprobanteBAL.Save(gComprobante, Nothing, Nothing)
 
-                        MessageBox.Show("El PDF se adjunto correctamente", "Información",
-                                                                MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show("El PDF se adjunto correctamente", "Información",
+                                                                    MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-                        ' Re-runs the search so the grid reflects the new IdPDF.
-                        SearchSimpleButton.PerformClick()
-                    End If
+                            ' Re-runs the search so the grid reflects the new IdPDF.
+                            SearchSimpleButton.PerformClick()
+                        End If
+                    End Using
 
                 End If
 
@@ -311,6 +312,7 @@ Namespace OC
                         MessageBox.Show("Solo puede seleccionar comprobantes de la misma empresa.", "Información",
                                                             MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+                        qrBal.DeleteQRCode(QR, ids)
                         Exit Sub
                     End If
 
@@ -337,11 +339,13 @@ Namespace OC
 
                 Dim frmRpt As New WinForms.eBook.CLS_Report() With {.connectionString = connectionString}
 
-                frmRpt.PerformReport(rpt.Id, args, 0)
-
-                ' QR rows for every id were inserted under the same QR key before the report ran.
-                ' The report must run first, because they are deleted here.
-                qrBal.DeleteQRCode(QR, ids)
+                Try
+                    frmRpt.PerformReport(rpt.Id, args, 0)
+                Finally
+                    ' QR rows for every id were inserted under the same QR key before the report ran.
+                    ' The report must run first, because they are deleted here.
+                    qrBal.DeleteQRCode(QR, ids)
+                End Try
 
                 TempGridCheckBoxRowSelection.ClearSelection()
             Catch ex As Exception
