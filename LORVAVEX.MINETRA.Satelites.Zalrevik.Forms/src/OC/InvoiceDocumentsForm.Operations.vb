@@ -129,15 +129,16 @@ Partial Public Class InvoiceDocumentsForm
     Private Sub ContabilizarFactura(User As String, Password As String, UUID As String, ProjectId As Integer, ProjectKey As String, SessionId As Integer, FolioPoliza As Integer, Contabilizar As Integer)
         ' This call blocks until Sinf.exe exits, so callers show the splash first. The exit code
         ' is not read.
-        Dim oProceso As New Process
-        oProceso.StartInfo.FileName = Path.Combine(Application.StartupPath, "Sinf.exe")
-        ' The arguments are joined with spaces and no quoting, so no value may contain a space.
-        ' The order differs from the parameter list: Contabilizar is sent sixth and SessionId
-        ' seventh.
-        oProceso.StartInfo.Arguments = String.Format("{0} {1} CXP#10 {2} {3} {4} {5} {6} {7}", User, Password, UUID, ProjectId, ProjectKey, Contabilizar, SessionId, FolioPoliza)
-        oProceso.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-        oProceso.Start()
-        oProceso.WaitForExit()
+        Using oProceso As New Process
+            oProceso.StartInfo.FileName = Path.Combine(Application.StartupPath, "Sinf.exe")
+            ' The arguments are joined with spaces and no quoting, so no value may contain a space.
+            ' The order differs from the parameter list: Contabilizar is sent sixth and SessionId
+            ' seventh.
+            oProceso.StartInfo.Arguments = String.Format("{0} {1} CXP#10 {2} {3} {4} {5} {6} {7}", User, Password, UUID, ProjectId, ProjectKey, Contabilizar, SessionId, FolioPoliza)
+            oProceso.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+            oProceso.Start()
+            oProceso.WaitForExit()
+        End Using
     End Sub
 
     Public Sub EnableButtons(status As Integer)
