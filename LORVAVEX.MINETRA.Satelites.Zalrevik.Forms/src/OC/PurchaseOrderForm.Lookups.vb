@@ -180,8 +180,10 @@ Partial Public Class PurchaseOrderForm
             Dim dtrow As DataRow = ayudaF4x_(dt, "", "Ordenes de Compra", "OrdenCompra", "Orden", "FechaEntrega", "FechaEntrega", "Moneda", "Moneda", "GranTotal", "GranTotal")
 
             If dtrow IsNot Nothing Then
-                ' Changing the order leaves ButtonEditNumPartida as it was, so a line from the
-                ' previous order can remain.
+                ' Changing the order clears ButtonEditNumPartida, so a line must be picked again.
+                If TextEditOC.Text.Trim <> dtrow.Item("OrdenCompra").ToString.Trim Then
+                    ButtonEditNumPartida.Text = ""
+                End If
                 TextEditOC.Text = dtrow.Item("OrdenCompra").ToString
             End If
 
