@@ -17,6 +17,7 @@ Namespace OC
         Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
     #Region "Properties"
+        Private _LayoutRestored As Boolean = False
 
     #End Region
 
@@ -47,7 +48,7 @@ Namespace OC
                     Dim Subtract As Double = _gMaestrainfo.Total - TotalToDouble
                     ' Example: 5 invoice concepts and 3 DET rows give 2. The message shows the
                     ' absolute value.
-                    Dim lines As Integer = _gComprobanteInfo.Detalle.Count - DsPartidas.Tables("DET").Rows.Count
+                    Dim lines As Integer = If(_gComprobanteInfo IsNot Nothing AndAlso _gComprobanteInfo.Detalle IsNot Nothing, _gComprobanteInfo.Detalle.Count - DsPartidas.Tables("DET").Rows.Count, 0)
 
                     ' This is an exact Double comparison with no tolerance, so any difference at
                     ' all raises the warning.
@@ -123,8 +124,8 @@ Namespace OC
                     If _FieldInfo.FieldName = "RetIVA" Then
                         If _FieldInfo.Hide Then
                             LayoutControlItemRetIVA.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
+                            TextEditRetIVA.Visible = False
                         End If
-                        TextEditRetIVA.Visible = False
                     ElseIf _FieldInfo.FieldName = "RetISR" Then
                         If _FieldInfo.Hide Then
                             LayoutControlItemRetISR.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
@@ -135,8 +136,8 @@ Namespace OC
 
                         End If
                     ElseIf _FieldInfo.FieldName = "RetIVAxArren" Then
-                        TextEditRetIvaArren.Visible = False
                         If _FieldInfo.Hide Then
+                            TextEditRetIvaArren.Visible = False
                             LayoutControlItemRetIvaArren.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         End If
                     ElseIf _FieldInfo.FieldName = "RetISRxArren" Then
@@ -381,8 +382,10 @@ Namespace OC
 
         Private Sub PurchaseOrderForm_Activated(sender As System.Object, e As System.EventArgs) Handles Me.Activated
             Try
-                ' Activated fires every time the form regains focus, so the grid layout is
-                ' restored on each activation and not just once. It is saved in FormClosing.
+                ' Activated fires every time the form regains focus, but the grid layout is
+                ' restored only on the first activation. It is saved in FormClosing.
+                If _LayoutRestored Then Return
+                _LayoutRestored = True
                 Dim LayoutName As String = CLS_xtraGridControl.GetLayoutName(Name, Nothing)
                 With New CLS_xtraGridControl
                     .RestoreDevexpressLayout(LayoutName, GridViewProd)
