@@ -39,7 +39,7 @@ Namespace OC
                     ' Single quotes are doubled so the typed text stays inside the SQL literal:
                     ' O'Brien becomes O''Brien. The order is saved only when no active order has
                     ' the same type and number.
-                    Dim ChkOC As New CLS_BookDataset("COM_OrdenesCompra", $"TipoOrden ='{Replace(TextEditTipo.Text, "'", "''")}' and Activo =0 and OrdenCompra='{Replace(TextEditOC.Text, "'", "''")}' and num_doc>0")
+                    Dim ChkOC As New CLS_BookDataset("COM_OrdenesCompra", $"TipoOrden ='{Replace(TextEditTipo.Text, "'", "''")}' and isnull(Activo,0) =0 and OrdenCompra='{Replace(TextEditOC.Text, "'", "''")}' and num_doc>0")
                     ' If the check returns nothing, the save stops without any message to the
                     ' user.
                     If IsNothing(ChkOC) Then Exit Sub
@@ -83,7 +83,7 @@ Namespace OC
                         OrdenCompra.Update()
 
                         ' This re-reads the order to get the NUM_DOC that the save assigned.
-                        ' Unlike the first check, isnull treats a null Activo as 0.
+                        ' As in the first check, isnull treats a null Activo as 0.
                         ChkOC = New CLS_BookDataset("COM_OrdenesCompra", $"TipoOrden ='{Replace(TextEditTipo.Text, "'", "''")}' and isnull(Activo,0) =0 and OrdenCompra='{Replace(TextEditOC.Text, "'", "''")}' and num_doc>0")
                         If Not IsNothing(ChkOC) Then
                             ' Only the first match is used. If none is found, the detail lines are
@@ -317,10 +317,10 @@ Namespace OC
                         _viewPDF.StartInfo.FileName = _filePdf
                         ' The .NET Framework starts the file through the shell by default, so the
                         ' program associated with PDF files opens it.
-                        _viewPDF.Start()
+                        Dim _viewerStarted As Boolean = _viewPDF.Start()
                         System.Threading.Thread.Sleep(3000)
-                        ' This blocks the form until the viewer process exits.
-                        _viewPDF.WaitForExit()
+                        ' When a new viewer process started, this blocks the form until it exits.
+                        If _viewerStarted Then _viewPDF.WaitForExit()
                         'Para Conocer si ya terminó de mostrar el reporte
                         System.Threading.Thread.Sleep(3000)
                         ' A failed delete is ignored, for example when the viewer still holds the
