@@ -95,9 +95,9 @@ Public Class ParametersForm
         Dim theOptions As New XlsxExportOptions(DevExpress.XtraPrinting.TextExportMode.Text)
         theOptions.ExportMode = XlsxExportMode.SingleFile
 
-        ' The extension match is exact and case-sensitive, so only ".xls", ".xlsx" and ".pdf" in
-        ' lower case export; any other extension writes nothing.
-        Select Case extension
+        ' The extension match ignores case, so only ".xls", ".xlsx" and ".pdf" export; any other
+        ' extension writes nothing.
+        Select Case extension.ToLowerInvariant()
             Case ".xls"
                 GridC.ExportToXls(FileName)
             Case ".xlsx"
@@ -114,11 +114,11 @@ Public Class ParametersForm
             Catch ex As Exception
                 MessageBox.Show("El archivo no se pudo abrir." + Environment.NewLine + Environment.NewLine + "Path: " + FileName, "Error!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
+            ' This message appears only when the exported file exists.
+            MessageBox.Show("Exportación Terminada", "Exportación", MessageBoxButtons.OK)
         Else
             MessageBox.Show("El archivo no se pudo guardar." + Environment.NewLine + Environment.NewLine + "Path: " + FileName, "Error!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
-        ' This message appears after either branch, including after an error message.
-        MessageBox.Show("Exportación Terminada", "Exportación", MessageBoxButtons.OK)
 
     End Sub
 
