@@ -110,13 +110,14 @@ Public Class WebServiceCredentialsForm
         Try
             ' Elements are read by position, not name, so the order must match the writer: User,
             ' Password, InProduction.
-            Dim Reader = XmlReader.Create(FileConfigName)
-            Reader.ReadStartElement("ConfiguracionWs")
-            UserTextEdit.Text = Reader.ReadElementContentAsString()
-            PasswordTextEdit.Text = CLS_Encryption.Decrypt(Reader.ReadElementContentAsString())
-            ' Reads the Boolean.ToString text written on save, "True" or "False".
-            InProductionCheckEdit.Checked = CBool(Reader.ReadElementContentAsString())
-            Reader.Close()
+            Using Reader = XmlReader.Create(FileConfigName)
+                Reader.ReadStartElement("ConfiguracionWs")
+                UserTextEdit.Text = Reader.ReadElementContentAsString()
+                PasswordTextEdit.Text = CLS_Encryption.Decrypt(Reader.ReadElementContentAsString())
+                ' Reads the Boolean.ToString text written on save, "True" or "False".
+                InProductionCheckEdit.Checked = CBool(Reader.ReadElementContentAsString())
+                Reader.Close()
+            End Using
         Catch ex As Exception
             Throw New Exception($"ReadControls: {ex.Message}")
         End Try
@@ -284,7 +285,7 @@ Public Class WebServiceCredentialsForm
             If ProjectsGridView IsNot Nothing AndAlso ProjectsGridView.RowCount > 0 Then
                 ' DeleteRow removes the item from the bound list, which is then saved and reloaded
                 ' so the grid shows what is on disk.
-                ProjectsGridView.DeleteRow(ProjectsGridView.GetRowHandle(ProjectsGridView.GetSelectedRows()(0)))
+                ProjectsGridView.DeleteRow(ProjectsGridView.GetSelectedRows()(0))
                 Dim ProjectsConfig As List(Of EmpresaProjectConfig) = TryCast(ProjectsGridControl.DataSource, List(Of EmpresaProjectConfig))
                 GuardarConfiguracionMultiempresa(ProjectsConfig)
                 ProjectsGridControl.DataSource = CargarConfiguracionMultiempresa()
