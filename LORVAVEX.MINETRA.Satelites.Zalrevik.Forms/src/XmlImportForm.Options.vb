@@ -392,17 +392,20 @@ Partial Public Class XmlImportForm
         End Try
 
 
-        If EmisorConn = "" AndAlso ReceptorConn = "" Then Import(row, Counter, BitacoraInfo, ProcessedPath, ErrorPath, AddendanumOrden, ValesDeDespensa)
-        If EmisorConn <> "" Then
-            CONFIG.SystemConnectionString = EmisorConn
-            Import(row, Counter, BitacoraInfo, ProcessedPath, ErrorPath, AddendanumOrden, ValesDeDespensa)
+        Try
+            If EmisorConn = "" AndAlso ReceptorConn = "" Then Import(row, Counter, BitacoraInfo, ProcessedPath, ErrorPath, AddendanumOrden, ValesDeDespensa)
+            If EmisorConn <> "" Then
+                CONFIG.SystemConnectionString = EmisorConn
+                Import(row, Counter, BitacoraInfo, ProcessedPath, ErrorPath, AddendanumOrden, ValesDeDespensa)
 
-        End If
-        If ReceptorConn <> "" Then
-            CONFIG.SystemConnectionString = ReceptorConn
-            Import(row, Counter, BitacoraInfo, ProcessedPath, ErrorPath, AddendanumOrden, ValesDeDespensa)
-        End If
-        CONFIG.SystemConnectionString = currentConn
+            End If
+            If ReceptorConn <> "" Then
+                CONFIG.SystemConnectionString = ReceptorConn
+                Import(row, Counter, BitacoraInfo, ProcessedPath, ErrorPath, AddendanumOrden, ValesDeDespensa)
+            End If
+        Finally
+            CONFIG.SystemConnectionString = currentConn
+        End Try
     End Sub
 
 #End Region
