@@ -113,6 +113,7 @@ Partial Public Class XmlImportForm
             End If
 
             If Nominas IsNot Nothing AndAlso Nominas.Count > 0 Then
+                Dim NominaCarpetaFecha As String = Nothing
                 For Each Nomina As NominaEntity In Nominas
                     ' For each receipt, perceptions of 10000 plus other payments of 500 give a
                     ' subtotal of 10500. Minus deductions of 1500 that gives a total of 9000, and
@@ -180,13 +181,16 @@ Partial Public Class XmlImportForm
                         Row("IdgMaestra") = OperacionId
                         BitacoraInfo.Message = CStr(Row("ResultMessage"))
 
-                        Call CLS_IoXMLBAL.Movexml(CStr(Row("FullFileName")), ProcessedPath, gComprobanteInfo.InvoiceDate.ToString("_yyyyMM"))
+                        NominaCarpetaFecha = gComprobanteInfo.InvoiceDate.ToString("_yyyyMM")
                     End If
                     Index += 1
                     ' Clearing ID keeps the next receipt from being saved with the ID of the one
                     ' just written.
                     gMaestraInfo.ID = 0
                 Next
+                If NominaCarpetaFecha IsNot Nothing Then
+                    Call CLS_IoXMLBAL.Movexml(CStr(Row("FullFileName")), ProcessedPath, NominaCarpetaFecha)
+                End If
 
             ElseIf comprobante.TipoDeComprobante = cfdv3_3.c_TipoDeComprobante.P Then
                 '27/02/2022
@@ -199,6 +203,7 @@ Partial Public Class XmlImportForm
                     Dim pagoOperacionId = 0
                     Dim pagoIndex = 0
                     Dim pagoOriginalUUID = gMaestraInfo.uuid
+                    Dim pagoCarpetaFecha As String = Nothing
 
                     ' Every payment node becomes its own gMaestra and gComprobante row. The first
                     ' keeps the original UUID and later ones get "-1", "-2" and so on.
@@ -223,6 +228,7 @@ Partial Public Class XmlImportForm
                         End If
 
                         gComprobanteBAL.Save(gComprobanteInfo)
+                        pagoCarpetaFecha = gComprobanteInfo.InvoiceDate.ToString("_yyyyMM")
                         _pago.OperacionId = pagoOperacionId
 
                         ' Inserts run parent first because each child needs the ID just returned.
@@ -266,6 +272,10 @@ Partial Public Class XmlImportForm
                     BitacoraInfo.IdgMaestra = pagoOperacionId
                     Row("IdgMaestra") = pagoOperacionId
                     BitacoraInfo.Message = CStr(Row("ResultMessage"))
+
+                    If pagoCarpetaFecha IsNot Nothing Then
+                        Call CLS_IoXMLBAL.Movexml(CStr(Row("FullFileName")), ProcessedPath, pagoCarpetaFecha)
+                    End If
 
                     Return
                 End If
@@ -393,7 +403,7 @@ Partial Public Class XmlImportForm
         Dim gMaestraInfo As CLS_gMaestraInfo = CLS_IoXMLBAL.CreategMaestraObject(Row)
         ' The row must already carry the ID returned by the import; a DBNull here makes CInt
         ' throw.
-        gMaestraInfo.ID = CInt(Row("IdgMaestra"))
+        If gMaestraInfo IsNot Nothing Then gMaestraInfo.ID = CInt(Row("IdgMaestra"))
 
         If gMaestraInfo IsNot Nothing Then
             Dim vigente As Boolean = True
