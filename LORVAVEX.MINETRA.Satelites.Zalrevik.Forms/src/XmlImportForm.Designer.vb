@@ -228,7 +228,7 @@ Partial Class XmlImportForm
         '
         Me.DirectoryBarButtonItem.Caption = "Directorio"
         Me.DirectoryBarButtonItem.Id = 13
-        Me.DirectoryBarButtonItem.ImageOptions.LargeImageIndex = 6
+        Me.DirectoryBarButtonItem.ImageOptions.LargeImageIndex = 5
         Me.DirectoryBarButtonItem.Name = "DirectoryBarButtonItem"
         '
         'RibbonPageGroup3
