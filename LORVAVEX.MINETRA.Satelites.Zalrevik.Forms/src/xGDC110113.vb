@@ -74,6 +74,7 @@ Public Class xGDC110113
                 End If
                 Me.Close()
                 Me.Dispose()
+                Exit Sub
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -529,9 +530,10 @@ Public Class xGDC110113
                 SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Arhivos", count, txtFileCollection.Count))
 
                 Dim p_BitacoraInfo As CLS_BitacoraInfo = Nothing
+                Dim p_StartIndex As Integer = TryCast(Me.ValidatedFilesGridControl.DataSource, DataTable).Rows.Count
                 Dim p_DataTable As DataTable = ImportDocument(generalConfigInfo, file.FullName, ProcessedPath, ErrorPath, p_BitacoraInfo)
                 Dim counter As Integer = 0
-                For Each row As DataRow In p_DataTable.Rows
+                For Each row As DataRow In p_DataTable.Rows.Cast(Of DataRow).Skip(p_StartIndex).ToList
                     SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Comprobantes", counter, p_DataTable.Rows.Count))
 
                     ImportComprobante(row, count, p_BitacoraInfo, ProcessedPath, ErrorPath)
@@ -826,7 +828,7 @@ Public Class xGDC110113
             row("Mes") = Mes
             row("Moneda") = .Moneda
             row("TipoCambio") = .TipoDeCambio
-            row("Sucursal") = ""
+            row("Sucursal") = If(DT.Columns("Sucursal").DefaultValue Is DBNull.Value, "", DT.Columns("Sucursal").DefaultValue)
             row("Version") = .Version
             row("FormaDePago") = .FormaDePago
             row("MetodoDePago") = .MetodoDePago
@@ -1006,7 +1008,7 @@ Public Class xGDC110113
         Dim PathDestino As String = System.IO.Path.Combine(ErrorPath, FileName)
 
         'Si existe el archivo duplicado lo eliminamos (No podemos tener 2 archivos con el mismo nombre, y si se mueve 1 a diferente carpeta es más dificil hacer busquedas y saber que pasó con el resultado final)
-        If File.Exists(PathDestino) Then
+        If File.Exists(PathDestino) AndAlso File.Exists(PathOrigen) Then
             ' File.Move throws when the destination exists, so the older copy is removed first.
             File.Delete(PathDestino)
         End If
