@@ -7,8 +7,8 @@ Imports DevExpress.XtraEditors.Controls
 Public Class xGDC140010
 
     ''' <summary>
-    ''' This is loaded on form Load. It stays Nothing when no config is stored, and the save then
-    ''' creates a new one.
+    ''' This is loaded on form Load. When no config is stored, a new one is created on load and the
+    ''' save stores it.
     ''' </summary>
     Private generalConfigInfo As CLS_GeneralConfigInfo
 
@@ -136,10 +136,10 @@ Public Class xGDC140010
                 End If
             End If
         Catch ex As Exception
-
+            Throw
         Finally
             ' The wait form is closed here whether the rewrite finishes or throws, and errors are
-            ' not passed back to the save.
+            ' passed back to the save.
             XtraProgressControl1.Visible = False
             If SplashScreenManager1.IsSplashFormVisible Then
                 SplashScreenManager1.CloseWaitForm()
@@ -148,7 +148,8 @@ Public Class xGDC140010
     End Sub
 
     Private Sub ImportErrorPathButtonEdit_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles ImportProcesedPathButtonEdit.ButtonClick, ImportErrorPathButtonEdit.ButtonClick, ImportXmlPathButtonEdit.ButtonClick
-        TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = Me.GetPath
+        Dim path As String = Me.GetPath
+        If path IsNot Nothing Then TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = path
     End Sub
 
     ''' <summary>
@@ -181,11 +182,13 @@ Public Class xGDC140010
     End Sub
 
     Private Sub ImportXMLRecibidasTextEdit_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles ImportXMLRecibidasTextEdit.ButtonClick
-        TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = Me.GetPath
+        Dim path As String = Me.GetPath
+        If path IsNot Nothing Then TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = path
     End Sub
 
     Private Sub ImportXMLRecibosTextEdit_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles ImportXMLRecibosTextEdit.ButtonClick
-        TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = Me.GetPath
+        Dim path As String = Me.GetPath
+        If path IsNot Nothing Then TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = path
     End Sub
 
     Private Sub ExportCustomNameButtonEdit_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles ExportCustomNameButtonEdit.ButtonClick
@@ -214,6 +217,9 @@ Public Class xGDC140010
     Private Sub LoadConfiguration()
         Dim generalConfigBAL As New CLS_GeneralConfigBAL
         generalConfigInfo = generalConfigBAL.GetGeneralConfig()
+        If generalConfigInfo Is Nothing Then
+            generalConfigInfo = New CLS_GeneralConfigInfo
+        End If
         If Not generalConfigInfo Is Nothing Then
             'Preparar los directorios de importacion
             Dim ImportXmlPath As String = ""
@@ -312,15 +318,14 @@ Public Class xGDC140010
 
     Private Function GetPath() As String
         Try
-            Me.FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(Me.FolderBrowserDialog1.SelectedPath) Then
+            If Me.FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(Me.FolderBrowserDialog1.SelectedPath) Then
                 Return Me.FolderBrowserDialog1.SelectedPath
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message + vbNewLine + ex.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
-        ' Nothing is returned when no folder path is set, and the calling button edit then shows
-        ' empty text.
+        ' Nothing is returned when no folder path is chosen, and the calling button edit then keeps
+        ' its text.
         Return Nothing
     End Function
 
