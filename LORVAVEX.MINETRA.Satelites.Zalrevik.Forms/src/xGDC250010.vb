@@ -106,6 +106,8 @@ Public Class xGDC250010
     End Sub
 
     Private Sub BarButtonItem1_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem1.ItemClick
+        If Not Me.bEnableEvents Then Exit Sub
+        Me.bEnableEvents = False
         Try
 
             If Me.AnioSpinEdit.EditValue > 2010 AndAlso Not String.IsNullOrEmpty(Me.MonthComboBoxEdit.SelectedItem) AndAlso
@@ -117,7 +119,7 @@ Public Class xGDC250010
                     'aqui abrimos un proceso para cada Key (agrupador)
                     Dim key As Integer = element.Key
                     ' Rows with a grouping of 0 or less are never posted.
-                    If key > 0 Then
+                    If key > 0 AndAlso m_gMaestraList.Exists(Function(T) T.AgrupacionId = key AndAlso Not T.CanceladoContabilizado) Then
                         ' Only the first button configured for the grouping is executed.
                         Dim bili As List(Of CLS_ButtonInfo) = New CLS_Button().FindBy(New CLS_ButtonInfo() With {.ProgramName = "Zalrevik", .ProgramSectionName = "Reportes", .IdConfiguracion = key})
                         If bili IsNot Nothing AndAlso bili.Count > 0 Then
@@ -147,6 +149,8 @@ Public Class xGDC250010
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            Me.bEnableEvents = True
         End Try
     End Sub
 
