@@ -127,11 +127,11 @@ Public Class xGDC260010
             End Select
 
             ' Runs after the layout restore, so a column named CheckMarkSelection is always first
-            ' and every other column moves one place to the right.
+            ' and every other visible column moves one place to the right.
             For Each tmpColumn As GridColumn In NominasGridView.Columns
                 If tmpColumn.FieldName = "CheckMarkSelection" Then
                     tmpColumn.VisibleIndex = 0
-                Else
+                ElseIf tmpColumn.VisibleIndex >= 0 Then
                     tmpColumn.VisibleIndex += 1
                 End If
             Next
@@ -489,7 +489,7 @@ Public Class xGDC260010
                                     Dim selectedRows As DataRow() = tmpDataTable.[Select](String.Format("UUID = '{0}'", tmpUUID))
 
                                     If selectedRows.Length > 0 Then
-                                        Dim tmpXML As String = selectedRows(0)("XML")
+                                        Dim tmpXML As String = selectedRows(0)("XML").ToString
                                         If Not String.IsNullOrEmpty(tmpXML) Then
                                             ' NUM_DOC is the receipt Id. A non-numeric Id makes
                                             ' CInt throw, which aborts the whole export through
@@ -710,15 +710,15 @@ Public Class xGDC260010
                     ' Billing-date queries take the month name, for example "Marzo". Payment-date
                     ' queries take the month number, for example 3.
                     If _TypeDate = TypeDate.FechaFacturacion Then
-                        tmpTable = ReciboAccess.GetRecibosNominas(_anio, _mes, IsCancelledVisible)
+                        tmpTable = ReciboAccess.GetRecibosNominas(_anio, _mes, _IsCancelledVisible)
                     Else
-                        tmpTable = ReciboAccess.GetRecibosNominasByFechaPago(_anio, MonthNumber, IsCancelledVisible)
+                        tmpTable = ReciboAccess.GetRecibosNominasByFechaPago(_anio, MonthNumber, _IsCancelledVisible)
                     End If
                 Case SatelliteId.AuditaNet
                     If _TypeDate = TypeDate.FechaFacturacion Then
-                        tmpTable = ReciboAccess.GetRecibosNominasSAT(_anio, _mes, IsCancelledVisible)
+                        tmpTable = ReciboAccess.GetRecibosNominasSAT(_anio, _mes, _IsCancelledVisible)
                     Else
-                        tmpTable = ReciboAccess.GetRecibosNominasSATByFechaPago(_anio, MonthNumber, IsCancelledVisible)
+                        tmpTable = ReciboAccess.GetRecibosNominasSATByFechaPago(_anio, MonthNumber, _IsCancelledVisible)
                     End If
             End Select
 
@@ -732,6 +732,7 @@ Public Class xGDC260010
             CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "NOWAITGRID"})
         Catch ex As Exception
             CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "SHOWMSSG", .MssgGral = ex.Message})
+            CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "NOWAITGRID"})
         Finally
             CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "PROGRAMMESSAGE", .MssgGral = String.Empty})
         End Try
