@@ -94,8 +94,8 @@ Public Class xGDC330010
                         writer.WriteElementString("Dias", Math.Abs(Me.DiasSpinEdit.EditValue))
                         writer.WriteElementString("Hora", DateTime.Parse(CStr(Me.HoraTimeEdit.EditValue)).ToLongTimeString)
                         writer.WriteElementString("Automatico", CStr(Me.AutomaticoCheckEdit.EditValue))
-                        writer.WriteElementString("FechaInicio", CStr(IIf(Not String.IsNullOrEmpty(Me.StartDateDateEdit.Text), DateTime.Parse(CStr(Me.StartDateDateEdit.EditValue)).ToShortDateString, String.Empty)))
-                        writer.WriteElementString("FechaFin", CStr(IIf(Not String.IsNullOrEmpty(Me.EndDateDateEdit.Text), DateTime.Parse(CStr(Me.EndDateDateEdit.EditValue)).ToShortDateString, String.Empty)))
+                        writer.WriteElementString("FechaInicio", CStr(If(Not String.IsNullOrEmpty(Me.StartDateDateEdit.Text), DateTime.Parse(CStr(Me.StartDateDateEdit.EditValue)).ToShortDateString, String.Empty)))
+                        writer.WriteElementString("FechaFin", CStr(If(Not String.IsNullOrEmpty(Me.EndDateDateEdit.Text), DateTime.Parse(CStr(Me.EndDateDateEdit.EditValue)).ToShortDateString, String.Empty)))
                         writer.WriteEndElement() 'End Configuracion
 
                     writer.WriteEndDocument()
@@ -167,6 +167,7 @@ Public Class xGDC330010
     End Function
 
     Private Sub ConexionSimpleButton_Click(sender As Object, e As EventArgs) Handles ConexionSimpleButton.Click
+        Dim factoryClient As ChannelFactory(Of SI_ListaXML_OBChannel) = Nothing
         Try
 
             Me.MessageSplashScreenManager.ShowWaitForm()
@@ -199,7 +200,7 @@ Public Class xGDC330010
             httpsBinding.ReaderQuotas.MaxNameTableCharCount = maxSize
             Dim endPointAddress = New System.ServiceModel.EndpointAddress(Me.gConfiguracionWSInfo.URL)
 
-            Dim factoryClient = New System.ServiceModel.ChannelFactory(Of SI_ListaXML_OBChannel)(httpsBinding, endPointAddress)
+            factoryClient = New System.ServiceModel.ChannelFactory(Of SI_ListaXML_OBChannel)(httpsBinding, endPointAddress)
             factoryClient.Credentials.UserName.UserName = Me.gConfiguracionWSInfo.UserName
             factoryClient.Credentials.UserName.Password = Me.gConfiguracionWSInfo.Password
 
@@ -214,6 +215,8 @@ Public Class xGDC330010
 
             If bookSettings.ChkifBookExists("gTipoDocumentos") Then
                 bookTipoDoc = New CLS_BookDataset("gTipoDocumentos", "NUM_DOC > 0")
+            Else
+                Exit Sub
             End If
             For Each row As DataRow In bookTipoDoc.HeaderTable.Rows
                 Try
@@ -245,10 +248,12 @@ Public Class xGDC330010
             MessageBox.Show($"ConnectSimpleButton_Click: {ex.Message}")
         Finally
             Me.MessageSplashScreenManager.CloseWaitForm()
+            If factoryClient IsNot Nothing Then factoryClient.Abort()
         End Try
     End Sub
 
     Private Sub WindowConSimpleButton_Click(sender As Object, e As EventArgs) Handles WindowConSimpleButton.Click
+        Dim wsClient As SI_ListaXML_OBClient = Nothing
         Try
 
             Me.MessageSplashScreenManager.ShowWaitForm()
@@ -281,7 +286,7 @@ Public Class xGDC330010
             httpsBinding.ReaderQuotas.MaxNameTableCharCount = maxSize
             Dim endPointAddress = New System.ServiceModel.EndpointAddress(Me.gConfiguracionWSInfo.URL)
 
-            Dim wsClient = New SI_ListaXML_OBClient(httpsBinding, endPointAddress)
+            wsClient = New SI_ListaXML_OBClient(httpsBinding, endPointAddress)
             wsClient.ClientCredentials.UserName.UserName = Me.gConfiguracionWSInfo.UserName
             wsClient.ClientCredentials.UserName.Password = Me.gConfiguracionWSInfo.Password
             wsClient.Open()
@@ -294,6 +299,8 @@ Public Class xGDC330010
 
             If bookSettings.ChkifBookExists("gTipoDocumentos") Then
                 bookTipoDoc = New CLS_BookDataset("gTipoDocumentos", "NUM_DOC > 0")
+            Else
+                Exit Sub
             End If
             For Each row As DataRow In bookTipoDoc.HeaderTable.Rows
                 Try
@@ -315,6 +322,7 @@ Public Class xGDC330010
             MessageBox.Show($"ConnectSimpleButton_Click: {ex.Message}")
         Finally
             Me.MessageSplashScreenManager.CloseWaitForm()
+            If wsClient IsNot Nothing Then wsClient.Abort()
         End Try
     End Sub
 
