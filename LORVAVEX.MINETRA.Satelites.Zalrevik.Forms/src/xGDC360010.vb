@@ -99,30 +99,32 @@ Public Class xGDC360010
                 Dim bll As New CLS_gImportFail_BAL()
                 Dim whereId As String = String.Empty
 
-                For Each i As Integer In selectedList
-                    Dim rowView As DataRowView = CType(FailsGridView.GetRow(i), DataRowView)
-                    Dim intId As Integer
-                    intId = bll.Delete(CInt(rowView.Row("Id")), Nothing)
-                    ' 0 Registros Afectados
-                    ' > 0 Registros Afectados
-                    If intId > 0 Then
-                        If Not String.IsNullOrWhiteSpace(whereId) Then whereId &= ","
-                        ' Ids are quoted for the Select filter below. For example, ids 12 and 40
-                        ' give "Id in ('12','40')".
-                        whereId &= $"'{rowView.Row("Id")}'"
+                Try
+                    For Each i As Integer In selectedList
+                        Dim rowView As DataRowView = CType(FailsGridView.GetRow(i), DataRowView)
+                        Dim intId As Integer
+                        intId = bll.Delete(CInt(rowView.Row("Id")), Nothing)
+                        ' 0 Registros Afectados
+                        ' > 0 Registros Afectados
+                        If intId > 0 Then
+                            If Not String.IsNullOrWhiteSpace(whereId) Then whereId &= ","
+                            ' Ids are quoted for the Select filter below. For example, ids 12 and 40
+                            ' give "Id in ('12','40')".
+                            whereId &= $"'{rowView.Row("Id")}'"
+                        End If
+                    Next
+                Finally
+                    If Not String.IsNullOrWhiteSpace(whereId) Then
+                        Dim whereRows As DataRow() = SourceTable.Select($"Id in ({whereId})")
+                        If whereRows IsNot Nothing AndAlso whereRows.Length > 0 Then
+                            For Each row As DataRow In whereRows
+                                ' These rows were added without AcceptChanges, so Delete removes them
+                                ' from the table at once.
+                                row.Delete()
+                            Next
+                        End If
                     End If
-                Next
-
-                If Not String.IsNullOrWhiteSpace(whereId) Then
-                    Dim whereRows As DataRow() = SourceTable.Select($"Id in ({whereId})")
-                    If whereRows IsNot Nothing AndAlso whereRows.Length > 0 Then
-                        For Each row As DataRow In whereRows
-                            ' These rows were added without AcceptChanges, so Delete removes them
-                            ' from the table at once.
-                            row.Delete()
-                        Next
-                    End If
-                End If
+                End Try
 
             Catch ex As Exception
                 If SplashScreenManager.IsSplashFormVisible Then SplashScreenManager.CloseWaitForm()
