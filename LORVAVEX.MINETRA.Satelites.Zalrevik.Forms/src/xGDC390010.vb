@@ -48,6 +48,7 @@ Public Class xGDC390010
         If Comp Is Nothing Then
             System.Windows.Forms.MessageBox.Show("No se ha Configurado la Empresa", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Me.Close()
+            Exit Sub
         End If
 
         ' Columns are looked up by FieldName, so renaming a FieldName in the designer breaks these
@@ -91,6 +92,7 @@ Public Class xGDC390010
         ' was saved.
         F.ShowDialog()
         ListaGridControl.DataSource = LoadConf_FenreVik()
+        TempGridCheckMarksSelection.ClearSelection()
 
     End Sub
 
@@ -255,7 +257,7 @@ Public Class xGDC390010
                 Return Nothing
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Function
