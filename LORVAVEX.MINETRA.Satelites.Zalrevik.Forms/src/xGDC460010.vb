@@ -106,9 +106,11 @@ Public Class xGDC460010
                     MessageBox.Show(String.Format("La empresa [{0}] ya está en uso", RFCTextEdit.Text), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
-                ' The pair is kept only in the bound list; this handler never writes
+                ' The pair is added to the bound list and the list is written to
                 ' MultiEmpresaConfig.xml.
                 lst.Add(New EmpresaProjectConfig With {.RFC = RFCTextEdit.Text, .ProjectId = CInt(ProjectIdTextEdit.Text)})
+                GuardarConfiguracionMultiempresa(lst)
+                ProjectsGridControl.RefreshDataSource()
             Catch ex As Exception
                 MessageBox.Show(String.Format("OkSimpleButton_Click: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Finally
@@ -277,8 +279,8 @@ Public Class xGDC460010
             End If
             serverCfg.Server = ServerTextEdit.Text.Trim
             serverCfg.UserName = UserTextEdit.Text.Trim
-            ' The password is stored trimmed, so leading or trailing spaces are lost.
-            serverCfg.Password = PasswordTextEdit.Text.Trim
+            ' The password is stored as typed, keeping any leading or trailing spaces.
+            serverCfg.Password = PasswordTextEdit.Text
             serverCfg.DataBaseName = DataBaseComboBoxEdit.Text.Trim
             serverCfg.TableName = TableNameComboBoxEdit.Text.Trim
             ' This screen's binding set is replaced by one with ConfigId 1 and ConfigKey, the pair
@@ -497,7 +499,7 @@ Public Class xGDC460010
         Try
             GetDataBases()
         Catch ex As Exception
-            Throw New Exception(String.Format("DataBaseComboBoxEdit_Enter: {0}", ex.Message))
+            MessageBox.Show(String.Format("DataBaseComboBoxEdit_Enter: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
