@@ -30,6 +30,11 @@ Public Class xGDR100010
     Private xmlSourcePath As String = ""
     Private RPTPath As String = ""
     Private m_maestraInfo As Generic.List(Of CLS_gMaestraInfo)
+    ''' <summary>
+    ''' The culture in use when the viewer opened. LoadRpt switches to es-MX, and it is put back
+    ''' when the form closes.
+    ''' </summary>
+    Private ConfiguracionRegional As CultureInfo = Thread.CurrentThread.CurrentCulture
 
 #End Region
 
@@ -70,6 +75,10 @@ Public Class xGDR100010
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
+    End Sub
+
+    Private Sub xGDR100010_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Thread.CurrentThread.CurrentCulture = ConfiguracionRegional
     End Sub
 
     Private Sub ExportBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ExportBarButtonItem.ItemClick
@@ -149,11 +158,10 @@ Public Class xGDR100010
             ' Serie and Folio are joined with no separator, for example "A" and "123" become
             ' "A123".
             Me.Text = MaestraInfo.Origen & " " & MaestraInfo.Serie & MaestraInfo.Folio
-            Dim ConfiguracionRegional As CultureInfo = Thread.CurrentThread.CurrentCulture
             'Obliga a la informacion a se cargada bajo la configuración regional de Mexico para que los importes sean correctos
             Dim CFDCultura As New CultureInfo("es-MX")
             ' This is set before the XML is read and the report is loaded, and the previous
-            ' culture is not put back afterwards.
+            ' culture is put back when the form closes.
             Thread.CurrentThread.CurrentCulture = CFDCultura
 
             'leer el archivo de información XML
@@ -172,7 +180,12 @@ Public Class xGDR100010
 
             SetProgramMessage("Estableciendo el reporte a la pantalla...")
             'asignar el control del visor al reporte de Crystal R
+            Dim oldRpt As ReportDocument = TryCast(cr.ReportSource, ReportDocument)
             cr.ReportSource = cryRpt
+            If oldRpt IsNot Nothing AndAlso oldRpt IsNot cryRpt Then
+                oldRpt.Close()
+                oldRpt.Dispose()
+            End If
             ' With the viewer toolbar hidden, export is only reachable from the ribbon button.
             cr.DisplayToolbar = False
 
