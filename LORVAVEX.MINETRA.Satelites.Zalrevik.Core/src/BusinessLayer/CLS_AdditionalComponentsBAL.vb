@@ -1033,8 +1033,8 @@ Namespace BusinessLayer
                             Dim bk As New eBook.BusinessLayer.CLS_BookDataset("eProduct", "1 > 2", Nothing, Me.ConnectionString)
                             Dim ids As New List(Of String)
                             For Each Concepto As EntityObjects.cfdv3_2.ComprobanteConcepto In Comprobante.Conceptos
-                                Concepto.noIdentificacion = Funciones.sqlEscape(Concepto.noIdentificacion)
-                                Dim idp As String = If(String.IsNullOrEmpty(Concepto.noIdentificacion), "Sin clasificar", Concepto.noIdentificacion)
+                                Dim escId As String = Funciones.sqlEscape(Concepto.noIdentificacion)
+                                Dim idp As String = If(String.IsNullOrEmpty(escId), "Sin clasificar", escId)
                                 If Not ids.Contains(idp) Then ids.Add(idp)
                             Next
                             Dim p As New eBook.BusinessLayer.DefaultBooks.CLS_ProductBAL With {.ConnectionString = Me.ConnectionString}
@@ -1045,7 +1045,7 @@ Namespace BusinessLayer
                                 If ifExist.Exists(Function(x) x.Code.ToUpper = code.ToUpper()) Then
                                     Continue For
                                 End If
-                                Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & Concepto.noIdentificacion & "'")
+                                Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & code & "'")
                                 If Not DataInBook Is Nothing AndAlso DataInBook.Count > 0 Then
                                     Continue For
                                 End If
@@ -1068,8 +1068,8 @@ Namespace BusinessLayer
                             Dim bk As New eBook.BusinessLayer.CLS_BookDataset("eProduct", "1 > 2", Nothing, Me.ConnectionString)
                             Dim ids As New List(Of String)
                             For Each Concepto As EntityObjects.cfdv3_3.ComprobanteConcepto In Comprobante.Conceptos
-                                Concepto.NoIdentificacion = Funciones.sqlEscape(Concepto.NoIdentificacion)
-                                Dim idp As String = If(String.IsNullOrEmpty(Concepto.NoIdentificacion), "Sin clasificar", Concepto.NoIdentificacion)
+                                Dim escId As String = Funciones.sqlEscape(Concepto.NoIdentificacion)
+                                Dim idp As String = If(String.IsNullOrEmpty(escId), "Sin clasificar", escId)
                                 If Not ids.Contains(idp) Then ids.Add(idp)
                             Next
                             Dim p As New eBook.BusinessLayer.DefaultBooks.CLS_ProductBAL With {.ConnectionString = Me.ConnectionString}
@@ -1080,7 +1080,7 @@ Namespace BusinessLayer
                                 If ifExist.Exists(Function(x) x.Code.ToUpper = code.ToUpper()) Then
                                     Continue For
                                 End If
-                                Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & Concepto.NoIdentificacion & "'")
+                                Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & code & "'")
                                 If Not DataInBook Is Nothing AndAlso DataInBook.Count > 0 Then
                                     Continue For
                                 End If
@@ -1195,15 +1195,17 @@ Namespace BusinessLayer
                 Dim bkData As eBook.BusinessLayer.CLS_BookDataset = GetProductFromXML(XmlPath)
                 If Not BookDataSet Is Nothing AndAlso Not BookDataSet.HeaderTable Is Nothing AndAlso BookDataSet.HeaderTable.Rows.Count > 0 Then
                     If Not bkData Is Nothing AndAlso Not bkData.HeaderTable Is Nothing AndAlso bkData.HeaderTable.Rows.Count > 0 Then
-                        Dim dr = BookDataSet.HeaderTable.NewRow
-                        For Each c As DataColumn In bkData.HeaderTable.Columns
-                            dr(c.ColumnName) = bkData.HeaderTable.Rows(0)(c.ColumnName)
-                        Next
+                        For Each srcRow As DataRow In bkData.HeaderTable.Rows
+                            Dim dr = BookDataSet.HeaderTable.NewRow
+                            For Each c As DataColumn In bkData.HeaderTable.Columns
+                                dr(c.ColumnName) = srcRow(c.ColumnName)
+                            Next
 
-                        Dim exist As DataRow() = BookDataSet.HeaderTable.Select("Clave = '" + dr("Clave") + "'")
-                        If exist Is Nothing OrElse exist.Count < 1 Then
-                            BookDataSet.HeaderTable.Rows.Add(dr)
-                        End If
+                            Dim exist As DataRow() = BookDataSet.HeaderTable.Select("Clave = '" + dr("Clave") + "'")
+                            If exist Is Nothing OrElse exist.Count < 1 Then
+                                BookDataSet.HeaderTable.Rows.Add(dr)
+                            End If
+                        Next
                     End If
                 Else
                     BookDataSet = bkData
@@ -1633,7 +1635,7 @@ Namespace BusinessLayer
                                     If Not productExist Is Nothing AndAlso productExist.Count > 0 Then
                                         Continue For
                                     End If
-                                    Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & claveTmp & "' ")
+                                    Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & claveTmp.Replace("'", "''") & "' ")
                                     If Not DataInBook Is Nothing AndAlso DataInBook.Count > 0 Then
                                         Continue For
                                     End If
