@@ -47,7 +47,7 @@ Namespace DataLayer
             Dim connection As New OracleConnection
             Try
 
-                filtro = String.Format(" WHERE ((ORIGEN='Cliente' AND {0}='{2}') OR (ORIGEN='Proveedor' AND {1}='{2}')) AND {3} BETWEEN TO_DATE ('{4}', 'yyyy/mm/dd') AND TO_DATE ('{5}', 'yyyy/mm/dd')", "RFC_EMISOR", "RFC_RECEPTOR", Replace(RFC, "'", "''"), FechaBusquedaField, Format(CDate(FechaIn), "yyyy/MM/dd"), Format(CDate(FechaFn), "yyyy/MM/dd"))
+                filtro = String.Format(" WHERE ((ORIGEN='Cliente' AND {0}='{2}') OR (ORIGEN='Proveedor' AND {1}='{2}')) AND {3} >= TO_DATE ('{4}', 'yyyy/mm/dd') AND {3} < TO_DATE ('{5}', 'yyyy/mm/dd') + 1", "RFC_EMISOR", "RFC_RECEPTOR", Replace(RFC, "'", "''"), FechaBusquedaField, Format(CDate(FechaIn), "yyyy/MM/dd"), Format(CDate(FechaFn), "yyyy/MM/dd"))
 
                 connection.ConnectionString = Me.m_ConnectionString
                 Dim strSql As String = String.Format("SELECT * FROM {0} {1}", Vista, filtro)
@@ -92,7 +92,7 @@ Namespace DataLayer
             Dim FechaFn As String = FechaFinal.ToString("yyyy/MM/dd")
             Try
 
-                filtro = String.Format(" WHERE ({0}='{2}' OR {1}='{2}') AND {3} BETWEEN '{4}' AND  '{5}'", "RFC_EMISOR", "RFC_RECEPTOR", Replace(RFC, "'", "''"), FechaBusquedaField, FechaIn, FechaFn)
+                filtro = String.Format(" WHERE ({0}='{2}' OR {1}='{2}') AND {3} >= '{4}' AND {3} < '{5}'", "RFC_EMISOR", "RFC_RECEPTOR", Replace(RFC, "'", "''"), FechaBusquedaField, FechaIn, FechaFinal.AddDays(1).ToString("yyyy/MM/dd"))
                 Dim strSql As String = String.Format("SELECT * FROM {0} {1}", Vista, filtro)
                 Dim dt = SqlHelper.ExecuteDatatable(strSql, Me.ConnectionString)
 
