@@ -154,7 +154,7 @@ Namespace DataLayer
                 If Not String.IsNullOrEmpty(List) AndAlso Not String.IsNullOrEmpty(TableName) Then
                     Dim strSql As New StringBuilder()
                     strSql.AppendFormat("UPDATE {0} SET Procesado = '{1}' WHERE {2} IN({3})", TableName, Replace(ValueUpdate, "'", "''"), ColumnKey, List)
-                    Return SqlHelper.ExecuteScalar(strSql.ToString, _ConnectionString)
+                    Return SqlHelper.ExecuteNonQuery(strSql.ToString, _ConnectionString).ToString
                 Else
                     Return 0
                 End If
