@@ -494,6 +494,7 @@ Namespace DataLayer
                 End If
 
                 'Pago, Facturas Emitidas, PAGOS
+                Id = 0
                 SearchType = New CLS_TipoComprobanteInfo
                 SearchType.TipoCfd = TypeCFD.Pago
                 SearchType.TipoOperacion = TipoOperacion.Pago
@@ -511,7 +512,7 @@ Namespace DataLayer
                 Dim oFileAttach As New CLS_FileAttach
                 Dim oFileInfo As New CLS_FileAttachInfo
 
-                ' Id is zero only when no Insert in this method has assigned it. In that case the
+                ' Id is zero only when the PAGOS Insert above did not assign it. In that case the
                 ' layout is attached to the PAGOS row that already existed.
                 If (Id = 0) Then
                     Id = oTipoInfo.Id
