@@ -475,10 +475,10 @@ Public Class CLS_gConf_ImportVirtualDAL
                 ' @@ROWCOUNT is reset by every statement, so it has to be read right after the
                 ' INSERT. Any statement placed in between changes the folio count.
                 _insert = _insert & "    SET @Actualizados = @@RowCount" & vbNewLine
-                ' This statement has no WHERE clause, so every row of the destination table, old
-                ' or new, gets NUM_DOC = CVE_ENC, the destination book id and the current login.
+                ' Only rows whose NUM_DOC is neither CVE_ENC nor its negative, that is the rows just
+                ' inserted, get NUM_DOC = CVE_ENC, the destination book id and the current login.
                 ' The login has its quotes doubled because it sits inside a literal.
-                _insert = _insert & String.Format("    UPDATE {0} Set NUM_DOC = CVE_ENC, CVE_BLOQ ={1},USUARIO ='{2}' ", HeaderTable, BookidDestino, PROCNASA.GLOBAL.gUsuario.Login.Replace("'", "''")) & vbNewLine
+                _insert = _insert & String.Format("    UPDATE {0} Set NUM_DOC = CVE_ENC, CVE_BLOQ ={1},USUARIO ='{2}' WHERE ISNULL(NUM_DOC, 0) NOT IN (CVE_ENC, -CVE_ENC) ", HeaderTable, BookidDestino, PROCNASA.GLOBAL.gUsuario.Login.Replace("'", "''")) & vbNewLine
                 ' Existing book: the folio counter grows by the number of inserted rows. For
                 ' example, FOL_ACT 120 with 5 new UUIDs gives 125.
                 _insert = _insert & String.Format("    UPDATE dbCONF_BLOQ SET FOL_ACT = (FOL_ACT+ @Actualizados) WHERE CVE_BLOQ = {0}", BookidDestino) & vbNewLine
@@ -489,7 +489,7 @@ Public Class CLS_gConf_ImportVirtualDAL
                 _insert = _insert & String.Format("    INSERT {0} ({1})  ", HeaderTable, GetCamposDetino(ID_Conf)) & vbNewLine
                 _insert = _insert & String.Format("    SELECT {0} FROM #IMP_V_GM V where V.UUID not in  (select UUID from dbENC{1})", GetCamposOrigenInsertUpdate2(ID_Conf), BookidDestino) & vbNewLine
                 _insert = _insert & "    SET @Actualizados = @@RowCount" & vbNewLine
-                _insert = _insert & String.Format("    UPDATE {0} Set NUM_DOC = CVE_ENC, CVE_BLOQ ={1},USUARIO ='{2}' ", HeaderTable, BookidDestino, PROCNASA.GLOBAL.gUsuario.Login.Replace("'", "''")) & vbNewLine
+                _insert = _insert & String.Format("    UPDATE {0} Set NUM_DOC = CVE_ENC, CVE_BLOQ ={1},USUARIO ='{2}' WHERE ISNULL(NUM_DOC, 0) NOT IN (CVE_ENC, -CVE_ENC) ", HeaderTable, BookidDestino, PROCNASA.GLOBAL.gUsuario.Login.Replace("'", "''")) & vbNewLine
                 ' Empty book: the counter is set, not added to, so it equals the number of rows
                 ' just inserted.
                 _insert = _insert & String.Format("    UPDATE dbCONF_BLOQ SET FOL_ACT =  @Actualizados WHERE CVE_BLOQ = {0}", BookidDestino) & vbNewLine
@@ -632,17 +632,18 @@ Public Class CLS_gConf_ImportVirtualDAL
                     ' NULL. With several matches, TOP 1 without ORDER BY returns any one of them.
                     GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format(" (SELECT TOP 1 NUM_DOC from {1} WHERE ORIGEN=CASE ", _CamposEspeciales.AgrupacionId, _HeaderTableAgrupaciones)
 
-                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'PROVEEDOR' THEN 'Proveedores' ", drCampos("Origin_Field"))
-                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'CLIENTE'   THEN 'Clientes' ", drCampos("Origin_Field"))
-                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'ACREEDOR'  THEN 'Proveedores' ", drCampos("Origin_Field"))
+                    dr = dt2.Select(String.Format("Destination_Field='{0}'", _CamposEspeciales.Origen))
+                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'PROVEEDOR' THEN 'Proveedores' ", dr(0)("Origin_Field"))
+                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'CLIENTE'   THEN 'Clientes' ", dr(0)("Origin_Field"))
+                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'ACREEDOR'  THEN 'Proveedores' ", dr(0)("Origin_Field"))
                     GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format(" END ") & vbNewLine
                     GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format(" AND TipoComprobante=CASE ")
 
                     dr = dt2.Select(String.Format("Destination_Field='{0}'", _CamposEspeciales.TipoComprobante))
-                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'I' THEN 'ingreso' ", drCampos("Origin_Field"))
-                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'E' THEN 'egreso' ", drCampos("Origin_Field"))
-                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'P' THEN 'pago' ", drCampos("Origin_Field"))
-                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'T' THEN 'traslado' ", drCampos("Origin_Field"))
+                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'I' THEN 'ingreso' ", dr(0)("Origin_Field"))
+                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'E' THEN 'egreso' ", dr(0)("Origin_Field"))
+                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'P' THEN 'pago' ", dr(0)("Origin_Field"))
+                    GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format("	WHEN V.[{0}] = 'T' THEN 'traslado' ", dr(0)("Origin_Field"))
                     GetCamposOrigenInsertUpdate2 = GetCamposOrigenInsertUpdate2 & String.Format(" END AND Nombre ='Sin clasificar'),")
 
                 ElseIf drCampos("Destination_Field").ToString = _CamposEspeciales.Cancelado Then
@@ -1002,8 +1003,8 @@ Public Class CLS_gConf_ImportVirtualDAL
                     ' This statement has no WHERE clause, so every row of the observations table
                     ' is stamped, not only the ones just inserted.
                     _Insert = _Insert & String.Format("UPDATE {0} Set NUM_DOC = CVE_ENC, CVE_BLOQ ={1},USUARIO ='{2}'", _tableObservaciones, IDGMaestraObserva, PROCNASA.GLOBAL.gUsuario.Login.Replace("'", "''")) & vbNewLine
-                    ' The folio is set to this run's count, not added to.
-                    _Insert = _Insert & String.Format("UPDATE dbCONF_BLOQ SET FOL_ACT =  @SegActualizados WHERE CVE_BLOQ = {0}", IDGMaestraObserva) & vbNewLine
+                    ' The folio grows by this run's count.
+                    _Insert = _Insert & String.Format("UPDATE dbCONF_BLOQ SET FOL_ACT = (FOL_ACT + @SegActualizados) WHERE CVE_BLOQ = {0}", IDGMaestraObserva) & vbNewLine
                 End If
             Next
             Return _Insert
