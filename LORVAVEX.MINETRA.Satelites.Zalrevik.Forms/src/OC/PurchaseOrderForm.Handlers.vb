@@ -366,9 +366,11 @@ Namespace OC
                         ' The report gets one parameter, the invoice ID as text.
                         Params.Add(IdText)
                         Dim report As New CLS_Report
-                        report.PerformReport(ReportInfo.Id, Params, 0)
-
-                        CFDIQRbal.DeleteQRCode(ObjectIDQR, IdText)
+                        Try
+                            report.PerformReport(ReportInfo.Id, Params, 0)
+                        Finally
+                            CFDIQRbal.DeleteQRCode(ObjectIDQR, IdText)
+                        End Try
                     End If
 
                 Catch ex As Exception
