@@ -304,12 +304,12 @@ Namespace OC
 
                         Dim _Process As New Process()
                         _Process.StartInfo.FileName = FilePath
-                        _Process.Start()
+                        Dim _viewerStarted As Boolean = _Process.Start()
 
                         ' The UI thread stays blocked until the viewer process started for the
                         ' file exits. Only after that is the temporary file deleted.
                         System.Threading.Thread.Sleep(3000) ' tiempo de delay para permitir que abra el pdf
-                        _Process.WaitForExit()
+                        If _viewerStarted Then _Process.WaitForExit()
                         System.Threading.Thread.Sleep(3000)
                         ' A failed delete is ignored, so the PDF can remain in the Temp folder. A
                         ' later file with the same name overwrites it.
