@@ -231,12 +231,16 @@ Namespace OC
         End Sub
 
     #Region "Control layout"
+        Private _LayoutRestored As Boolean = False
+
         ''' <summary>
-        ''' The grid layout is restored on every activation, not only on first show. A failure shows
-        ''' a warning instead of stopping the form.
+        ''' The grid layout is restored on the first activation only. A failure shows a warning
+        ''' instead of stopping the form.
         ''' </summary>
         Private Sub PurchaseOrderForm2_Activated(sender As Object, e As EventArgs) Handles Me.Activated
             Try
+                If _LayoutRestored Then Return
+                _LayoutRestored = True
                 Dim LayoutName = CLS_xtraGridControl.GetLayoutName(Me.Name, Nothing)
                 Dim RestoreLayout As New CLS_xtraGridControl
                 RestoreLayout.RestoreDevexpressLayout(LayoutName, GridViewProd)
