@@ -383,10 +383,13 @@ Namespace OC
                         ' The report receives one parameter: the master record ID as text.
                         SelectedRowsParameters.Add(IDSelected)
                         Dim reportBook = New CLS_Report()
-                        reportBook.PerformReport(_reporteInfo.Id, SelectedRowsParameters, 0)
-                        ' The temporary QR code is removed with the same module and ID used to
-                        ' create it.
-                        _qrCodeBAL.DeleteQRCode(_tipoModulo, IDSelected)
+                        Try
+                            reportBook.PerformReport(_reporteInfo.Id, SelectedRowsParameters, 0)
+                        Finally
+                            ' The temporary QR code is removed with the same module and ID used to
+                            ' create it.
+                            _qrCodeBAL.DeleteQRCode(_tipoModulo, IDSelected)
+                        End Try
                     End If
                 Catch ex As Exception
                     Throw New Exception($"BarButtonItemPDF_ItemClick: {ex.Message}")
