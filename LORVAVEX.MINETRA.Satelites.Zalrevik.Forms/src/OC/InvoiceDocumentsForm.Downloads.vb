@@ -344,20 +344,23 @@ Namespace OC
                             End If
                         Else
                             Dim myRpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = Nothing
-                            ' Origen is trimmed and compared case-sensitively; "Recibos de Nómina"
-                            ' selects the payroll receipt report.
-                            If String.Equals(maestraInfo.Origen.Trim, "Recibos de Nómina".Trim) Then
-                                myRpt = nominaReport
-                            Else
-                                myRpt = comprobanteReport
-                                ' The report is filtered to one invoice by passing its gMaestra ID
-                                ' as text.
-                                myRpt.SetParameterValue("@gMaestraIds", maestraInfo.ID.ToString())
-                                myRpt.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, fileOutput)
-                            End If
-                            ' The QR record inserted above is removed once the report branch has
-                            ' run.
-                            Qr.DeleteQRCode(emPresaRfc, maestraInfo.ID)
+                            Try
+                                ' Origen is trimmed and compared case-sensitively; "Recibos de Nómina"
+                                ' selects the payroll receipt report.
+                                If String.Equals(maestraInfo.Origen.Trim, "Recibos de Nómina".Trim) Then
+                                    myRpt = nominaReport
+                                Else
+                                    myRpt = comprobanteReport
+                                    ' The report is filtered to one invoice by passing its gMaestra ID
+                                    ' as text.
+                                    myRpt.SetParameterValue("@gMaestraIds", maestraInfo.ID.ToString())
+                                    myRpt.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, fileOutput)
+                                End If
+                            Finally
+                                ' The QR record inserted above is removed once the report branch has
+                                ' run, also when the export throws.
+                                Qr.DeleteQRCode(emPresaRfc, maestraInfo.ID)
+                            End Try
                         End If
 
                         If SplashScreenManager.IsSplashFormVisible Then SplashScreenManager.CloseWaitForm()
