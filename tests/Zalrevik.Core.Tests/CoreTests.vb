@@ -222,6 +222,16 @@ Public Class CoreTests
     End Sub
 
     <Fact>
+    Public Sub PurchaseOrderSubsetButtons_AreCreatedOnce()
+        UseStandIn()
+        Dim oc As New OC.CLS_gControlOrdenCompra_BAL
+        oc.AddBotonesVisualesToSubset(5)
+        oc.AddBotonesVisualesToSubset(5)
+        Dim buttons = New InternalBooks.CLS_Button().FindBy(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_ButtonInfo With {.IdConfiguracion = 5, .ProgramName = "gControlOrdenCompra"})
+        Assert.Equal({"Relacionar Facturas a OC Existente.", "Crear OC express"}, buttons.Select(Function(b) b.Prompt))
+    End Sub
+
+    <Fact>
     Public Sub Bitacora_PushWritesOneEntry()
         UseStandIn()
         Dim file = "F-" & Guid.NewGuid().ToString("N") & ".xml"
