@@ -67,4 +67,44 @@ Public Class DiotWorkbookTests
         Assert.Equal(2000D, CDec(text("H" & row)))
     End Sub
 
+    <Fact>
+    Public Sub GJR_ListsTheMonthsImportDeclarations_WhenNoVoucherApplies()
+        ' An import paid in February 2026 (record 505) with its import VAT (record 510); no voucher of that month.
+        Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "DataStage" & Date.Now.Ticks)
+        IO.Directory.CreateDirectory(folder)
+        Dim pedimento = CStr(Date.Now.Ticks Mod 10000000), fiscal = "TAX" & pedimento
+        Dim files As New DataTable
+        files.Columns.Add("FilePath") : files.Columns.Add("Type")
+        For Each record In {({"505", "PaisFacturacion|IndentFiscalProveedor|ProveedorMercancia", "USA|" & fiscal & "|Foreign Supplier"}),
+                            ({"510", "ClaveContribucion|FormaPago|ImportePago", "3|0|1600"})}
+            Dim path = IO.Path.Combine(folder, "1_" & record(0) & ".asc")
+            IO.File.WriteAllLines(path, {"Patente|Pedimento|SeccionAduanera|FechaPagoReal|" & record(1), "3429|" & pedimento & "|470|2026-02-10|" & record(2)})
+            files.Rows.Add(path, record(0))
+        Next
+        Call New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.DIOT.CLS_DIOT_BAL().ImportFiles(files)
+        ConfigureImports()
+
+        Dim diot As DataTable = Nothing
+        Dim run = OptionTests.RunClean("GJR", Function(f)
+                                        If f.GetType().Name <> "DiotForm" Then Return False
+                                        f.BeginInvoke(New Action(Sub()
+                                                                     Dim callback = Field(Of CLS_BackgroundCallBack)(f, "Callback")
+                                                                     Field(Of DevExpress.XtraEditors.ComboBoxEdit)(f, "YearsComboBoxEdit").EditValue = 2026
+                                                                     Field(Of DevExpress.XtraEditors.ComboBoxEdit)(f, "MonthsComboBoxEdit").SelectedIndex = 1
+                                                                     Field(Of DevExpress.XtraEditors.SimpleButton)(f, "SearchSimpleButton").PerformClick()
+                                                                     WaitFor(callback)
+                                                                     Field(Of DevExpress.XtraBars.BarButtonItem)(f, "GenerateDIOTButtonItem").PerformClick()
+                                                                     WaitFor(callback)
+                                                                     diot = Field(Of DataTable)(f, "dtDiot")
+                                                                     f.Close()
+                                                                 End Sub))
+                                        Return True
+                                    End Function)
+
+        ' The foreign supplier's row: its taxed base is the import VAT over 16%.
+        Assert.True(diot IsNot Nothing, String.Join(" || ", run.Seen))
+        Dim row = Assert.Single(diot.Select(String.Format("IDFISCAL = '{0}'", fiscal)))
+        Assert.Equal(10000D, CDec(row("VALORACTOSBYS16%")))
+    End Sub
+
 End Class
