@@ -201,8 +201,9 @@ Namespace DIOT
 
         Private Sub settingsBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles settingsBarButtonItem.ItemClick
             Try
-                Dim FormDetalle As New DiotSettingsForm
-                FormDetalle.ShowDialog()
+                Using FormDetalle As New DiotSettingsForm
+                    FormDetalle.ShowDialog()
+                End Using
 
                 ' The configuration is reloaded after the settings dialog closes, so a changed
                 ' origin applies to the next view or download.
