@@ -6,7 +6,7 @@ Imports LORVAVEX.PROCNASA.DataAccess
 Imports Xunit
 
 ''' <summary>What the database's T-SQL does for the program: the books' merge (SP_BulkInsertToTables) after an XML import, and
-''' the dates written as 'yyyyMMdd' in the outside-table search.</summary>
+''' the dates written as 'yyyyMMdd' in the outside-table search, and the dates of option IMPORTTH's view search.</summary>
 Public Class StoredProcedureTests
 
     ''' <summary>A CFDI 4.0 received from the supplier, of one product.</summary>
@@ -58,6 +58,20 @@ Public Class StoredProcedureTests
             SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO {0} (Fecha, UUID) VALUES (@f, @u)", table), cs, New SqlClient.SqlParameter("@f", Date.Parse(d, Globalization.CultureInfo.InvariantCulture)), New SqlClient.SqlParameter("@u", d))
         Next
         Assert.Equal(2, New CLS_InterfazSql_DAL().GetTotalCFDI(table, CLS_InterfazSql_BAL.GetFilterByDateRange("Fecha", #7/1/2024#, #7/31/2024#), cs))
+    End Sub
+
+    <Fact>
+    Public Sub ImportTHViewSearch_FindsTheRowsOfTheWholeLastDay()
+        Dim cs = UseStandIn()
+        Dim view = "VW_TH" & Date.Now.Ticks
+        SqlHelper.ExecuteNonQuery(String.Format("CREATE TABLE {0} (ORIGEN nvarchar(20), RFC_EMISOR nvarchar(13), RFC_RECEPTOR nvarchar(13), FECHA_TIMBRADO datetime)", view), cs)
+        For Each d In {"2024-06-30T23:59:00", "2024-07-01T00:00:00", "2024-07-31T18:00:00", "2024-08-01T00:00:00"}
+            SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO {0} VALUES ('Proveedor', 'AAA010101AAA', 'BBB010101BBB', @f)", view), cs, New SqlClient.SqlParameter("@f", Date.Parse(d, Globalization.CultureInfo.InvariantCulture)))
+        Next
+        ' The view's database reached as option IMPORTTH reaches it, through an Oracle connect descriptor.
+        Dim sql As New SqlClient.SqlConnectionStringBuilder(cs), server = sql.DataSource.Split(","c)
+        Dim dal As New CLS_ImportTHFromView_DAL With {.ConnectionString = String.Format("Data Source=(DESCRIPTION=(ADDRESS=(PROTOCOL=TCP)(HOST={0})(PORT={1}))(CONNECT_DATA=(SERVICE_NAME={2})));User Id={3};Password={4}", server(0), server(1), sql.InitialCatalog, sql.UserID, sql.Password)}
+        Assert.Equal(2, dal.GetEntityObjectsByFechas(view, "FECHA_TIMBRADO", "BBB010101BBB", #7/1/2024#, #7/31/2024#).Rows.Count)
     End Sub
 
 End Class
