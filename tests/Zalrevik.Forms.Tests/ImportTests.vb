@@ -304,6 +304,52 @@ Public Class ImportTests
         Assert.Equal({"IMPORTADO", "ERROR"}, {a & ".xml", bad}.Select(Function(n) log.Select("Archivo = '" & n & "'").Single()("Status").ToString()).ToArray())
     End Sub
 
+    ''' <summary>GJM with a range of dates imports a row of the outside table stamped in the afternoon of the range's last day.</summary>
+    <Fact>
+    Public Sub GJM_ImportsTheOutsideRowsOfTheWholeLastDay()
+        ConfigureImports()
+        Dim a = Guid.NewGuid().ToString().ToUpper, table = "Migracion" & Date.Now.Ticks
+        Using cn As New SqlClient.SqlConnection(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+            cn.Open()
+            Call New SqlClient.SqlCommand("CREATE TABLE " & table & " ([XML] NVARCHAR(MAX), XMLName NVARCHAR(200), Fecha DATETIME, Procesado INT)", cn).ExecuteNonQuery()
+            Dim insert As New SqlClient.SqlCommand("INSERT INTO " & table & " VALUES (@xml, @name, '2026-03-15 18:00', 0)", cn)
+            insert.Parameters.AddWithValue("@xml", IO.File.ReadAllText(WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Migracion" & a), a, "31")))
+            insert.Parameters.AddWithValue("@name", a & ".xml")
+            insert.ExecuteNonQuery()
+        End Using
+        ' The outside server and its columns as option GJL (xGDC460010) saves them.
+        Dim sql As New SqlClient.SqlConnectionStringBuilder(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+        Dim settings As New CLS_ExternalTable_Info
+        settings.ServerConfig.Add(New CLS_ExternalTable_InfoServerConfig With {.Key = "ZalrevikDefaultImport", .Server = sql.DataSource, .UserName = sql.UserID, .Password = sql.Password, .DataBaseName = sql.InitialCatalog, .TableName = table})
+        settings.BindingFields.Add(New CLS_ExternalTable_InfoBindingFields With {.ConfigKey = "ZalrevikDefaultImport"})
+        For Each name In {"XML", "XMLName", "PDF", "PDFName", "Fecha", "Procesado"}
+            settings.BindingFields(0).Field.Add(New CLS_ExternalTable_InfoBindingFieldsField With {.FieldName = name, .BindingFieldName = If(name.StartsWith("PDF"), "", name)})
+        Next
+        settings.SaveToFile("ExternalServerConfig.xml")
+        Dim gjm As Form = Nothing, grid As DataTable = Nothing
+        Try
+            OptionTests.RunClean("GJM", Function(f)
+                                             Select Case If(DialogWatcher.IsMessageBox(f), DialogWatcher.MessageText(f), f.GetType().Name)
+                                                 Case "DatabaseMigrationForm"
+                                                     gjm = f
+                                                     f.BeginInvoke(New Action(Sub()
+                                                                                  Field(Of DevExpress.XtraEditors.DateEdit)(f, "FInicialDateEdit").EditValue = #3/15/2026#
+                                                                                  Field(Of DevExpress.XtraEditors.DateEdit)(f, "FFinalDateEdit").EditValue = #3/15/2026#
+                                                                                  Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SearchBarButtonItem").PerformClick()
+                                                                              End Sub))
+                                                     Return True
+                                                 Case "Proceso finalizado correctamente"
+                                                     grid = CType(Field(Of DevExpress.XtraGrid.GridControl)(gjm, "ValidatedFilesGridControl").DataSource, DataTable).Copy()
+                                                     gjm.BeginInvoke(New Action(AddressOf gjm.Close))
+                                             End Select
+                                             Return False
+                                         End Function)
+        Finally
+            IO.File.Delete("ExternalServerConfig.xml")
+        End Try
+        Assert.Equal("OK", grid.Select("FileName = '" & a & ".xml'").Single()("ResultMessage"))
+    End Sub
+
     ''' <summary>A payroll receipt through GJZ keeps its payroll fields in gMaestra as GAB and GJM keep them, and is listed under the company, its issuer.</summary>
     <Fact>
     Public Sub GJZ_StoresAPayrollReceiptsPayrollFields_AndListsItUnderTheCompany()
