@@ -2,7 +2,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
 Imports Xunit
 
-''' <summary>A payroll receipt through GBD (a folder, and one file through "Importar xml") and GIM.</summary>
+''' <summary>A payroll receipt through GBD (a folder, and one file through "Importar xml") and GIM, and into GBC's text file.</summary>
 Public Class PayrollImportTests
 
     Public Sub New()
@@ -48,6 +48,26 @@ Public Class PayrollImportTests
         Dim recibos = New CLS_BookDataset("gRecibos", "ClaveNomina = '" & maestra.ClaveNomina & "'").HeaderTable.Rows.Cast(Of DataRow)
         Assert.Equal({"D", "D", "P"}, recibos.Select(Function(r) r("TipoMovimiento").ToString()).OrderBy(Function(t) t))
         Assert.All(recibos, Sub(r) Assert.Equal(New CLS_gComprobanteBAL().GetEntityObject(maestra.ID).Id, CInt(r("ComprobanteId"))))
+    End Sub
+
+    ''' <summary>GBC writes a line for the receipt, with its UUID, into the company's file named RFC_nomina.txt in the output folder.</summary>
+    <Fact>
+    Public Sub GBC_WritesTheReceiptsLine_IntoTheCompanysNominaTxt()
+        ConfigureImports()
+        Dim uuid = Guid.NewGuid().ToString().ToUpper, output = IO.Path.Combine(Environment.CurrentDirectory, "Txt" & Date.Now.Ticks)
+        Dim input = IO.Path.GetDirectoryName(WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Recibos" & Date.Now.Ticks), uuid, "T" & uuid.Substring(0, 12)))
+        IO.Directory.CreateDirectory(output)
+        OptionTests.RunClean("GBC", Function(f)
+                                        If f.GetType().Name <> "PayrollTxtExportForm" Then Return False
+                                        f.BeginInvoke(New Action(Sub()
+                                                                     Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirEntradaButtonEdit").Text = input
+                                                                     Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirSalidaButtonEdit").Text = output
+                                                                     Field(Of DevExpress.XtraBars.BarButtonItem)(f, "GenerarBarButtonItem").PerformClick()
+                                                                     f.Close()
+                                                                 End Sub))
+                                        Return True
+                                    End Function)
+        Assert.Contains("|" & uuid & "|", IO.File.ReadAllText(IO.Path.Combine(output, "BBB010101BBB_nomina.txt")))
     End Sub
 
 End Class
