@@ -342,6 +342,8 @@ Public Class xGDC450011
 
                             Next
 
+                        Else
+                            Exit While
                         End If
 
                         ' Both lists are recreated before every batch, so each status update
@@ -487,6 +489,8 @@ Public Class xGDC450011
 
                             Next
 
+                        Else
+                            Exit While
                         End If
 
                         BalImportFromXML.ListXMLImport = New List(Of String)
