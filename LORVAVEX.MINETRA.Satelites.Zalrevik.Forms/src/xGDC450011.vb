@@ -583,7 +583,9 @@ Public Class xGDC450011
             Return String.Empty
 
         Catch ex As Exception
-            MessageBox.Show(String.Format("GetFilePDF: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If Not IsAutomatic Then
+                MessageBox.Show(String.Format("GetFilePDF: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
             Return String.Empty
         End Try
     End Function
