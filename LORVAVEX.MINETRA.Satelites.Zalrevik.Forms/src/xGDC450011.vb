@@ -723,8 +723,6 @@ Public Class xGDC450011
         Catch ex As Exception
             MessageBox.Show(ex.Message + vbNewLine + ex.StackTrace, "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            ' Siempre habilitar el evento
-            bEnableEvents = True
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
     End Sub
