@@ -113,6 +113,27 @@ Public Class OptionTests
     End Sub
 
     <Fact>
+    Public Sub GAZ_ExportsTheList_ToAnXlsxNamedInCapitals()
+        Dim file = IO.Path.Combine(Environment.CurrentDirectory, "Parametros" & Date.Now.Ticks & ".XLSX")
+        Dim run = RunClean("GAZ", Function(f)
+                                      Select Case f.GetType().Name
+                                          Case "ParametersForm"
+                                              f.BeginInvoke(New Action(Sub()
+                                                                           Field(Of DevExpress.XtraBars.BarButtonItem)(f, "ExportToExelBarButtonItem").PerformClick()
+                                                                           f.Close()
+                                                                       End Sub))
+                                          Case "DialogForm"
+                                              f.ActiveControl.Text = file
+                                              f.AcceptButton.PerformClick()
+                                          Case Else
+                                              Return False
+                                      End Select
+                                      Return True
+                                  End Function)
+        Assert.True(IO.File.Exists(file), String.Join(" || ", run.Seen))
+    End Sub
+
+    <Fact>
     Public Sub IMPORTTH_WithoutImportConfiguration_OffersTheConfigurationScreen()
         Dim run = RunClean("IMPORTTH")
         Assert.Contains("Configure los parametros de importacion", run.Seen.First())
