@@ -55,8 +55,8 @@ Namespace DIOT
                                                                        dsComercioExterior = DIOT_BAL.GetComercioExterior(year, month, type)
                                                                        dtFacturasDiot = DIOT_BAL.GetFacturasDIOT(fechaFin, Periodo, year, month)
                                                                        dtDiot = DIOT_BAL.GetData(year, month)
-                                                                       ' The results are published to the grids: the invoices (also the pivot's table), the imports and the return.
-                                                                       ds = New DataSet : ds.Tables.Add(dtFacturasDiot)
+                                                                       ' The results are published to the grids: the invoices (also the pivot's table, beside the month's payments for its drill-down), the imports and the return.
+                                                                       ds = New DataSet : ds.Tables.Add(dtFacturasDiot) : ds.Tables.Add(DIOT_BAL.GetPagos(year, month, configInfo.configGeneral.OriginCFDI))
                                                                        Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATE", .TableValue = dtFacturasDiot})
                                                                        Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATECOMERCIO", .TableValue = dsComercioExterior.Tables(0)})
                                                                        Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATEDIOT", .TableValue = dtDiot})
