@@ -107,4 +107,40 @@ Public Class DiotWorkbookTests
         Assert.Equal(10000D, CDec(row("VALORACTOSBYS16%")))
     End Sub
 
+    <Fact>
+    Public Sub GJR2_ADoubleClickOnAPivotCell_ShowsItsInvoicesWithTheirPayments()
+        Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "DiotPivot" & Date.Now.Ticks)
+        Dim invoice = Guid.NewGuid().ToString().ToUpper, payment = WriteCfdi(folder, Guid.NewGuid().ToString().ToUpper, "52")
+        WriteCfdi(folder, invoice, "51")
+        ' The second voucher made a payment of the first one on March 20, 2026.
+        IO.File.WriteAllText(payment, IO.File.ReadAllText(payment).Replace("TipoDeComprobante=""I""", "TipoDeComprobante=""P""").Replace("<cfdi:Complemento>",
+            "<cfdi:Complemento><pago10:Pagos xmlns:pago10=""http://www.sat.gob.mx/Pagos"" Version=""1.0""><pago10:Pago FechaPago=""2026-03-20T00:00:00"" FormaDePagoP=""03"" MonedaP=""MXN"" Monto=""1160"">" &
+            "<pago10:DoctoRelacionado IdDocumento=""" & invoice & """ MonedaDR=""MXN"" MetodoDePagoDR=""PPD"" NumParcialidad=""1"" ImpSaldoAnt=""1160"" ImpPagado=""1160"" ImpSaldoInsoluto=""0""/></pago10:Pago></pago10:Pagos>"))
+        ConfigureImports(folder)
+        OptionTests.RunClean("GAB")
+
+        Dim shown As DataTable = Nothing
+        Dim run = OptionTests.RunClean("GJR2", Function(f)
+                                         If f.GetType().Name <> "DiotReportForm" Then Return False
+                                         f.BeginInvoke(New Action(Sub()
+                                                                      Dim callback = Field(Of CLS_BackgroundCallBack)(f, "Callback")
+                                                                      Field(Of DevExpress.XtraEditors.ComboBoxEdit)(f, "YearsComboBoxEdit").EditValue = 2026
+                                                                      Field(Of DevExpress.XtraEditors.ComboBoxEdit)(f, "MonthsComboBoxEdit").SelectedIndex = 2
+                                                                      Field(Of DevExpress.XtraEditors.SimpleButton)(f, "SearchSimpleButton").PerformClick()
+                                                                      WaitFor(callback)
+                                                                      ' A double-click on the pivot's grand total.
+                                                                      Dim pivot = Field(Of DataGridView)(Field(Of Object)(f, "FacturasPivotGridControl"), "_grid")
+                                                                      GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(pivot,
+                                                                          {New DataGridViewCellEventArgs(pivot.ColumnCount - 1, pivot.RowCount - 1)})
+                                                                      shown = TryCast(Field(Of DevExpress.XtraGrid.GridControl)(f, "FacturasGridControl").DataSource, DataTable)
+                                                                      f.Close()
+                                                                  End Sub))
+                                         Return True
+                                     End Function)
+
+        Assert.False(run.Saw("CellDoubleClick"), String.Join(" || ", run.Seen))
+        Dim row = Assert.Single(shown.Select(String.Format("UUID = '{0}'", invoice)))
+        Assert.Equal(1160D, CDec(Assert.Single(row.GetChildRows("FacturasPagos"))("ImpPagado")))
+    End Sub
+
 End Class
