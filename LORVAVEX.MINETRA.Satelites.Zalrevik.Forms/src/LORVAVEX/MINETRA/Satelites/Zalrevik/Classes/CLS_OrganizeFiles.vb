@@ -253,8 +253,8 @@ Public Class CLS_OrganizeFiles
                 Dim TargetFile As String = IO.Path.Combine(TargetDirectory, TargetName)
                 Dim PDFSource As String = String.Empty, PDFTarget As String = String.Empty
                 If PDF Then
-                    PDFSource = FilePath.Replace("xml", "pdf")
-                    PDFTarget = IO.Path.Combine(TargetDirectory, TargetName.Replace("xml", "pdf"))
+                    PDFSource = IO.Path.ChangeExtension(FilePath, "pdf")
+                    PDFTarget = IO.Path.Combine(TargetDirectory, IO.Path.ChangeExtension(TargetName, "pdf"))
                 End If
 
                 If String.Compare(IO.Path.GetFullPath(FilePath), IO.Path.GetFullPath(TargetFile), StringComparison.OrdinalIgnoreCase) <> 0 Then
