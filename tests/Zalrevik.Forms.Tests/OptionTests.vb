@@ -94,6 +94,12 @@ Public Class OptionTests
         Assert.Contains("[SINF_ZALREVIK], no recibí parámetros completos", RunClean("SINF_ZALREVIK").Seen.Single())
     End Sub
 
+    ''' <summary>EXPORTLINEAL with no date and no RFC exports nothing and ends without an error.</summary>
+    <Fact>
+    Public Sub EXPORTLINEAL_WithoutParameters_EndsWithoutAnError()
+        Assert.Empty(RunClean("EXPORTLINEAL").Seen)
+    End Sub
+
     <Fact>
     Public Sub GAZ_ListsTheOptionCodes_AndTellsAKnownOneFromAnUnknownOne()
         Dim list As DataTable = Nothing
