@@ -65,13 +65,13 @@ Partial Public Class XmlImportForm
         Dim dsCFDI As New DataSet()
         dsCFDI.ReadXml(strReader)
         Dim gMaestraInfo As CLS_gMaestraInfo = CLS_IoXMLBAL.CreategMaestraObject(Row)
-        Dim originalUUID As String = gMaestraInfo.uuid
         ' Loaded from the file itself, not from the stripped text above, so this object still
         ' carries the complements and addenda removed from ComprobanteInfo.
         Dim comprobante As cfdv3_3.Comprobante = cfdv3_3.Comprobante.LoadFromFile(CStr(Row("FullFileName")))
         If gMaestraInfo Is Nothing Then
             Throw New Exception("No he podido crear el objeto gMaestraInfo")
         Else
+            Dim originalUUID As String = gMaestraInfo.uuid
             ' This is the header discount for a plain invoice. Payroll receipts overwrite it per
             ' receipt further down.
             gMaestraInfo.Descuento = CDbl(GetDescuento33(comprobante))
