@@ -60,6 +60,7 @@ Public Class InvoiceImportForm
                 End If
                 Me.Close()
                 Me.Dispose()
+                Exit Sub
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
