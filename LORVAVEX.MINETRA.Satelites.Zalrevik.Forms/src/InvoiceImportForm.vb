@@ -520,13 +520,13 @@ Public Class InvoiceImportForm
                 ' Files.Count includes files skipped by the date filter, so c may never reach it.
                 SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Arhivos", c, Files.Count))
                 Dim BitacoraInfo As Core.EntityObjects.CLS_BitacoraInfo = Nothing
+                Dim StartIndex As Integer = TryCast(ValidatedFilesGridControl.DataSource, DataTable).Rows.Count
                 Dim dt As DataTable = ImportDocument(GeneralConfigInfo, FI.FullName, ProcessedPath, ErrorPath, BitacoraInfo)
 
                 Dim i As Integer = 0
-                ' dt is the grid's whole table, not just the rows from FI. This loop therefore
-                ' also passes rows added for earlier files in the same scan back through
-                ' ImportComprobante.
-                For Each _drow As DataRow In dt.Rows
+                ' dt is the grid's whole table, so the rows added for earlier files in the same
+                ' scan are skipped and only FI's rows go through ImportComprobante.
+                For Each _drow As DataRow In dt.Rows.Cast(Of DataRow).Skip(StartIndex).ToList
 
                     SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1} Comprobantes", i, dt.Rows.Count))
                     ImportComprobante(_drow, c, BitacoraInfo, ProcessedPath, ErrorPath)
