@@ -777,8 +777,7 @@ Public Class InvoiceImportForm
             _drow("Mes") = Mes
             _drow("Moneda") = .Moneda
             _drow("TipoCambio") = .TipoDeCambio
-            ' Set explicitly to empty, which overrides any DefaultValue on the Sucursal column.
-            _drow("Sucursal") = ""
+            _drow("Sucursal") = If(DT.Columns("Sucursal").DefaultValue Is DBNull.Value, "", DT.Columns("Sucursal").DefaultValue)
             _drow("Version") = .Version
             _drow("FormaDePago") = .FormaDePago
             _drow("MetodoDePago") = .MetodoDePago
