@@ -946,8 +946,8 @@ Public Class InvoiceImportForm
         Dim _ProcessedFilePath As String = System.IO.Path.Combine(ProcessedPath, FileName)
         Dim _ErrorFilePath As String = System.IO.Path.Combine(ErrorPath, FileName)
         ' File.Move fails when the target exists, so an earlier copy in the error folder is
-        ' deleted first.
-        If File.Exists(_ErrorFilePath) Then
+        ' deleted first, but only when there is a file to move in its place.
+        If File.Exists(_ErrorFilePath) AndAlso File.Exists(_ProcessedFilePath) Then
             File.Delete(_ErrorFilePath)
         End If
         If File.Exists(_ProcessedFilePath) Then
