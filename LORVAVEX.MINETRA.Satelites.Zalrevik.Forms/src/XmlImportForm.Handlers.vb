@@ -366,9 +366,8 @@ Partial Public Class XmlImportForm
     Private Sub ImportXmlPathButtonEdit_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) _
         Handles ImportProcesedPathButtonEdit.ButtonClick, ImportXmlPathButtonEdit.ButtonClick, ImportErrorPathButtonEdit.ButtonClick
         Try
-            FolderBrowserDialog1.ShowDialog()
-            ' An empty SelectedPath leaves the edit's current text unchanged.
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            ' A cancel or an empty SelectedPath leaves the edit's current text unchanged.
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
             End If
         Catch er As Exception
