@@ -361,6 +361,45 @@ Public Class ImportTests
         Assert.Equal(text, stored.XML)
     End Sub
 
+    ''' <summary>
+    ''' GAV and GAV2 scanning the configured folder: each txt layout's receipts are imported once, the layouts go to the processed
+    ''' month folder, and a layout whose two receipts are not the company's goes to the error month folder.
+    ''' </summary>
+    <Theory>
+    <InlineData("GAV", "InvoiceImportForm")>
+    <InlineData("GAV2", "xGDC110113")>
+    Public Sub GAV_ImportsEachLayoutOfTheFolderOnce_AndKeepsARejectedOne(ByVal Code As String, ByVal Screen As String)
+        Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Layouts" & Date.Now.Ticks)
+        IO.Directory.CreateDirectory(folder)
+        Dim header = "uuid|Serie|Folio|RFCEmisor|RFCReceptor|RazonSocialEmisor|RazonSocialReceptor|FechaFacturacion|FechaTimbrado|Subtotal|Iva|Total|TipoComprobante|Origen|Moneda"
+        Dim line = Function(Uuid As String, Emisor As String, Receptor As String) String.Join("|", {Uuid, "T", "1", Emisor, Receptor, "Uno", "Dos", "2026-03-15", "2026-03-15", "1000", "160", "1160", "I", "Proveedores", "MXN"})
+        Dim a = Guid.NewGuid().ToString().ToUpper, b = Guid.NewGuid().ToString().ToUpper
+        IO.File.WriteAllLines(IO.Path.Combine(folder, "a.txt"), {header, line(a, "AAA010101AAA", "BBB010101BBB")})
+        IO.File.WriteAllLines(IO.Path.Combine(folder, "b.txt"), {header, line(b, "AAA010101AAA", "BBB010101BBB")})
+        IO.File.WriteAllLines(IO.Path.Combine(folder, "c.txt"), {header, line(Guid.NewGuid().ToString(), "CCC010101CCC", "DDD010101DDD"), line(Guid.NewGuid().ToString(), "CCC010101CCC", "DDD010101DDD")})
+        ConfigureImports(folder)
+
+        Dim grid As DataTable = Nothing
+        Dim run = OptionTests.RunClean(Code, Function(f)
+                                                  If f.GetType().Name <> Screen Then Return False
+                                                  f.BeginInvoke(New Action(Sub()
+                                                                               Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SearchBarButtonItem").PerformClick()
+                                                                               grid = TryCast(Field(Of Object)(f, "ValidatedFilesGridControl").DataSource, DataTable)
+                                                                               f.Close()
+                                                                           End Sub))
+                                                  Return True
+                                              End Function)
+        Assert.NotNull(grid)
+        Dim messages = grid.Rows.Cast(Of DataRow).Select(Function(r) r("FileName").ToString() & ": " & r("ResultMessage").ToString()).OrderBy(Function(s) s).ToArray()
+        Assert.Equal({"a.txt: Importado ok", "b.txt: Importado ok"}, messages.Take(2).ToArray())
+        Dim maestra As New CLS_gMaestraBAL
+        Assert.True(maestra.ExistComprobante(a) AndAlso maestra.ExistComprobante(b), String.Join(" || ", messages))
+        Dim month = Date.Now.ToString("_yyyyMM")
+        Assert.True(IO.File.Exists(IO.Path.Combine(Environment.CurrentDirectory, "Procesados", month, "a.txt")), String.Join(" || ", messages))
+        Assert.True(IO.File.Exists(IO.Path.Combine(Environment.CurrentDirectory, "Procesados", month, "b.txt")), String.Join(" || ", messages))
+        Assert.True(IO.File.Exists(IO.Path.Combine(Environment.CurrentDirectory, "Errores", month, "c.txt")), String.Join(" || ", messages))
+    End Sub
+
     <Fact>
     Public Sub GKC_WithoutAFileChosen_ReportsIt()
         Dim run = RunOption("GKC", Function(f)
