@@ -24,6 +24,8 @@ Public Class ConfigTests
         Assert.Equal(IO.Path.Combine(dir, "E"), saved.ImportErrorPath)
         Assert.Equal(IO.Path.Combine(dir, "P"), saved.ImportProcesedPath)
         Assert.Equal(IO.Path.Combine(dir, "X") & ",,", saved.ImportXmlPath)
+        ' The first save, with no configuration stored before, takes the screen's defaults.
+        Assert.Equal({"Fecha de Timbrado", "0"}, {saved.TipoFecha, saved.ImportSource.ToString()})
 
         ' A second save keeps one configuration, updated.
         OptionTests.RunClean("GAI", Function(f)
