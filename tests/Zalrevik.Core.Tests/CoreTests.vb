@@ -38,6 +38,14 @@ Public Class CoreTests
         Assert.Equal(100, last)
         Assert.NotNull(New CLS_AgrupacionesBAL().GetAgrupacionSinClasificar("Proveedores", "ingreso"))
         Assert.Null(New CLS_AgrupacionesBAL().GetAgrupacionSinClasificar("Proveedores", "inexistente"))
+
+        ' A default type missing when it runs again is added back, and the payments report stays on PAGOS.
+        Dim cs = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString
+        Dim types = New CLS_MAESTRA With {.ConnectionString = cs}.GetHeaderTableName(CLS_TipoComprobanteDAO.m_BookNamePrefix)
+        SqlHelper.ExecuteNonQuery(String.Format("DELETE FROM {0} WHERE TypeDescription = @d", types), cs, New SqlClient.SqlParameter("@d", "FACTURAS RECIBIDAS"))
+        Assert.Equal(0, z.ExecuteAssemblyBookStructure())
+        Dim report = Function(d As String) SqlHelper.ExecuteDatatable(String.Format("SELECT ReportName FROM {0} WHERE TypeDescription = @d", types), cs, New SqlClient.SqlParameter("@d", d)).Rows(0)(0).ToString()
+        Assert.Equal({"RPT_FacturakPagos_11.rpt", ""}, {report("PAGOS"), report("FACTURAS RECIBIDAS")})
     End Sub
 
     <Fact>
