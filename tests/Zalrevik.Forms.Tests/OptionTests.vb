@@ -1,3 +1,7 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
 Imports Xunit
 
 ''' <summary>One test a job: each option, run through CLS_MenuOption as the ribbon and the command line run it, reaches its screen without an error
@@ -116,6 +120,33 @@ Public Class OptionTests
         Assert.True(exist)
         LORVAVEX.MINETRA.Satelites.Zalrevik.Classes.CLS_MenuOption.GetParametrosZalrevik("NOEXISTE", exist)
         Assert.False(exist)
+    End Sub
+
+    ''' <summary>GAU runs a group's posting process once: a second click finds the group's vouchers already posted.</summary>
+    <Fact>
+    Public Sub GAU_PostsAGroupOnce_WhenClickedAgain()
+        Dim group = New CLS_AgrupacionesBAL().Save(New CLS_AgrupacionesInfo With {.Nombre = "Gastos " & Guid.NewGuid().ToString("N"), .Origen = "Proveedores", .TipoComprobante = "ingreso"})
+        Call New CLS_gMaestraBAL().Save(New CLS_gMaestraInfo With {
+            .uuid = Guid.NewGuid().ToString().ToUpper, .Origen = "Proveedores", .TipoComprobante = "ingreso", .Año = 2031, .Mes = "Marzo", .Total = 1160, .AgrupacionId = group,
+            .RFCEmisor = "AAA010101AAA", .RFCReceptor = "BBB010101BBB", .FechaFacturacion = New Date(2031, 3, 15), .FechaTimbrado = New Date(2031, 3, 15)})
+        Call New CLS_Button().Save(New CLS_ButtonInfo With {
+            .IdConfiguracion = group, .ProgramName = "Zalrevik", .ProgramSectionName = "Reportes", .Prompt = "Póliza", .Enabled = True,
+            .ProcessType = CLS_ButtonInfo.eType.PerformElement,
+            .MinetraOptionType = CLS_OptionTypeInfo.eMinetraElement.Report,
+            .OptionTypeId = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL().GetReport("GetComprasAnual_Zalrevik").Id})
+        Dim run = RunClean("GAU", Function(f)
+                                      If f.GetType().Name <> "xGDC250010" Then Return False
+                                      Field(Of DevExpress.XtraEditors.SpinEdit)(f, "AnioSpinEdit").EditValue = 2031
+                                      Field(Of DevExpress.XtraEditors.ComboBoxEdit)(f, "MonthComboBoxEdit").SelectedIndex = 2
+                                      f.BeginInvoke(New Action(Sub()
+                                                                   Field(Of DevExpress.XtraEditors.SimpleButton)(f, "SearchSimpleButton").PerformClick()
+                                                                   Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItem1").PerformClick()
+                                                                   Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItem1").PerformClick()
+                                                                   f.Close()
+                                                               End Sub))
+                                      Return True
+                                  End Function)
+        Assert.Equal(1, run.Seen.Where(Function(s) s.StartsWith("ReportGridForm|")).Count())
     End Sub
 
     <Fact>
