@@ -274,10 +274,12 @@ Partial Public Class ComprobanteImportForm
 
     Private Sub ExcelBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles ExcelBarButtonItem.ItemClick
 
+        Dim bOwner As Boolean = False
         Try
 
             If bEnableEvents Then
                 bEnableEvents = False
+                bOwner = True
                 Me.Cursor = Cursors.WaitCursor
                 Common.Classes.CLS_Excel.ExportAndOpenExcelFile(ValidatedFilesGridControl)
 
@@ -287,8 +289,10 @@ Partial Public Class ComprobanteImportForm
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
-            bEnableEvents = True
-            Me.Cursor = Cursors.Default
+            If bOwner Then
+                bEnableEvents = True
+                Me.Cursor = Cursors.Default
+            End If
         End Try
     End Sub
 
@@ -349,7 +353,6 @@ Partial Public Class ComprobanteImportForm
             MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
-            bEnableEvents = True
             Me.Cursor = Cursors.Default
         End Try
     End Sub
