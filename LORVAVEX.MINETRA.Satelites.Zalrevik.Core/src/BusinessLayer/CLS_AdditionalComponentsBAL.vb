@@ -1489,15 +1489,17 @@ Namespace BusinessLayer
                 Dim bkData As eBook.BusinessLayer.CLS_BookDataset = GetProductSupplierFromXML(XmlPath)
                 If Not BookDataSet Is Nothing AndAlso Not BookDataSet.HeaderTable Is Nothing AndAlso BookDataSet.HeaderTable.Rows.Count > 0 Then
                     If Not bkData Is Nothing AndAlso Not bkData.HeaderTable Is Nothing AndAlso bkData.HeaderTable.Rows.Count > 0 Then
-                        Dim dr = BookDataSet.HeaderTable.NewRow
-                        For Each c As DataColumn In bkData.HeaderTable.Columns
-                            dr(c.ColumnName) = bkData.HeaderTable.Rows(0)(c.ColumnName)
-                        Next
+                        For Each srcRow As DataRow In bkData.HeaderTable.Rows
+                            Dim dr = BookDataSet.HeaderTable.NewRow
+                            For Each c As DataColumn In bkData.HeaderTable.Columns
+                                dr(c.ColumnName) = srcRow(c.ColumnName)
+                            Next
 
-                        Dim exist As DataRow() = BookDataSet.HeaderTable.Select("Clave = '" + dr("Clave") + "'")
-                        If exist Is Nothing OrElse exist.Count < 1 Then
-                            BookDataSet.HeaderTable.Rows.Add(dr)
-                        End If
+                            Dim exist As DataRow() = BookDataSet.HeaderTable.Select("Clave = '" + dr("Clave") + "'")
+                            If exist Is Nothing OrElse exist.Count < 1 Then
+                                BookDataSet.HeaderTable.Rows.Add(dr)
+                            End If
+                        Next
                     End If
                 Else
                     BookDataSet = bkData
@@ -1859,15 +1861,17 @@ Namespace BusinessLayer
                 Dim bkData As eBook.BusinessLayer.CLS_BookDataset = GetProductTrabajadorFromXML(XmlPath)
                 If Not BookDataSet Is Nothing AndAlso Not BookDataSet.HeaderTable Is Nothing AndAlso BookDataSet.HeaderTable.Rows.Count > 0 Then
                     If Not bkData Is Nothing AndAlso Not bkData.HeaderTable Is Nothing AndAlso bkData.HeaderTable.Rows.Count > 0 Then
-                        Dim dr = BookDataSet.HeaderTable.NewRow
-                        For Each c As DataColumn In bkData.HeaderTable.Columns
-                            dr(c.ColumnName) = bkData.HeaderTable.Rows(0)(c.ColumnName)
-                        Next
+                        For Each srcRow As DataRow In bkData.HeaderTable.Rows
+                            Dim dr = BookDataSet.HeaderTable.NewRow
+                            For Each c As DataColumn In bkData.HeaderTable.Columns
+                                dr(c.ColumnName) = srcRow(c.ColumnName)
+                            Next
 
-                        Dim exist As DataRow() = BookDataSet.HeaderTable.Select("Clave = '" + dr("Clave") + "'")
-                        If exist Is Nothing OrElse exist.Count < 1 Then
-                            BookDataSet.HeaderTable.Rows.Add(dr)
-                        End If
+                            Dim exist As DataRow() = BookDataSet.HeaderTable.Select("Clave = '" + dr("Clave") + "'")
+                            If exist Is Nothing OrElse exist.Count < 1 Then
+                                BookDataSet.HeaderTable.Rows.Add(dr)
+                            End If
+                        Next
                     End If
                 Else
                     BookDataSet = bkData
