@@ -1124,7 +1124,7 @@ Namespace BusinessLayer
                                 If Not ifExist Is Nothing AndAlso ifExist.Count > 0 Then
                                     Continue For
                                 End If
-                                Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & Concepto.noIdentificacion & "'")
+                                Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & ups & "'")
                                 If Not DataInBook Is Nothing AndAlso DataInBook.Count > 0 Then
                                     Continue For
                                 End If
@@ -1157,7 +1157,7 @@ Namespace BusinessLayer
                                 If Not ifExist Is Nothing AndAlso ifExist.Count > 0 Then
                                     Continue For
                                 End If
-                                Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & Concepto.NoIdentificacion & "'")
+                                Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & ups & "'")
                                 If Not DataInBook Is Nothing AndAlso DataInBook.Count > 0 Then
                                     Continue For
                                 End If
