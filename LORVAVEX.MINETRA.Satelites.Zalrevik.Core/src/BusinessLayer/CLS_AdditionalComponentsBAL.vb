@@ -1750,7 +1750,7 @@ Namespace BusinessLayer
                                     If Not productExist Is Nothing AndAlso productExist.Count > 0 Then
                                         Continue For
                                     End If
-                                    Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & claveTmp & "' ")
+                                    Dim DataInBook As DataRow() = bk.HeaderTable.Select("Clave = '" & claveTmp.Replace("'", "''") & "' ")
                                     If Not DataInBook Is Nothing AndAlso DataInBook.Count > 0 Then
                                         Continue For
                                     End If
