@@ -166,6 +166,27 @@ Public Class ImportTests
         Assert.Equal({"Pieza", "1000"}, {lines.Rows.Cast(Of DataRow).Single()(0).ToString(), CDec(lines.Rows(0)(1)).ToString("0")})
     End Sub
 
+    ''' <summary>With "Productos" ticked, GIM keeps one product per code: one "Sin clasificar" for the concepts that have none, and one for a code with a quote that two invoices give.</summary>
+    <Fact>
+    Public Sub GIM_StoresAProductOncePerCode()
+        Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Productos" & Date.Now.Ticks)
+        Dim code = "D'" & Guid.NewGuid().ToString("N").Substring(0, 10)
+        For Each concepts In {"<cfdi:Concepto ClaveProdServ=""40141609"" Cantidad=""1"" ClaveUnidad=""H87"" Descripcion=""Valvula"" ValorUnitario=""500"" Importe=""500""/>" &
+                              "<cfdi:Concepto ClaveProdServ=""15121902"" Cantidad=""1"" ClaveUnidad=""KGM"" Descripcion=""Grasa"" ValorUnitario=""500"" Importe=""500""/>",
+                              "<cfdi:Concepto ClaveProdServ=""40141609"" NoIdentificacion=""" & code & """ Cantidad=""2"" ClaveUnidad=""H87"" Descripcion=""Pieza"" ValorUnitario=""500"" Importe=""1000""/>"}
+            For Each i In {1, 2}
+                Dim path = WriteCfdi(folder, Guid.NewGuid().ToString().ToUpper, "1", True)
+                IO.File.WriteAllText(path, Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(path), "(?<=<cfdi:Conceptos>).*(?=</cfdi:Conceptos>)", concepts))
+            Next
+        Next
+        Dim info = ConfigureImports(folder)
+        info.AutoImportProducts = True
+        Call New CLS_GeneralConfigBAL().Save(info)
+        OptionTests.RunClean("GIM", Function(f) f.GetType().Name = "ComprobanteImportForm", {"True"})
+        Assert.Single(New CLS_BookDataset("eProduct", "Clave = 'Sin clasificar'").HeaderTable.Rows)
+        Assert.Single(New CLS_BookDataset("eProduct", "Clave LIKE '%" & code.Substring(2) & "'").HeaderTable.Rows)
+    End Sub
+
     ''' <summary>GIM on invoices of 1, 3 and 2 concepts stores each concept line, as its file gives it, under its voucher's number.</summary>
     <Fact>
     Public Sub GIM_StoresEachInvoicesConceptLines_UnderItsVoucher()
