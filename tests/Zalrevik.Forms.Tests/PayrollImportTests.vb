@@ -70,4 +70,18 @@ Public Class PayrollImportTests
         Assert.Contains("|" & uuid & "|", IO.File.ReadAllText(IO.Path.Combine(output, "BBB010101BBB_nomina.txt")))
     End Sub
 
+    ''' <summary>With the workers' concepts ticked, GIM imports a receipt whose perception key has a quote, and keeps that key as a concept.</summary>
+    <Fact>
+    Public Sub GIM_ImportsAReceiptWhosePerceptionKeyHasAQuote()
+        Dim uuid = Guid.NewGuid().ToString().ToUpper, clave = "P'" & uuid.Substring(0, 8)
+        Dim file = WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Comilla" & Date.Now.Ticks), uuid, "T" & uuid.Substring(0, 12))
+        IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("Clave=""P001""", "Clave=""" & clave & """"))
+        Dim info = ConfigureImports(IO.Path.GetDirectoryName(file))
+        info.AutoImportTrabajadorProducts = True
+        Call New CLS_GeneralConfigBAL().Save(info)
+        OptionTests.RunClean("GIM", Function(f) f.GetType().Name = "ComprobanteImportForm", {"True"})
+        Assert.NotNull(New CLS_gMaestraBAL().GetEntityObjectsByUUID(uuid))
+        Assert.Single(New CLS_BookDataset("eProductTrabajador", "Clave = 'P''" & uuid.Substring(0, 8) & "'").HeaderTable.Rows)
+    End Sub
+
 End Class
