@@ -191,8 +191,9 @@ Public Class xGDC450011
                     For Each project In ProjectsConfigList
                         ' This call rewrites the global connection settings, so everything after
                         ' it in the loop (the import and the log save) runs against this project's
-                        ' databases. It must stay before the import call.
-                        ChangeConfig99Connection(project.ProjectId)
+                        ' databases. It must stay before the import call. A project whose switch
+                        ' fails is skipped, unless it is the one already active.
+                        If Not ChangeConfig99Connection(project.ProjectId) AndAlso PROCNASA.[GLOBAL].CONFIG.ProjectCode <> project.ProjectId Then Continue For
                         ImportXMLMultiempresa(fInicial, ffinal, project.RFC)
                     Next
                 Else
