@@ -61,9 +61,9 @@ Partial Public Class ComprobanteImportForm
                 End If
             End If
         Catch ex As Exception
-            ' In automatic mode errors are swallowed silently so that no dialog blocks the
+            ' In automatic mode errors go to the import log so that no dialog blocks the
             ' run.
-            If Not IsAutomatic Then MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If Not IsAutomatic Then MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Information) Else saveLog(ex.Message, "ERROR")
         End Try
     End Sub
 
