@@ -162,10 +162,7 @@ Partial Public Class BulkXmlImportForm
 
     Private Sub ImportXMLRecibidasEdit_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles ImportXMLRecibidasEdit.ButtonClick
         Try
-            ' If the dialog is cancelled, SelectedPath keeps the previous choice, so that folder
-            ' is written again.
-            FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
             End If
         Catch ex As Exception
@@ -175,10 +172,7 @@ Partial Public Class BulkXmlImportForm
 
     Private Sub ImportXMLRecibosEdit_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles ImportXMLRecibosEdit.ButtonClick
         Try
-            ' If the dialog is cancelled, SelectedPath keeps the previous choice, so that folder
-            ' is written again.
-            FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
             End If
         Catch ex As Exception
