@@ -240,10 +240,7 @@ Public Class ImportForm
     ''' </summary>
     Private Sub ImportXmlPathButtonEdit_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles ImportXmlPathButtonEdit.ButtonClick, ImportErrorPathButtonEdit.ButtonClick, ImportProcesedPathButtonEdit.ButtonClick
         Try
-            ' SelectedPath keeps the last choice across shows. Cancelling writes that earlier
-            ' folder again, or nothing if none was ever chosen.
-            FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 TryCast(sender, ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
             End If
         Catch ex As Exception
@@ -762,8 +759,7 @@ Public Class ImportForm
 
     Private Sub ImportXMLRecibidasEdit_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles ImportXMLRecibidasEdit.ButtonClick
         Try
-            FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 TryCast(sender, ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
             End If
         Catch ex As Exception
@@ -773,8 +769,7 @@ Public Class ImportForm
 
     Private Sub ImportXMLRecibosEdit_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles ImportXMLRecibosEdit.ButtonClick
         Try
-            FolderBrowserDialog1.ShowDialog()
-            If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                 TryCast(sender, ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
             End If
         Catch ex As Exception
