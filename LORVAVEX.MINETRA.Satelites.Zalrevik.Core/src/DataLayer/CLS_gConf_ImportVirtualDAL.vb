@@ -1000,9 +1000,9 @@ Public Class CLS_gConf_ImportVirtualDAL
                     ' NULL status compares as unknown and is skipped.
                     _Insert = _Insert & String.Format("SELECT V.[{0}],V.[{1}] FROM #IMP_V_GM  V where  V.[{1}]<>'ACEPTADA' and  V.[{1}]<>'VIGENTE'", dr(0)("Origin_Field"), dr2("Origin_Field"), _tableObservaciones) & vbNewLine
                     _Insert = _Insert & "SET @SegActualizados = @@RowCount" & vbNewLine
-                    ' This statement has no WHERE clause, so every row of the observations table
-                    ' is stamped, not only the ones just inserted.
-                    _Insert = _Insert & String.Format("UPDATE {0} Set NUM_DOC = CVE_ENC, CVE_BLOQ ={1},USUARIO ='{2}'", _tableObservaciones, IDGMaestraObserva, PROCNASA.GLOBAL.gUsuario.Login.Replace("'", "''")) & vbNewLine
+                    ' Only the rows just inserted, whose NUM_DOC is neither CVE_ENC nor its negative,
+                    ' are stamped.
+                    _Insert = _Insert & String.Format("UPDATE {0} Set NUM_DOC = CVE_ENC, CVE_BLOQ ={1},USUARIO ='{2}' WHERE ISNULL(NUM_DOC, 0) NOT IN (CVE_ENC, -CVE_ENC)", _tableObservaciones, IDGMaestraObserva, PROCNASA.GLOBAL.gUsuario.Login.Replace("'", "''")) & vbNewLine
                     ' The folio grows by this run's count.
                     _Insert = _Insert & String.Format("UPDATE dbCONF_BLOQ SET FOL_ACT = (FOL_ACT + @SegActualizados) WHERE CVE_BLOQ = {0}", IDGMaestraObserva) & vbNewLine
                 End If
