@@ -263,9 +263,8 @@ Partial Public Class BulkXmlImportForm
 
                                     xmlfile = newPath
 
-                                    ' When IsValid returns False, no rows are built and no
-                                    ' exception is raised. ErrorMessage stays empty, and the
-                                    ' Finally treats an empty ErrorMessage as success.
+                                    ' When IsValid returns False, no rows are built and the
+                                    ' file fails with a message.
                                     If fileIO.IsValid(xmlfile) Then
 
                                         rZalrevikValidation.Item("ResultMessage") = "Procesando.."
@@ -288,9 +287,7 @@ Partial Public Class BulkXmlImportForm
                                         gComprobanteInfo = CLS_IoXMLBAL.CreategComprobanteObject(Nothing, gMaestraInfo, 0)
 
                                         ' Only "3.3" takes the 3.3 path, and any other value
-                                        ' is loaded as 3.2. The tax, payment and build steps
-                                        ' below test for "3.2" and "3.3" explicitly, so a
-                                        ' value other than these two skips both builds.
+                                        ' is loaded, taxed and built as 3.2.
                                         Dim Version As String = rZalrevikValidation.Item("Version")
 
                                         rZalrevikValidation.Item("ResultMessage") = "Creando detalle.."
@@ -320,8 +317,8 @@ Partial Public Class BulkXmlImportForm
                                             End If
                                             ComplementoValesDeDespensa = GetComplementoValesDeDespensa(gMaestraInfo)
                                         End If
-                                        Dim ImpuestosTrasladados As List(Of CLS_gTrasladosInfo) = If(Version = "3.2", gMaestraDAL.GetImpuestosTrasladados32G(gComprobante32), gMaestraDAL.GetImpuestosTrasladados33G(gComprobante33))
-                                        Dim ImpuestosRetenidos As List(Of CLS_gRetencionesInfo) = If(Version = "3.2", gMaestraDAL.GetImpuestosRetenidos32G(gComprobante32), gMaestraDAL.GetImpuestosRetenidos33G(gComprobante33))
+                                        Dim ImpuestosTrasladados As List(Of CLS_gTrasladosInfo) = If(Version <> "3.3", gMaestraDAL.GetImpuestosTrasladados32G(gComprobante32), gMaestraDAL.GetImpuestosTrasladados33G(gComprobante33))
+                                        Dim ImpuestosRetenidos As List(Of CLS_gRetencionesInfo) = If(Version <> "3.3", gMaestraDAL.GetImpuestosRetenidos32G(gComprobante32), gMaestraDAL.GetImpuestosRetenidos33G(gComprobante33))
                                         ' InfoPagos is Nothing for anything but 3.3. Count is
                                         ' read only inside the 3.3 branch, where the list is
                                         ' set.
@@ -329,7 +326,7 @@ Partial Public Class BulkXmlImportForm
 
                                         Dim resultado As String
 
-                                        If Version = "3.2" Then
+                                        If Version <> "3.3" Then
                                             resultado = DataAccess.BuildDataBooksG(gMaestraInfo, gComprobanteInfo, ImpuestosTrasladados, ImpuestosRetenidos, InfoPagos, ComplementoComercioExterior, newPath, ComplementoAddendaNumOrden, ComplementoValesDeDespensa)
 
                                             If Not String.IsNullOrEmpty(resultado) Then
@@ -700,6 +697,8 @@ Partial Public Class BulkXmlImportForm
                                         Catch ex As Exception
                                         End Try
 
+                                    Else
+                                        Throw New Exception("El archivo no es un comprobante válido")
                                     End If
 
                                 Catch ex As Exception
