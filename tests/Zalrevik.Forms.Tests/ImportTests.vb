@@ -474,4 +474,47 @@ Public Class ImportTests
         Assert.Equal({"UUID", "FechaTimbrado", "FechaFacturacion"}, bal.GetEntityObject(id).Detalle.Select(Function(d) d.Destination_Field).ToArray())
     End Sub
 
+    ''' <summary>Saved again under a new name, a configuration keeps that name and a gMaestra field fed from two origin fields keeps both.</summary>
+    <Fact>
+    Public Sub GIWU_Modificar_SavesTheNewName_AndAFieldFedFromTwoOrigins()
+        ConfigureImports()
+        Dim bal As New CLS_gConf_ImportVirtualBAL
+        Dim conf As New CLS_gConf_ImportVirtualInfo With {.Destination_Book = "gMaestra", .Origin_Book = "EVIRTUALCOMPROBANTES", .Procedure_Name = "Externa " & Date.Now.Ticks}
+        For Each pair In {"UUID UUID", "FechaTimbrado FechaTimbrado", "FechaFacturacion FechaFacturacion", "Total Total", "Total Subtotal"}
+            conf.Detalle.Add(New CLS_gConf_ImportVirtualDETInfo With {.Destination_Field = pair.Split(" "c)(0), .Origin_Field = pair.Split(" "c)(1)})
+        Next
+        Dim id = bal.Save(conf), renamed = conf.Procedure_Name & " bis"
+        Dim run = OptionTests.RunClean("GIWU", Function(f)
+                                                    Dim ready As Func(Of Boolean) = Function() True, click As Action
+                                                    Select Case f.GetType().Name
+                                                        Case "ImportVirtualBookConfigForm"
+                                                            Dim list = Field(Of ListView)(f, "lsvVirtualBooks")
+                                                            ready = Function() Field(Of Boolean)(f, "bEnableEvents") AndAlso list.Items.Count > 0
+                                                            click = Sub()
+                                                                        list.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = id.ToString()).Selected = True
+                                                                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemModificar").PerformClick()
+                                                                    End Sub
+                                                        Case "ImportConfigEditForm"
+                                                            click = Sub()
+                                                                        Field(Of DevExpress.XtraEditors.TextEdit)(f, "TextEditNombre").EditValue = renamed
+                                                                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemGuardar").PerformClick()
+                                                                    End Sub
+                                                        Case Else
+                                                            Return False
+                                                    End Select
+                                                    Dim wait As New Timer With {.Interval = 100, .Enabled = True}
+                                                    AddHandler wait.Tick, Sub()
+                                                                              If Not ready() Then Return
+                                                                              wait.Dispose()
+                                                                              click()
+                                                                              f.Close()
+                                                                          End Sub
+                                                    Return True
+                                                End Function)
+        Assert.True(run.Saw("Datos Guardados."), String.Join(" || ", run.Seen))
+        Dim saved = bal.GetEntityObject(id)
+        Assert.Equal(renamed, saved.Procedure_Name)
+        Assert.Equal({"Subtotal", "Total"}, saved.Detalle.Where(Function(d) d.Destination_Field = "Total").Select(Function(d) d.Origin_Field).OrderBy(Function(o) o).ToArray())
+    End Sub
+
 End Class
