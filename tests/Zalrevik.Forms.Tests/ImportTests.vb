@@ -517,4 +517,35 @@ Public Class ImportTests
         Assert.Equal({"Subtotal", "Total"}, saved.Detalle.Where(Function(d) d.Destination_Field = "Total").Select(Function(d) d.Origin_Field).OrderBy(Function(o) o).ToArray())
     End Sub
 
+    ''' <summary>A voucher of another company through GBD's "Importar xml" is refused and the log (gBitacora) keeps an entry for its file.</summary>
+    <Fact>
+    Public Sub GBD_ImportXml_AVoucherOfAnotherCompany_IsRefusedAndLogged()
+        Dim uuid = Guid.NewGuid().ToString().ToUpper
+        Dim file = WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Ajenos" & Date.Now.Ticks), uuid)
+        IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("BBB010101BBB", "CCC010101CCC"))
+        ConfigureImports(IO.Path.GetDirectoryName(file))
+        Dim grid As DataTable = Nothing
+        OptionTests.RunClean("GBD", Function(f)
+                                        Select Case f.GetType().Name
+                                            Case "BulkXmlImportForm"
+                                                f.BeginInvoke(New Action(Sub()
+                                                                             Field(Of DevExpress.XtraBars.BarButtonItem)(f, "ImportXMLBarButtonItem").PerformClick()
+                                                                             grid = Field(Of DevExpress.XtraGrid.GridControl)(f, "ValidatedFilesGridControl").DataSource
+                                                                             f.Close()
+                                                                         End Sub))
+                                            Case "DialogForm"
+                                                f.ActiveControl.Text = file
+                                                f.AcceptButton.PerformClick()
+                                            Case Else
+                                                Return False
+                                        End Select
+                                        Return True
+                                    End Function)
+        Assert.NotEqual("Importado ok", grid.Rows(0)("ResultMessage").ToString())
+        Assert.False(New CLS_gMaestraBAL().ExistComprobante(uuid))
+        Dim log = New CLS_BookDataset("gBitacora", "FileName = '" & IO.Path.GetFileName(file) & "'").HeaderTable.Rows.Cast(Of DataRow)
+        Assert.NotEmpty(log)
+        Assert.All(log, Sub(r) Assert.False(String.IsNullOrWhiteSpace(r("Message").ToString())))
+    End Sub
+
 End Class
