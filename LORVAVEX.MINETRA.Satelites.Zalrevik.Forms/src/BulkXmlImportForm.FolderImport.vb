@@ -231,18 +231,18 @@ Partial Public Class BulkXmlImportForm
                                 Dim ErrorMessage As String = String.Empty
                                 Dim fileIO As New CLS_IoXMLBAL With {.FacturakInfo = CompaniaInfo}
 
-                                ' This call sits outside the per-file Try. An exception here,
-                                ' or a non-empty ResultMessage that is thrown just below, goes
-                                ' straight to the outer Catch. That ends the whole import, and
-                                ' the rows already built for this batch are never inserted.
+                                ' This call sits outside the per-file Try. An exception here goes
+                                ' straight to the outer Catch. That ends the whole import, and the
+                                ' rows already built for this batch are never inserted. A non-empty
+                                ' ResultMessage fails only this file.
                                 Dim rZalrevikValidation = ImportDocument(GeneralConfigInfo, CStr(rFile.Item("File")), ErrorPath, NewBitacora)
 
 
-                                If Not String.IsNullOrEmpty(rZalrevikValidation.Item("ResultMessage").ToString) Then
-                                    Throw New Exception(rZalrevikValidation.Item("ResultMessage").ToString)
-                                End If
-
                                 Try
+                                    If Not String.IsNullOrEmpty(rZalrevikValidation.Item("ResultMessage").ToString) Then
+                                        Throw New Exception(rZalrevikValidation.Item("ResultMessage").ToString)
+                                    End If
+
                                     ' The progress text shows FileNumber against the total file count,
                                     ' including files that will be skipped.
                                     SplashScreenManager2.SetWaitFormDescription(String.Format("{0} de {1}", FileNumber, Archivos.Count))
