@@ -548,4 +548,28 @@ Public Class ImportTests
         Assert.All(log, Sub(r) Assert.False(String.IsNullOrWhiteSpace(r("Message").ToString())))
     End Sub
 
+    ''' <summary>A voucher of another company in GBD's folder is listed with its error and logged, and the vouchers after it are imported.</summary>
+    <Fact>
+    Public Sub GBD_BulkImport_AVoucherOfAnotherCompany_IsLogged_AndTheOthersImported()
+        Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "BulkAjenos" & Date.Now.Ticks)
+        Dim foreign = Guid.NewGuid().ToString().ToUpper, good = Guid.NewGuid().ToString().ToUpper
+        Dim file = WriteCfdi(folder, foreign, "21")
+        IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("BBB010101BBB", "CCC010101CCC"))
+        WriteCfdi(folder, good, "22")
+        ConfigureImports(folder)
+        Dim grid As DataTable = Nothing
+        OptionTests.RunClean("GBD", Function(f)
+                                        If f.GetType().Name <> "BulkXmlImportForm" Then Return False
+                                        f.BeginInvoke(New Action(Sub()
+                                                                     Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SearchBarButtonItem").PerformClick()
+                                                                     grid = Field(Of DevExpress.XtraGrid.GridControl)(f, "ValidatedFilesGridControl").DataSource
+                                                                     f.Close()
+                                                                 End Sub))
+                                        Return True
+                                    End Function)
+        Assert.True(New CLS_gMaestraBAL().ExistComprobante(good))
+        Assert.NotEqual("Importado ok", grid.Select("FileName = '" & foreign & ".xml'").Single()("ResultMessage").ToString())
+        Assert.NotEmpty(New CLS_BookDataset("gBitacora", "FileName = '" & foreign & ".xml'").HeaderTable.Rows)
+    End Sub
+
 End Class
