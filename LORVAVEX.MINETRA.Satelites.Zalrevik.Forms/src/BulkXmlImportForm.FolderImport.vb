@@ -22,8 +22,8 @@ Partial Public Class BulkXmlImportForm
     ''' falls in the form's date range. Files are handled in batches of 100. For each batch the
     ''' method reads the UUIDs, looks them up in the database, builds rows for each file, writes
     ''' one log entry per file, inserts the batch, and can then run the status check. Any
-    ''' exception that leaves the per-file Try ends the whole import in the empty outer Catch,
-    ''' with no message.
+    ''' exception that leaves the per-file Try ends the whole import in the outer Catch, which
+    ''' saves a log entry for the folder with its message.
     ''' </summary>
     Private Sub ImportarXMLBULK(ByVal Directorio As String, ByVal MoveXML As Boolean)
         Try
@@ -793,7 +793,7 @@ Partial Public Class BulkXmlImportForm
                 End If
             End If
         Catch ex As Exception
-
+            CLS_BitacoraBAL.PushBitacora("Importación", Path.GetFileName(Directorio), Directorio, 0, Funciones.sqlEscape(Funciones.StringLimit(ex.Message, 100, "...")), "Desconocido", String.Empty)
         End Try
     End Sub
 
