@@ -23,6 +23,7 @@ Partial Public Class XmlImportForm
     Private Sub xGDC110010_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         SplashScreenManager = New DevExpress.XtraSplashScreen.SplashScreenManager(New Form, GetType(CoreFoundation.WaitForm1), True, True, False)
         LoadCompanyConfig_()
+        If IsDisposed Then Exit Sub
         If (bStart) Then
             bStart = False
             If (bEnableEvents) Then
