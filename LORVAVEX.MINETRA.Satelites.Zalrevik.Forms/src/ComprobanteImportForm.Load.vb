@@ -33,6 +33,7 @@ Partial Public Class ComprobanteImportForm
         ' Runs before the guard, so the company settings load on every Load, even when the guarded
         ' setup below is skipped.
         LoadCompanyConfig_()
+        If IsDisposed Then Exit Sub
         If (bStart) Then
             bStart = False
             If (bEnableEvents) Then
