@@ -1234,7 +1234,9 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                                 Dim rptPath As String = ReportBal.GetRPTFilePath(IO.Path.Combine(Environment.CurrentDirectory, "RPT"), oReportResult.Id)
                                 Dim Params As New System.Collections.Hashtable
                                 Params.Add("@gMaestraIds", gmInfo.ID.ToString)
-                                LORVAVEX.MINETRA.WinForms.eBook.CLS_Report.LoadRPT(rptPath, Params, PROCNASA.GLOBAL.CONFIG.SystemConnectionString).ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, rlpath)
+                                Using rptReport As CrystalDecisions.CrystalReports.Engine.ReportDocument = LORVAVEX.MINETRA.WinForms.eBook.CLS_Report.LoadRPT(rptPath, Params, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+                                    rptReport.ExportToDisk(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat, rlpath)
+                                End Using
                             End If
 
                         Next
