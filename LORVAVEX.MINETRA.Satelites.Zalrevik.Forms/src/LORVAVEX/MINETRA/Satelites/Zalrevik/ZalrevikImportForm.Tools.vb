@@ -507,9 +507,11 @@ Partial Class ZalrevikImportForm
                         ConnectionString = ""
                     End If
                     Dim reportClass As New CLS_Report() With {.connectionString = ConnectionString}
-                    reportClass.PerformReport(ReportInfo.Id, _params, 0)
-                    ' This is reached only when PerformReport returns without throwing.
-                    tmpQrCode.DeleteQRCode(IdCodigo, tstring)
+                    Try
+                        reportClass.PerformReport(ReportInfo.Id, _params, 0)
+                    Finally
+                        tmpQrCode.DeleteQRCode(IdCodigo, tstring)
+                    End Try
                     TempGridCheckMarkSelection.ClearSelection()
                 End If
 
