@@ -528,19 +528,19 @@ Public Class ImportInvoicesForm2
                 ' This is the creation-date filter. With both dates set, a file must fall inside
                 ' the range, bounds included. With one date, only that bound applies. With none,
                 ' every file is read.
-                If FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue <> "" AndAlso
-                    FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue <> "" Then
+                If FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue.ToString <> "" AndAlso
+                    FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue.ToString <> "" Then
 
                     If File.CreationTime < FiniTextEdit.DateTime Or File.CreationTime > FfinTextEdit.DateTime Then
                         Continue For
                     End If
 
-                ElseIf FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue <> "" Then
+                ElseIf FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue.ToString <> "" Then
                     If File.CreationTime < FiniTextEdit.DateTime Then
                         Continue For
                     End If
 
-                ElseIf FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue <> "" Then
+                ElseIf FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue.ToString <> "" Then
                     If File.CreationTime > FfinTextEdit.DateTime Then
                         Continue For
                     End If
