@@ -56,8 +56,8 @@ Public Class xGDC330010
         If ds.Tables IsNot Nothing And ds.Tables(0).Rows.Count > 0 Then
             Me.DiasSpinEdit.EditValue = Integer.Parse(CStr(ds.Tables(0).Rows(0)("Dias")))
             Me.HoraTimeEdit.EditValue = DateTime.Parse(CStr(ds.Tables(0).Rows(0)("Hora")))
-            Me.StartDateDateEdit.EditValue = DateTime.Parse(CStr(ds.Tables(0).Rows(0)("FechaInicio")))
-            Me.EndDateDateEdit.EditValue = DateTime.Parse(CStr(ds.Tables(0).Rows(0)("FechaFin")))
+            If CStr(ds.Tables(0).Rows(0)("FechaInicio")) <> "" Then Me.StartDateDateEdit.EditValue = DateTime.Parse(CStr(ds.Tables(0).Rows(0)("FechaInicio")))
+            If CStr(ds.Tables(0).Rows(0)("FechaFin")) <> "" Then Me.EndDateDateEdit.EditValue = DateTime.Parse(CStr(ds.Tables(0).Rows(0)("FechaFin")))
             Me.AutomaticoCheckEdit.EditValue = Boolean.Parse(CStr(ds.Tables(0).Rows(0)("Automatico")))
         End If
     End Sub
