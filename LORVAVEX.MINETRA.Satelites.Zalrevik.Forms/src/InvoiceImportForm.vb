@@ -580,7 +580,7 @@ Public Class InvoiceImportForm
                 End If
             Next
         Catch ex As Exception
-
+            Throw
         End Try
 
         'si emisor y receptor no estan en cfd_company_connections
@@ -588,16 +588,18 @@ Public Class InvoiceImportForm
             Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
         End If
 
-        If strBdEmisor <> "" Then
-            CONFIG.SystemConnectionString = strBdEmisor
-            Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
-        End If
-        If strBdReceptor <> "" Then
-            CONFIG.SystemConnectionString = strBdReceptor
-            Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
-        End If
-
-        CONFIG.SystemConnectionString = SystemConnectionString
+        Try
+            If strBdEmisor <> "" Then
+                CONFIG.SystemConnectionString = strBdEmisor
+                Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
+            End If
+            If strBdReceptor <> "" Then
+                CONFIG.SystemConnectionString = strBdReceptor
+                Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
+            End If
+        Finally
+            CONFIG.SystemConnectionString = SystemConnectionString
+        End Try
 
     End Sub
 
