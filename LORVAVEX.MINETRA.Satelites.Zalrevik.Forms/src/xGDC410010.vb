@@ -414,7 +414,7 @@ Public Class xGDC410010
     ''' Each RFC found in the company connection list points the global SystemConnectionString at
     ''' that company before Import runs. An invoice whose emitter and receiver both have an entry is
     ''' therefore imported twice, once into each database. With no match it is imported once through
-    ''' the current connection. The original value is put back on the last line.
+    ''' the current connection. The original value is put back in the Finally block.
     ''' </summary>
     Private Sub ImportComprobante(ByVal Row As DataRow, ByVal Counter As Integer, ByVal BitacoraInfo As CLS_BitacoraInfo)
         Dim llvarconsistr = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString
@@ -438,23 +438,24 @@ Public Class xGDC410010
                 End If
             Next
         Catch ex As Exception
-
+            Throw
         End Try
 
-        ' If the connection list cannot be read, both strings stay empty and the invoice goes to
-        ' the current connection.
         If RFCEmisor = "" AndAlso RFCReceptor = "" Then
             Import(Row, Counter, BitacoraInfo)
         End If
-        If RFCEmisor <> "" Then
-            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = RFCEmisor
-            Import(Row, Counter, BitacoraInfo)
-        End If
-        If RFCReceptor <> "" Then
-            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = RFCReceptor
-            Import(Row, Counter, BitacoraInfo)
-        End If
-        LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = llvarconsistr
+        Try
+            If RFCEmisor <> "" Then
+                LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = RFCEmisor
+                Import(Row, Counter, BitacoraInfo)
+            End If
+            If RFCReceptor <> "" Then
+                LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = RFCReceptor
+                Import(Row, Counter, BitacoraInfo)
+            End If
+        Finally
+            LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString = llvarconsistr
+        End Try
     End Sub
 
     Private Sub Import(ByVal Row As DataRow, ByVal Counter As Integer, ByVal BitacoraInfo As CLS_BitacoraInfo)
