@@ -20,9 +20,9 @@ Public Class WebServiceImportTests
 
     ''' <summary>
     ''' Fills, as a user does, the fields the WebService screen shows, with Guardar before and after the password; OnScreen
-    ''' sees the screen first. The dates are the service's invoices', Automatico off.
+    ''' sees the screen first. The dates are the service's invoices', Automatico off; Automatic clears the dates and ticks it.
     ''' </summary>
-    Private Shared Function SaveSettings(ByVal Url As String, Optional ByVal OnScreen As Action(Of Form) = Nothing) As DialogWatcher
+    Private Shared Function SaveSettings(ByVal Url As String, Optional ByVal OnScreen As Action(Of Form) = Nothing, Optional ByVal Automatic As Boolean = False) As DialogWatcher
         Return OnWebServiceScreen(Function(f)
                                       OnScreen?.Invoke(f)
                                       Dim shown = Editors.Select(Function(n) Field(Of Control)(f, n)).Where(Function(c) c.Visible).ToList()
@@ -31,6 +31,11 @@ Public Class WebServiceImportTests
                                       Next
                                       Field(Of DevExpress.XtraEditors.DateEdit)(f, "StartDateDateEdit").EditValue = #3/15/2026#
                                       Field(Of DevExpress.XtraEditors.DateEdit)(f, "EndDateDateEdit").EditValue = #3/15/2026#
+                                      If Automatic Then
+                                          Field(Of DevExpress.XtraEditors.DateEdit)(f, "StartDateDateEdit").EditValue = Nothing
+                                          Field(Of DevExpress.XtraEditors.DateEdit)(f, "EndDateDateEdit").EditValue = Nothing
+                                          Field(Of DevExpress.XtraEditors.CheckEdit)(f, "AutomaticoCheckEdit").Checked = True
+                                      End If
                                       Field(Of DevExpress.XtraEditors.BaseEdit)(f, "HoraTimeEdit").EditValue = #3/15/2026 8:00:00 AM#
                                       Field(Of DevExpress.XtraEditors.BaseEdit)(f, "DiasSpinEdit").EditValue = 1
                                       f.BeginInvoke(New Action(Sub()
@@ -64,6 +69,21 @@ Public Class WebServiceImportTests
                                Return False
                            End Function)
         Assert.Equal({"http://127.0.0.1:1/sap", "USERNAME", "secreta", "SING", "OPTION"}, shown)
+    End Sub
+
+    <Fact>
+    Public Sub WebServiceScreen_SavesAnAutomaticRunWithoutDates_AndOpensWithIt()
+        StartProgram("FormsWebServiceAutomatic")
+        ConfigureImports()
+        IO.File.Delete("MonitorWebServiceAlen.xml")
+        Dim run = SaveSettings("http://127.0.0.1:1/sap", Automatic:=True)
+        Assert.True(run.Saw("Se ha guardado la información correctamente"), String.Join(" || ", run.Seen))
+        Dim shown As Object() = Nothing
+        OnWebServiceScreen(Function(f)
+                               shown = {Field(Of DevExpress.XtraEditors.CheckEdit)(f, "AutomaticoCheckEdit").Checked, Field(Of DevExpress.XtraEditors.DateEdit)(f, "StartDateDateEdit").EditValue}
+                               Return False
+                           End Function)
+        Assert.Equal(New Object() {True, Nothing}, shown)
     End Sub
 
     <Fact>
