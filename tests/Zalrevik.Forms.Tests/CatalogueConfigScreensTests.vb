@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Zalrevik.Core.EntityObjects
 Imports Xunit
 
-''' <summary>The configuration the import screens need: the company (GAC), the outside servers (GBI/GBK) and the virtual book's mappings (GIWT).</summary>
+''' <summary>The configuration the import screens need: the company (GAC), the outside servers (GBI/GBK), the virtual book's mappings (GIWT) and the companies' projects (GCM).</summary>
 Public Class CatalogueConfigScreensTests
 
     <Fact>
@@ -87,6 +87,27 @@ Public Class CatalogueConfigScreensTests
                                          Return True
                                      End Function)
         Assert.Equal({"RFC", "SERIE"}, left)
+    End Sub
+
+    <Fact>
+    Public Sub GCM_Eliminar_InASortedList_RemovesTheSelectedCompany()
+        StartProgram("FormsTests")
+        LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.WebServiceCredentialsForm.GuardarConfiguracionMultiempresa(
+            {"AAA010101AAA", "BBB010101BBB", "CCC010101CCC"}.Select(Function(r, i) New LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.EmpresaProjectConfig With {.RFC = r, .ProjectId = i + 1}).ToList())
+        OptionTests.RunClean("GCM", Function(f)
+                                        If f.GetType().Name <> "WebServiceCredentialsForm" Then Return False
+                                        ' On the Multiempresa tab, sorted by RFC descending, the first row shown is CCC.
+                                        Field(Of DevExpress.XtraTab.XtraTabControl)(f, "XtraTabControl1").SelectedTabPage = Field(Of DevExpress.XtraTab.XtraTabPage)(f, "MultiempresaXtraTabPage")
+                                        Dim view = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "ProjectsGridView")
+                                        view.Columns("RFC").SortOrder = DevExpress.Data.ColumnSortOrder.Descending
+                                        view.FocusedRowHandle = 0
+                                        f.BeginInvoke(New Action(Sub()
+                                                                     Field(Of DevExpress.XtraEditors.SimpleButton)(f, "DeleteSimpleButton").PerformClick()
+                                                                     f.Close()
+                                                                 End Sub))
+                                        Return True
+                                    End Function)
+        Assert.Equal({"AAA010101AAA", "BBB010101BBB"}, LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.WebServiceCredentialsForm.CargarConfiguracionMultiempresa().Select(Function(c) c.RFC).OrderBy(Function(r) r))
     End Sub
 
 End Class
