@@ -515,13 +515,13 @@ Public Class xGDC110113
                 ' also applies alone when the other is empty. Both bounds are inclusive, and an
                 ' end date with no time part is midnight, so files created later that day are left
                 ' out.
-                If (Me.FiniTextEdit.EditValue IsNot Nothing AndAlso Me.FiniTextEdit.EditValue <> "") AndAlso (Me.FfinTextEdit.EditValue IsNot Nothing AndAlso Me.FfinTextEdit.EditValue <> "") AndAlso (file.CreationTime < Me.FiniTextEdit.DateTime Or file.CreationTime > Me.FfinTextEdit.DateTime) Then
+                If (Me.FiniTextEdit.EditValue IsNot Nothing AndAlso Me.FiniTextEdit.EditValue.ToString <> "") AndAlso (Me.FfinTextEdit.EditValue IsNot Nothing AndAlso Me.FfinTextEdit.EditValue.ToString <> "") AndAlso (file.CreationTime < Me.FiniTextEdit.DateTime Or file.CreationTime > Me.FfinTextEdit.DateTime) Then
                     Continue For
                 End If
-                If (Me.FiniTextEdit.EditValue IsNot Nothing AndAlso Me.FiniTextEdit.EditValue <> "") AndAlso file.CreationTime < Me.FiniTextEdit.DateTime Then
+                If (Me.FiniTextEdit.EditValue IsNot Nothing AndAlso Me.FiniTextEdit.EditValue.ToString <> "") AndAlso file.CreationTime < Me.FiniTextEdit.DateTime Then
                     Continue For
                 End If
-                If (Me.FfinTextEdit.EditValue IsNot Nothing AndAlso Me.FfinTextEdit.EditValue <> "") AndAlso file.CreationTime > Me.FfinTextEdit.DateTime Then
+                If (Me.FfinTextEdit.EditValue IsNot Nothing AndAlso Me.FfinTextEdit.EditValue.ToString <> "") AndAlso file.CreationTime > Me.FfinTextEdit.DateTime Then
                     Continue For
                 End If
 
