@@ -460,14 +460,14 @@ Public Class ImportForm
 
                 ' The three empty branches skip files created outside the range. Each bound also
                 ' filters on its own, and a file created exactly on a bound is kept.
-                If FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue <> "" _
-                    AndAlso FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue <> "" AndAlso
+                If FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue.ToString <> "" _
+                    AndAlso FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue.ToString <> "" AndAlso
                     (File.CreationTime < FiniTextEdit.DateTime Or File.CreationTime > FfinTextEdit.DateTime) Then
 
-                ElseIf FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue <> "" AndAlso
+                ElseIf FiniTextEdit.EditValue IsNot Nothing AndAlso FiniTextEdit.EditValue.ToString <> "" AndAlso
                        File.CreationTime < FiniTextEdit.DateTime Then
 
-                ElseIf FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue <> "" AndAlso
+                ElseIf FfinTextEdit.EditValue IsNot Nothing AndAlso FfinTextEdit.EditValue.ToString <> "" AndAlso
                        File.CreationTime > FfinTextEdit.DateTime Then
 
                 Else
