@@ -574,8 +574,6 @@ Public Class xGDC110113
         Dim EmisorConn As String = ""
         Dim ReceptorConn As String = ""
 
-        ' If the list can't be read, the error is swallowed, both connections stay empty and the
-        ' receipt goes to the current connection.
         Try
             ComConList = CompConBAL.GetEntityObjects()
             For Each AComCon As CLS_CompConInfo In ComConList
@@ -589,27 +587,30 @@ Public Class xGDC110113
             Next
 
         Catch ex As Exception
-
+            Throw
         End Try
         If EmisorConn = "" AndAlso ReceptorConn = "" Then
             'La conexion es la default, verifico si RFCEmisor ó RFCReceptor le corresponde la conexion default
             Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
         End If
 
-        If EmisorConn <> "" Then
-            ' SystemConnectionString is process-wide, so anything that reads it before the restore
-            ' below uses this company's database.
-            [GLOBAL].CONFIG.SystemConnectionString = EmisorConn
-            Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
-        End If
+        Try
+            If EmisorConn <> "" Then
+                ' SystemConnectionString is process-wide, so anything that reads it before the restore
+                ' below uses this company's database.
+                [GLOBAL].CONFIG.SystemConnectionString = EmisorConn
+                Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
+            End If
 
-        If ReceptorConn <> "" Then
-            [GLOBAL].CONFIG.SystemConnectionString = ReceptorConn
-            Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
-        End If
+            If ReceptorConn <> "" Then
+                [GLOBAL].CONFIG.SystemConnectionString = ReceptorConn
+                Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
+            End If
 
-        'devolvemos a la inicial
-        [GLOBAL].CONFIG.SystemConnectionString = SysConnString
+        Finally
+            'devolvemos a la inicial
+            [GLOBAL].CONFIG.SystemConnectionString = SysConnString
+        End Try
 
     End Sub
 
