@@ -533,12 +533,12 @@ Public Class ImportForm
                 End If
             Next
         Catch ex As Exception
-
+            Throw
         End Try
 
 
-        ' With no company match, or when loading the company list failed, the row is processed
-        ' once against the connection that was current on entry.
+        ' With no company match, the row is processed once against the connection that was
+        ' current on entry.
         If cadena = "" AndAlso cadena2 = "" Then
             Import(Row, Counter, BitacoraInfo, ProcessedPath, ErrorPath)
         End If
