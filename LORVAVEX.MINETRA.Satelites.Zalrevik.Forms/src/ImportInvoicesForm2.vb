@@ -1041,10 +1041,7 @@ Public Class ImportInvoicesForm2
 
     Private Sub ImportXMLRecibidasEdit_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles ImportXMLRecibidasEdit.ButtonClick
         Try
-            Me.FolderBrowserDialog1.ShowDialog()
-            ' Shares FolderBrowserDialog1 with the other path edits, so a cancelled dialog still
-            ' writes the last folder picked in any of them.
-            If (Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath)) Then TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -1052,8 +1049,7 @@ Public Class ImportInvoicesForm2
 
     Private Sub ImportXMLRecibosEdit_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles ImportXMLRecibosEdit.ButtonClick
         Try
-            Me.FolderBrowserDialog1.ShowDialog()
-            If (Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath)) Then TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then TryCast(sender, DevExpress.XtraEditors.ButtonEdit).Text = FolderBrowserDialog1.SelectedPath
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
