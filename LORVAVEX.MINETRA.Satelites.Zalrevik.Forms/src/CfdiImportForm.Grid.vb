@@ -190,9 +190,7 @@ Partial Public Class CfdiImportForm
             m_gMaestraBAL = New CLS_gMaestraBAL()
 
             If Not TempGridCheckMarksSelection Is Nothing AndAlso TempGridCheckMarksSelection.SelectedCount > 0 AndAlso TempGridCheckMarksSelection.IsSelectedAll = False Then
-                FolderBrowserDialog1.ShowDialog()
-
-                If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+                If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
 
                     For xRecord = 0 To TempGridCheckMarksSelection.SelectedCount - 1
                         Dim ZalrevikInfo As CLS_gMaestraInfo = TryCast(TempGridCheckMarksSelection.GetSelectedRow(xRecord), CLS_gMaestraInfo)
@@ -238,9 +236,7 @@ Partial Public Class CfdiImportForm
 
         Try
             If Not TempGridCheckMarksSelection Is Nothing AndAlso TempGridCheckMarksSelection.SelectedCount > 0 AndAlso TempGridCheckMarksSelection.IsSelectedAll = False Then
-                FolderBrowserDialog1.ShowDialog()
-
-                If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+                If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
                     Dim count As Integer = 0
 
                     For xRecord = 0 To TempGridCheckMarksSelection.SelectedCount - 1
