@@ -1151,7 +1151,7 @@ Public Class ImportInvoicesForm
 
         ' A file of the same name in the error folder is deleted first, because File.Move fails
         ' when the destination exists.
-        If File.Exists(ErrorFullPath) Then File.Delete(ErrorFullPath)
+        If File.Exists(ErrorFullPath) AndAlso File.Exists(ProcessedFullPath) Then File.Delete(ErrorFullPath)
 
         If File.Exists(ProcessedFullPath) Then File.Move(ProcessedFullPath, ErrorFullPath)
 
