@@ -1029,7 +1029,7 @@ Public Class ImportInvoicesForm2
         Dim newFile As String = Path.Combine(ErrorPath, FileName)
 
         ' File.Move throws if the target exists, so an older copy is deleted first.
-        If File.Exists(newFile) Then
+        If File.Exists(newFile) AndAlso File.Exists(origFile) Then
             File.Delete(newFile)
         End If
 
