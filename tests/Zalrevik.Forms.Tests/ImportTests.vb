@@ -421,6 +421,28 @@ Public Class ImportTests
         Assert.True(IO.File.Exists(IO.Path.Combine(Environment.CurrentDirectory, "Errores", month, "c.txt")), String.Join(" || ", messages))
     End Sub
 
+    ''' <summary>GAV2 with a start date picked imports a layout of the folder created after it.</summary>
+    <Fact>
+    Public Sub GAV2_WithAPickedStartDate_ImportsTheFoldersLayout()
+        Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Layouts" & Date.Now.Ticks)
+        IO.Directory.CreateDirectory(folder)
+        Dim a = Guid.NewGuid().ToString().ToUpper
+        IO.File.WriteAllLines(IO.Path.Combine(folder, "a.txt"), {"uuid|Serie|Folio|RFCEmisor|RFCReceptor|RazonSocialEmisor|RazonSocialReceptor|FechaFacturacion|FechaTimbrado|Subtotal|Iva|Total|TipoComprobante|Origen|Moneda",
+                                                                String.Join("|", {a, "T", "1", "AAA010101AAA", "BBB010101BBB", "Uno", "Dos", "2026-03-15", "2026-03-15", "1000", "160", "1160", "I", "Proveedores", "MXN"})})
+        ConfigureImports(folder)
+
+        OptionTests.RunClean("GAV2", Function(f)
+                                         If f.GetType().Name <> "xGDC110113" Then Return False
+                                         f.BeginInvoke(New Action(Sub()
+                                                                      Field(Of DevExpress.XtraEditors.DateEdit)(f, "FiniTextEdit").EditValue = Date.Today
+                                                                      Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SearchBarButtonItem").PerformClick()
+                                                                      f.Close()
+                                                                  End Sub))
+                                         Return True
+                                     End Function)
+        Assert.True(New CLS_gMaestraBAL().ExistComprobante(a))
+    End Sub
+
     <Fact>
     Public Sub GKC_WithoutAFileChosen_ReportsIt()
         Dim run = RunOption("GKC", Function(f)
