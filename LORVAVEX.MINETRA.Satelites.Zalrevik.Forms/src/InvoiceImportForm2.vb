@@ -799,18 +799,21 @@ Public Class InvoiceImportForm2
         If SysCnEmisor = "" AndAlso SysCnReceptor = "" Then
             Import(Row, Counter)
         End If
-        'Siempre se intentara importar a la cadena configurada del emisor primero
-        If SysCnEmisor <> "" Then
-            [GLOBAL].CONFIG.SystemConnectionString = SysCnEmisor
-            Import(Row, Counter)
-        End If
-        'Por último, se intentara importar a la cadena configurada del receptor.
-        If SysCnReceptor <> "" Then
-            [GLOBAL].CONFIG.SystemConnectionString = SysCnReceptor
-            Import(Row, Counter)
-        End If
-        ' Regresamos la cadena de conexión a la original
-        [GLOBAL].CONFIG.SystemConnectionString = sysConString
+        Try
+            'Siempre se intentara importar a la cadena configurada del emisor primero
+            If SysCnEmisor <> "" Then
+                [GLOBAL].CONFIG.SystemConnectionString = SysCnEmisor
+                Import(Row, Counter)
+            End If
+            'Por último, se intentara importar a la cadena configurada del receptor.
+            If SysCnReceptor <> "" Then
+                [GLOBAL].CONFIG.SystemConnectionString = SysCnReceptor
+                Import(Row, Counter)
+            End If
+        Finally
+            ' Regresamos la cadena de conexión a la original
+            [GLOBAL].CONFIG.SystemConnectionString = sysConString
+        End Try
     End Sub
 
     Private Sub Import(ByVal Row As DataRow, ByVal Counter As Integer)
