@@ -453,6 +453,34 @@ Public Class ImportTests
         Assert.False(run.Saw("Proceso Finalizado Correctamente"))
     End Sub
 
+    ''' <summary>Runs GIWU: once the list has loaded (on activation) it selects configuration Id and clicks Modificar; on the edit screen, OnEdit prepares and returns the clicks that follow, then the screen closes.</summary>
+    Private Shared Function ModifyVirtualBook(ByVal Id As Integer, ByVal OnEdit As Func(Of Form, Action)) As DialogWatcher
+        Return OptionTests.RunClean("GIWU", Function(f)
+                                                 Dim ready As Func(Of Boolean) = Function() True, click As Action
+                                                 Select Case f.GetType().Name
+                                                     Case "ImportVirtualBookConfigForm"
+                                                         Dim list = Field(Of ListView)(f, "lsvVirtualBooks")
+                                                         ready = Function() Field(Of Boolean)(f, "bEnableEvents") AndAlso list.Items.Count > 0
+                                                         click = Sub()
+                                                                     list.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = Id.ToString()).Selected = True
+                                                                     Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemModificar").PerformClick()
+                                                                 End Sub
+                                                     Case "ImportConfigEditForm"
+                                                         click = OnEdit(f)
+                                                     Case Else
+                                                         Return False
+                                                 End Select
+                                                 Dim wait As New Timer With {.Interval = 100, .Enabled = True}
+                                                 AddHandler wait.Tick, Sub()
+                                                                           If Not ready() Then Return
+                                                                           wait.Dispose()
+                                                                           click()
+                                                                           f.Close()
+                                                                       End Sub
+                                                 Return True
+                                             End Function)
+    End Function
+
     <Fact>
     Public Sub GIWU_Modificar_AMappingRemoved_SavesTheOthers()
         ConfigureImports()
@@ -463,35 +491,14 @@ Public Class ImportTests
         Next
         Dim id = bal.Save(conf)
         ' Once the list has loaded (on activation), it selects the configuration and modifies it; the edit screen checks the Total row, removes it and saves.
-        Dim run = OptionTests.RunClean("GIWU", Function(f)
-                                                    Dim ready As Func(Of Boolean) = Function() True, click As Action
-                                                    Select Case f.GetType().Name
-                                                        Case "ImportVirtualBookConfigForm"
-                                                            Dim list = Field(Of ListView)(f, "lsvVirtualBooks")
-                                                            ready = Function() Field(Of Boolean)(f, "bEnableEvents") AndAlso list.Items.Count > 0
-                                                            click = Sub()
-                                                                        list.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = id.ToString()).Selected = True
-                                                                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemModificar").PerformClick()
-                                                                    End Sub
-                                                        Case "ImportConfigEditForm"
-                                                            Dim view = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "GridViewFields")
-                                                            view.SelectRow(Enumerable.Range(0, view.DataRowCount).Single(Function(h) view.GetRowCellValue(h, "Destination_Field").ToString() = "Total"))
-                                                            click = Sub()
-                                                                        Field(Of DevExpress.XtraEditors.SimpleButton)(f, "SimpleButtonRemover").PerformClick()
-                                                                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemGuardar").PerformClick()
-                                                                    End Sub
-                                                        Case Else
-                                                            Return False
-                                                    End Select
-                                                    Dim wait As New Timer With {.Interval = 100, .Enabled = True}
-                                                    AddHandler wait.Tick, Sub()
-                                                                              If Not ready() Then Return
-                                                                              wait.Dispose()
-                                                                              click()
-                                                                              f.Close()
-                                                                          End Sub
-                                                    Return True
-                                                End Function)
+        Dim run = ModifyVirtualBook(id, Function(f)
+                                            Dim view = Field(Of DevExpress.XtraGrid.Views.Grid.GridView)(f, "GridViewFields")
+                                            view.SelectRow(Enumerable.Range(0, view.DataRowCount).Single(Function(h) view.GetRowCellValue(h, "Destination_Field").ToString() = "Total"))
+                                            Return Sub()
+                                                       Field(Of DevExpress.XtraEditors.SimpleButton)(f, "SimpleButtonRemover").PerformClick()
+                                                       Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemGuardar").PerformClick()
+                                                   End Sub
+                                        End Function)
         Assert.True(run.Saw("Datos Guardados."), String.Join(" || ", run.Seen))
         Assert.Equal({"UUID", "FechaTimbrado", "FechaFacturacion"}, bal.GetEntityObject(id).Detalle.Select(Function(d) d.Destination_Field).ToArray())
     End Sub
@@ -506,33 +513,10 @@ Public Class ImportTests
             conf.Detalle.Add(New CLS_gConf_ImportVirtualDETInfo With {.Destination_Field = pair.Split(" "c)(0), .Origin_Field = pair.Split(" "c)(1)})
         Next
         Dim id = bal.Save(conf), renamed = conf.Procedure_Name & " bis"
-        Dim run = OptionTests.RunClean("GIWU", Function(f)
-                                                    Dim ready As Func(Of Boolean) = Function() True, click As Action
-                                                    Select Case f.GetType().Name
-                                                        Case "ImportVirtualBookConfigForm"
-                                                            Dim list = Field(Of ListView)(f, "lsvVirtualBooks")
-                                                            ready = Function() Field(Of Boolean)(f, "bEnableEvents") AndAlso list.Items.Count > 0
-                                                            click = Sub()
-                                                                        list.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = id.ToString()).Selected = True
-                                                                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemModificar").PerformClick()
-                                                                    End Sub
-                                                        Case "ImportConfigEditForm"
-                                                            click = Sub()
-                                                                        Field(Of DevExpress.XtraEditors.TextEdit)(f, "TextEditNombre").EditValue = renamed
-                                                                        Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemGuardar").PerformClick()
-                                                                    End Sub
-                                                        Case Else
-                                                            Return False
-                                                    End Select
-                                                    Dim wait As New Timer With {.Interval = 100, .Enabled = True}
-                                                    AddHandler wait.Tick, Sub()
-                                                                              If Not ready() Then Return
-                                                                              wait.Dispose()
-                                                                              click()
-                                                                              f.Close()
-                                                                          End Sub
-                                                    Return True
-                                                End Function)
+        Dim run = ModifyVirtualBook(id, Function(f) Sub()
+                                                         Field(Of DevExpress.XtraEditors.TextEdit)(f, "TextEditNombre").EditValue = renamed
+                                                         Field(Of DevExpress.XtraBars.BarButtonItem)(f, "BarButtonItemGuardar").PerformClick()
+                                                     End Sub)
         Assert.True(run.Saw("Datos Guardados."), String.Join(" || ", run.Seen))
         Dim saved = bal.GetEntityObject(id)
         Assert.Equal(renamed, saved.Procedure_Name)
