@@ -63,7 +63,7 @@ Partial Public Class ComprobanteImportForm
                 If SucursalLookUpEdit.EditValue > 0 Then
                     ' A selected branch decides the project directly, and the Exit Try below skips
                     ' the RFC matching.
-                    If Not ChangeConfig99Connection(SucursalLookUpEdit.EditValue) AndAlso LORVAVEX.PROCNASA.[GLOBAL].CONFIG.ProjectCode <> SucursalLookUpEdit.EditValue Then Throw New Exception(String.Format("No se pudo cambiar al proyecto {0}", SucursalLookUpEdit.EditValue))
+                    If Not SwitchToProject(SucursalLookUpEdit.EditValue) Then Throw New Exception(String.Format("No se pudo cambiar al proyecto {0}", SucursalLookUpEdit.EditValue))
                     Dim BitacoraInfo As CLS_BitacoraInfo = Nothing
                     Dim generalmaestrainfo As New CLS_gMaestraInfo
                     Dim generalmaestraBal As New CLS_gMaestraBAL
@@ -103,7 +103,7 @@ Partial Public Class ComprobanteImportForm
                         For Each _empresa As CLS_gConfigMultiempresa_Info In EmpresasProjectsConfig
                             If _empresa.RFC = rfcreceptor OrElse _empresa.RFC = rfcemisor Then
                                 ' Configuracion de la clase que contiene el proyecto - info
-                                If Not ChangeConfig99Connection(_empresa.IdProject) AndAlso LORVAVEX.PROCNASA.[GLOBAL].CONFIG.ProjectCode <> _empresa.IdProject Then Throw New Exception(String.Format("No se pudo cambiar al proyecto {0}", _empresa.IdProject))
+                                If Not SwitchToProject(_empresa.IdProject) Then Throw New Exception(String.Format("No se pudo cambiar al proyecto {0}", _empresa.IdProject))
                                 Dim BitacoraInfo As CLS_BitacoraInfo = Nothing
                                 Dim generalmaestrainfo As New CLS_gMaestraInfo
                                 Dim generalmaestraBal As New CLS_gMaestraBAL

@@ -117,6 +117,15 @@ Partial Public Class ComprobanteImportForm
         End Try
         Return False
     End Function
+
+    ''' <summary>
+    ''' True when CONFIG holds the project afterwards: the switch succeeded, or it returned False
+    ''' but that project was already the active one. Otherwise CONFIG may still hold the previous
+    ''' project's settings, and nothing may be imported into them.
+    ''' </summary>
+    Private Function SwitchToProject(ProjectId As Integer) As Boolean
+        Return ChangeConfig99Connection(ProjectId) OrElse CONFIG.ProjectCode = ProjectId
+    End Function
     Public Sub LoadProjectsConfig()
         Try
             '::Carga las configuraciones
@@ -182,10 +191,7 @@ Partial Public Class ComprobanteImportForm
                 ' A single selected company scans only the Emitidas folder; Recibidas and
                 ' Recibos are read only in the all-companies branch.
                 If ProjectId > 0 Then
-                    ' If the switch returns False, CONFIG may still hold the previous
-                    ' project's settings, so nothing is imported unless that project is
-                    ' already the active one.
-                    If Not ChangeConfig99Connection(ProjectId) AndAlso CONFIG.ProjectCode <> ProjectId Then
+                    If Not SwitchToProject(ProjectId) Then
                         Throw New Exception(String.Format("No se pudo cambiar al proyecto {0}", ProjectId))
                     End If
                     CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "CAPTIONFORM", .MssgGral = String.Format("{0} - {1}", strRFC, [GLOBAL].CONFIG.ProjectName)})
@@ -223,7 +229,7 @@ Partial Public Class ComprobanteImportForm
                                     ' Must run before the caption and the import so that
                                     ' ImportListFiles writes into this company's database and
                                     ' the caption shows its ProjectName.
-                                    If Not ChangeConfig99Connection(itemEstate.IdProject) AndAlso CONFIG.ProjectCode <> itemEstate.IdProject Then
+                                    If Not SwitchToProject(itemEstate.IdProject) Then
                                         saveLog(String.Format("Proyecto: {0} - No se pudo cambiar la conexión", itemEstate.IdProject), "ERROR")
                                         Continue For
                                     End If
@@ -263,7 +269,7 @@ Partial Public Class ComprobanteImportForm
 
                             For Each itemEstate As CLS_gConfigMultiempresa_Info In EmpresasProjectsConfig
                                 If itemEstate.IdProject > 0 Then
-                                    If Not ChangeConfig99Connection(itemEstate.IdProject) AndAlso CONFIG.ProjectCode <> itemEstate.IdProject Then
+                                    If Not SwitchToProject(itemEstate.IdProject) Then
                                         saveLog(String.Format("Proyecto: {0} - No se pudo cambiar la conexión", itemEstate.IdProject), "ERROR")
                                         Continue For
                                     End If
@@ -297,7 +303,7 @@ Partial Public Class ComprobanteImportForm
 
                             For Each itemEstate As CLS_gConfigMultiempresa_Info In EmpresasProjectsConfig
                                 If itemEstate.IdProject > 0 Then
-                                    If Not ChangeConfig99Connection(itemEstate.IdProject) AndAlso CONFIG.ProjectCode <> itemEstate.IdProject Then
+                                    If Not SwitchToProject(itemEstate.IdProject) Then
                                         saveLog(String.Format("Proyecto: {0} - No se pudo cambiar la conexión", itemEstate.IdProject), "ERROR")
                                         Continue For
                                     End If
