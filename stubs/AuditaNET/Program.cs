@@ -1,5 +1,5 @@
 // Stand-in for the external program AuditaNET.exe (another product, started by the program with Process.Start / Shell):
-// appends the arguments it was started with to AuditaNET.log beside it and exits 0.
+// appends the arguments it was started with (tab-separated) to AuditaNET.log beside it and exits 0.
 using System;
 using System.IO;
 
@@ -9,7 +9,7 @@ static class Program
     {
         var dir = Path.GetDirectoryName(typeof(Program).Assembly.Location);
         File.AppendAllText(Path.Combine(dir, "AuditaNET.log"),
-            DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "\t" + string.Join(" ", args) + Environment.NewLine);
+            DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "\t" + string.Join("\t", args) + Environment.NewLine);
         return 0;
     }
 }

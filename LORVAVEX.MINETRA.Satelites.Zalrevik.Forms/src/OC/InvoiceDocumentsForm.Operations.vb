@@ -131,10 +131,10 @@ Partial Public Class InvoiceDocumentsForm
         ' is not read.
         Using oProceso As New Process
             oProceso.StartInfo.FileName = Path.Combine(Application.StartupPath, "Sinf.exe")
-            ' The arguments are joined with spaces and no quoting, so no value may contain a space.
+            ' The user and password are quoted, as either may hold a space.
             ' The order differs from the parameter list: Contabilizar is sent sixth and SessionId
             ' seventh.
-            oProceso.StartInfo.Arguments = String.Format("{0} {1} CXP#10 {2} {3} {4} {5} {6} {7}", User, Password, UUID, ProjectId, ProjectKey, Contabilizar, SessionId, FolioPoliza)
+            oProceso.StartInfo.Arguments = String.Format("{0} {1} CXP#10 {2} {3} {4} {5} {6} {7}", Classes.CLS_MenuOption.QuoteArgument(User), Classes.CLS_MenuOption.QuoteArgument(Password), UUID, ProjectId, ProjectKey, Contabilizar, SessionId, FolioPoliza)
             oProceso.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             oProceso.Start()
             oProceso.WaitForExit()

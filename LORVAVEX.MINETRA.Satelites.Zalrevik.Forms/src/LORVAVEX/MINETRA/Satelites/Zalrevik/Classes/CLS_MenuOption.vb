@@ -88,7 +88,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
                     Case "GAW"
                         Dim ps As New Process()
                         ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
-                        ps.StartInfo.Arguments = LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login + " " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password + " ANFD 0"
+                        ps.StartInfo.Arguments = QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login) + " " + QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password) + " ANFD 0"
                         ps.StartInfo.WorkingDirectory = Environment.CurrentDirectory
                         ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                         ps.Start()
@@ -423,8 +423,13 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
             End If
         End Sub
 
+        ''' <summary>One command-line argument in quotes, so that a space, quote or backslash in it reaches the program as typed.</summary>
+        Friend Shared Function QuoteArgument(ByVal Value As String) As String
+            Return """" & Text.RegularExpressions.Regex.Replace(Text.RegularExpressions.Regex.Replace(Value, "(\\*)""", "$1$1\"""), "(\\+)$", "$1$1") & """"
+        End Function
+
         Private Sub PerformMenuRestricciones()
-            Dim AppPath As String = Path.Combine(Application.StartupPath, "AuditaNET.exe") + " " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login + " " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password + " xANC220010 "
+            Dim AppPath As String = Path.Combine(Application.StartupPath, "AuditaNET.exe") + " " + QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login) + " " + QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password) + " xANC220010 "
             Shell(AppPath, vbHide, True, -1)
         End Sub
 
@@ -732,7 +737,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
 
             Dim ps As New Process()
             ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
-            ps.StartInfo.Arguments = LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login + " " + LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password + " COMP_IMP_MISATIX 0"
+            ps.StartInfo.Arguments = QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login) + " " + QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password) + " COMP_IMP_MISATIX 0"
             ps.StartInfo.WorkingDirectory = Environment.CurrentDirectory
             ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ps.Start()
@@ -1534,7 +1539,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
         Private Sub PerformVerPDFfactura(ByVal UUID As String, ByVal satellite As Integer)
             Dim ps As New Process()
             ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
-            ps.StartInfo.Arguments = String.Format("{0} {1} VERFACTURA {2} {3}", LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password, UUID, satellite)
+            ps.StartInfo.Arguments = String.Format("{0} {1} VERFACTURA {2} {3}", QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login), QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password), UUID, satellite)
             ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ps.Start()
             ps.WaitForExit()
@@ -1567,7 +1572,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
         Private Sub performExportarXML(ByVal UUID As String)
             Dim ps As New Process()
             ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
-            ps.StartInfo.Arguments = String.Format("{0} {1} EXPORTARXMLPAGOS {2}", LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password, UUID)
+            ps.StartInfo.Arguments = String.Format("{0} {1} EXPORTARXMLPAGOS {2}", QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login), QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password), UUID)
             ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ps.Start()
             ps.WaitForExit()
@@ -1576,7 +1581,7 @@ Namespace Global.LORVAVEX.MINETRA.Satelites.Zalrevik.Classes
         Private Sub performExportarPDF(ByVal UUID As String)
             Dim ps As New Process()
             ps.StartInfo.FileName = Path.Combine(System.Windows.Forms.Application.StartupPath, "AuditaNET.exe")
-            ps.StartInfo.Arguments = String.Format("{0} {1} EXPORTARPDFPAGOS {2}", LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login, LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password, UUID)
+            ps.StartInfo.Arguments = String.Format("{0} {1} EXPORTARPDFPAGOS {2}", QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login), QuoteArgument(LORVAVEX.PROCNASA.GLOBAL.gUsuario.Password), UUID)
             ps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ps.Start()
             ps.WaitForExit()
