@@ -77,6 +77,7 @@ Public Class PayrollTxtExportForm
         Dim oXMLLine As System.IO.StreamWriter
         Dim strUUID As String = String.Empty
         Dim strVersion As String
+        Dim errores As New StringBuilder
 
         ' Opened in append mode with UTF-16 encoding, so running again over the same folder adds
         ' the same lines a second time. The format adds the ".txt" extension: folder "C:\out"
@@ -102,7 +103,7 @@ Public Class PayrollTxtExportForm
                 strPath = currentFile.FullName
 
                 ' Any exception while reading one file ends the work on that file, writes nothing for
-                ' it, and the loop moves on. Errors here never reach the user.
+                ' it, and the loop moves on. The file and its error are listed at the end of the run.
                 Try
                     If CFDIoXMLBAL.IsValid(strPath) Then
                         Dim comprobante33 = New cfdv3_3.Comprobante
@@ -244,6 +245,7 @@ Public Class PayrollTxtExportForm
                         End If
                     End If
                 Catch ex As Exception
+                    errores.AppendLine(String.Format("{0}: {1}", currentFile.Name, ex.Message))
                 End Try
 
                 ' Every file is counted, including files that were skipped, failed, or were not
@@ -268,7 +270,11 @@ Public Class PayrollTxtExportForm
         Finally
             oXMLLine.Close()
         End Try
-        MessageBox.Show("Proceso terminado con exito", "Mensaje")
+        If errores.Length > 0 Then
+            MessageBox.Show("Proceso terminado. Archivos no exportados:" & vbCrLf & errores.ToString(), "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Else
+            MessageBox.Show("Proceso terminado con exito", "Mensaje")
+        End If
     End Sub
 
     ''' <summary>

@@ -70,6 +70,28 @@ Public Class PayrollImportTests
         Assert.Contains("|" & uuid & "|", IO.File.ReadAllText(IO.Path.Combine(output, "BBB010101BBB_nomina.txt")))
     End Sub
 
+    ''' <summary>A receipt whose payment date is no date gets no line, and GBC names it instead of reporting success.</summary>
+    <Fact>
+    Public Sub GBC_NamesTheReceiptItCouldNotWrite()
+        ConfigureImports()
+        Dim uuid = Guid.NewGuid().ToString().ToUpper, output = IO.Path.Combine(Environment.CurrentDirectory, "Txt" & Date.Now.Ticks)
+        Dim file = WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Recibos" & Date.Now.Ticks), uuid, "T" & uuid.Substring(0, 12))
+        IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("FechaPago=""2026-03-15""", "FechaPago=""15/03/2026"""))
+        IO.Directory.CreateDirectory(output)
+        Dim run = RunOption("GBC", Function(f)
+                                       If f.GetType().Name <> "PayrollTxtExportForm" Then Return False
+                                       f.BeginInvoke(New Action(Sub()
+                                                                    Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirEntradaButtonEdit").Text = IO.Path.GetDirectoryName(file)
+                                                                    Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirSalidaButtonEdit").Text = output
+                                                                    Field(Of DevExpress.XtraBars.BarButtonItem)(f, "GenerarBarButtonItem").PerformClick()
+                                                                    f.Close()
+                                                                End Sub))
+                                       Return True
+                                   End Function)
+        Assert.False(run.Saw("con exito"), String.Join(" || ", run.Seen))
+        Assert.True(run.Saw(uuid & ".xml"), String.Join(" || ", run.Seen))
+    End Sub
+
     ''' <summary>With the workers' concepts ticked, GIM imports a receipt whose perception key has a quote, and keeps that key as a concept.</summary>
     <Fact>
     Public Sub GIM_ImportsAReceiptWhosePerceptionKeyHasAQuote()
