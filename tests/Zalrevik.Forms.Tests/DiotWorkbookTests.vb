@@ -143,4 +143,25 @@ Public Class DiotWorkbookTests
         Assert.Equal(1160D, CDec(Assert.Single(row.GetChildRows("FacturasPagos"))("ImpPagado")))
     End Sub
 
+    ''' <summary>GJR2's "pagos" load, twice as a second search would run it, nests each month's payments under their invoices.</summary>
+    <Fact>
+    Public Sub GJR2_ThePagosLoad_RelatesTheInvoicesToTheirPayments()
+        Dim ds As DataSet = Nothing
+        Dim run = RunOption("GJR2", Function(f)
+                                        If f.GetType().Name <> "DiotReportForm" Then Return False
+                                        f.BeginInvoke(New Action(Sub()
+                                                                     Dim callback = Field(Of CLS_BackgroundCallBack)(f, "Callback")
+                                                                     For i = 1 To 2
+                                                                         callback.RunMethod(New Threading.Thread(Sub() f.GetType().GetMethod("LoadData", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {2026, 3, "pagos"})))
+                                                                         WaitFor(callback)
+                                                                     Next
+                                                                     ds = Field(Of DataSet)(f, "ds")
+                                                                     f.Close()
+                                                                 End Sub))
+                                        Return True
+                                    End Function)
+        Assert.False(run.Saw("LoadData"), String.Join(" || ", run.Seen))
+        Assert.Same(ds.Tables(1), ds.Relations("Pagos").ChildTable)
+    End Sub
+
 End Class

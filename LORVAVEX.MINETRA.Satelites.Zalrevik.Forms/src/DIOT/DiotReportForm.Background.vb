@@ -127,6 +127,9 @@ Namespace DIOT
 
                     Me.ds.Tables.Add(dtFacturasDiot)
                     Me.ds.Tables.Add(dtPagosDiot)
+                    ' createConstraints is False, so payments whose UUIDDOCTOREL matches no loaded
+                    ' invoice are still accepted.
+                    rel = New DataRelation("Pagos", dtFacturasDiot.Columns("UUID"), dtPagosDiot.Columns("UUIDDOCTOREL"), False)
                     Me.ds.Relations.Add(rel)
 
                     Callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATE", .TableValue = Me.ds.Tables(0)})
