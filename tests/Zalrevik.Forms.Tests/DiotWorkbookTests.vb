@@ -67,9 +67,8 @@ Public Class DiotWorkbookTests
         Assert.Equal(2000D, CDec(text("H" & row)))
     End Sub
 
-    <Fact>
-    Public Sub GJR_ListsTheMonthsImportDeclarations_WhenNoVoucherApplies()
-        ' An import paid in February 2026 (record 505) with its import VAT (record 510); no voucher of that month.
+    ''' <summary>An import paid in February 2026 (record 505) with its import VAT of 1600 (record 510); no voucher of that month. Returns its supplier's fiscal id.</summary>
+    Private Shared Function ImportDeclaration() As String
         Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "DataStage" & Date.Now.Ticks)
         IO.Directory.CreateDirectory(folder)
         Dim pedimento = CStr(Date.Now.Ticks Mod 10000000), fiscal = "TAX" & pedimento
@@ -83,6 +82,12 @@ Public Class DiotWorkbookTests
         Next
         Call New LORVAVEX.MINETRA.Satelites.Zalrevik.Core.BusinessLayer.DIOT.CLS_DIOT_BAL().ImportFiles(files)
         ConfigureImports()
+        Return fiscal
+    End Function
+
+    <Fact>
+    Public Sub GJR_ListsTheMonthsImportDeclarations_WhenNoVoucherApplies()
+        Dim fiscal = ImportDeclaration()
 
         Dim diot As DataTable = Nothing
         Dim run = OptionTests.RunClean("GJR", Function(f)
@@ -162,6 +167,29 @@ Public Class DiotWorkbookTests
                                     End Function)
         Assert.False(run.Saw("LoadData"), String.Join(" || ", run.Seen))
         Assert.Same(ds.Tables(1), ds.Relations("Pagos").ChildTable)
+    End Sub
+
+    ''' <summary>GJR2's "DIOT" load after its "pagos" load lists the month's import declarations when no voucher applies.</summary>
+    <Fact>
+    Public Sub GJR2_TheDiotLoad_ListsTheMonthsImportDeclarations_WhenNoVoucherApplies()
+        Dim fiscal = ImportDeclaration()
+        Dim diot As DataTable = Nothing
+        Dim run = RunOption("GJR2", Function(f)
+                                        If f.GetType().Name <> "DiotReportForm" Then Return False
+                                        f.BeginInvoke(New Action(Sub()
+                                                                     Dim callback = Field(Of CLS_BackgroundCallBack)(f, "Callback")
+                                                                     For Each accion In {"pagos", "DIOT"}
+                                                                         callback.RunMethod(New Threading.Thread(Sub() f.GetType().GetMethod("LoadData", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {2026, 2, accion})))
+                                                                         WaitFor(callback)
+                                                                     Next
+                                                                     diot = Field(Of DataTable)(f, "dtDiot")
+                                                                     f.Close()
+                                                                 End Sub))
+                                        Return True
+                                    End Function)
+        Assert.True(diot IsNot Nothing, String.Join(" || ", run.Seen))
+        Dim row = Assert.Single(diot.Select(String.Format("IDFISCAL = '{0}'", fiscal)))
+        Assert.Equal(10000D, CDec(row("VALORACTOSBYS16%")))
     End Sub
 
 End Class

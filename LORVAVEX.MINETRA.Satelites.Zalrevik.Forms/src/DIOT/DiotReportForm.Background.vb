@@ -197,33 +197,33 @@ Namespace DIOT
 
                             Me.dtDiot.Rows.Add(Row)
                         Next
-
-                        'COMERCIO EXTERIOR
-                        Dim dtComercioExterior As DataRow() = Me.dsComercioExterior.Tables(0).Select("Aplica = True")
-                        ' Foreign trade rows are added only inside this branch, so they are left
-                        ' out when no domestic invoice applies.
-                        If dtComercioExterior IsNot Nothing AndAlso dtComercioExterior.Length > 0 Then
-                            For Each ItemComercioExterior As DataRow In dtComercioExterior
-                                Dim pais As String = DIOT_BAL.GetCountryCode(CStr(ItemComercioExterior("PaisFacturacion")))
-
-                                Dim Row As DataRow = Me.dtDiot.NewRow
-                                Row("TIPOTERCERO") = "04"
-                                Row("TIPOOPERACION") = "85"
-                                Row("IDFISCAL") = ItemComercioExterior("IndentFiscalProveedor")
-                                Row("NOMBREEXTRANJERO") = ItemComercioExterior("ProveedorMercancia")
-                                Row("PAISRESIDENCIA") = pais
-                                Row("NACIONALIDAD") = pais
-                                ' The taxable base is derived from the 16% import VAT, for example
-                                ' 1,600 / 0.16 = 10,000.
-                                Row("VALORACTOSBYS16%") = Convert.ToDecimal(ItemComercioExterior("IvaImportacion")) / 0.16
-
-                                Me.dtDiot.Rows.Add(Row)
-                            Next
-                        End If
                     Else
                         ' With no applicable invoices, the user gets this message and dtDiot is
                         ' still published by UPDATEDIOT below.
                         Callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "FINISHED", .MssgGral = "No se encontrarón Facturas validas para generar el reporte"})
+                    End If
+
+                    'COMERCIO EXTERIOR
+                    Dim dtComercioExterior As DataRow() = Me.dsComercioExterior.Tables(0).Select("Aplica = True")
+                    ' Foreign trade rows are added whether or not applicable invoices were
+                    ' found.
+                    If dtComercioExterior IsNot Nothing AndAlso dtComercioExterior.Length > 0 Then
+                        For Each ItemComercioExterior As DataRow In dtComercioExterior
+                            Dim pais As String = DIOT_BAL.GetCountryCode(CStr(ItemComercioExterior("PaisFacturacion")))
+
+                            Dim Row As DataRow = Me.dtDiot.NewRow
+                            Row("TIPOTERCERO") = "04"
+                            Row("TIPOOPERACION") = "85"
+                            Row("IDFISCAL") = ItemComercioExterior("IndentFiscalProveedor")
+                            Row("NOMBREEXTRANJERO") = ItemComercioExterior("ProveedorMercancia")
+                            Row("PAISRESIDENCIA") = pais
+                            Row("NACIONALIDAD") = pais
+                            ' The taxable base is derived from the 16% import VAT, for example
+                            ' 1,600 / 0.16 = 10,000.
+                            Row("VALORACTOSBYS16%") = Convert.ToDecimal(ItemComercioExterior("IvaImportacion")) / 0.16
+
+                            Me.dtDiot.Rows.Add(Row)
+                        Next
                     End If
                     Callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "UPDATEDIOT", .TableValue = Me.dtDiot})
 
