@@ -128,6 +128,8 @@ Partial Public Class ComprobanteImportForm
                         BitacoraDetails.Status = "ERROR"
                         BitacoraDetails.FechaCreacion = Date.Parse(Files.CreationTime)
                     End If
+                    ListDeatilsToSend.Add(BitacoraDetails)
+                    ContError += 1
                 Finally
                     filesSincePause += 1
                     Me.CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "FOCUSROW", .IntValue = i})
