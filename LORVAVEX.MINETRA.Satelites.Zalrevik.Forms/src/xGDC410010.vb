@@ -375,13 +375,13 @@ Public Class xGDC410010
                 Dim BitacoraInfo As CLS_BitacoraInfo = Nothing
                 Dim resdt As DataTable = ImportDocument(TypeView, Res, Row2Import, BitacoraInfo)
 
-                ' resdt is the accumulated grid table, so Rows.Count is above zero whenever an
-                ' earlier row was added, not only when this row produced one.
-                If Not resdt Is Nothing AndAlso resdt.Rows.Count > 0 Then
-                    ' ImportDocument returns the whole grid table. So cont picks this source row's
-                    ' grid row only while every earlier source row added exactly one grid row.
-                    ' cont keeps counting across both views because it is reset only when the
-                    ' import button is pressed.
+                ' resdt is the accumulated grid table, and cont is the grid's row count before
+                ' this source row, so a row past cont is one this source row added.
+                If Not resdt Is Nothing AndAlso resdt.Rows.Count > cont Then
+                    ' ImportDocument returns the whole grid table. cont picks this source row's
+                    ' first grid row, however many rows earlier source rows added. cont keeps
+                    ' counting across both views because the table is new only when the import
+                    ' button is pressed.
                     ImportComprobante(resdt.Rows(cont), Conter, BitacoraInfo)
                 Else
                     ' The incomplete-data warning is shown once per view, not once per row.
@@ -391,7 +391,7 @@ Public Class xGDC410010
                         primeravuelta = False
                     End If
                 End If
-                cont += 1
+                cont = m_DataSource.Rows.Count
                 ' Conter starts at 1 and row handles at 0, so this focuses the row just appended.
                 ValidateFiles1GridView.FocusedRowHandle = Conter - 1
                 contCompr += 1
