@@ -144,4 +144,24 @@ Public Class UpdateRulesTests
         Directory.Delete(Root, True)
     End Sub
 
+    <Fact>
+    Public Sub ADownloadThatFailsMidway_IsNotInstalled_AndItsPartialFileIsDropped()
+        Dim Root = PrepareUpdate(Sub(z)
+                                     Dim Data(65535) As Byte
+                                     Call New Random(1).NextBytes(Data)
+                                     Using zip As New ZipFile()
+                                         zip.AddEntry("Demo.exe", Data)
+                                         zip.Save(z)
+                                     End Using
+                                     Dim Bytes = File.ReadAllBytes(z)
+                                     File.WriteAllBytes(z, Bytes.Take(Bytes.Length \ 2).ToArray())
+                                 End Sub)
+        Using Wizard As New xCNC280010 With {.SatelliteName = "Demo", .SatelliteVersion = "1.1.0.0", .Result = True}
+            Wizard.Downloaded(Nothing, New ComponentModel.AsyncCompletedEventArgs(New Net.WebException("The connection was closed."), False, Nothing))
+        End Using
+        Assert.Equal("old", File.ReadAllText(Path.Combine(CLS_Process.PathFiles.MainPath, "Demo.exe")))
+        Assert.False(File.Exists(CLS_Process.PathFiles.DownloadFullFileName))
+        Directory.Delete(Root, True)
+    End Sub
+
 End Class

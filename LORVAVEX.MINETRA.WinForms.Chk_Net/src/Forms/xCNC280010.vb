@@ -90,7 +90,7 @@ Public Class xCNC280010
         ProcessClass.SetProgressToStep(CLS_Process.StepType.DownloadSatellite, 100)
         ProcessClass.SetMessageToStep(CLS_Process.StepType.DownloadSatellite, "Descarga Finalizada")
         ProcessGridView.SetRowCellValue(1, ProcesoGridColumn, 100)
-        If IO.File.Exists(CLS_Process.PathFiles.DownloadFullFileName) Then
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso IO.File.Exists(CLS_Process.PathFiles.DownloadFullFileName) Then
             'Verificar que el archivo este bien formado
             Dim objInfo As New IO.FileInfo(CLS_Process.PathFiles.DownloadFullFileName)
             If objInfo.Length > 0 Then
