@@ -148,9 +148,9 @@ Public Class CLS_gControlOrdenCompra_Info
             End Get
         End Property
 
-        Public Overridable ReadOnly Property Estatus As Integer
+        Public Overridable ReadOnly Property Estatus As String
             Get
-                Return CInt("Estatus")
+                Return "Estatus"
             End Get
         End Property
 
