@@ -154,9 +154,9 @@ Public Class CLS_gControlOrdenCompra_Info
             End Get
         End Property
 
-        Public Overridable ReadOnly Property Contrato As Integer
+        Public Overridable ReadOnly Property Contrato As String
             Get
-                Return CInt("Contrato")
+                Return "Contrato"
             End Get
         End Property
 
