@@ -160,9 +160,9 @@ Public Class CLS_gControlOrdenCompra_Info
             End Get
         End Property
 
-        Public Overridable ReadOnly Property CxpFolioPoliza As Integer
+        Public Overridable ReadOnly Property CxpFolioPoliza As String
             Get
-                Return CInt("CxpFolioPoliza")
+                Return "CxpFolioPoliza"
             End Get
         End Property
 
