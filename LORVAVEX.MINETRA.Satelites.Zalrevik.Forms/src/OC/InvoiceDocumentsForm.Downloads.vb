@@ -351,11 +351,11 @@ Namespace OC
                                     myRpt = nominaReport
                                 Else
                                     myRpt = comprobanteReport
-                                    ' The report is filtered to one invoice by passing its gMaestra ID
-                                    ' as text.
-                                    myRpt.SetParameterValue("@gMaestraIds", maestraInfo.ID.ToString())
-                                    myRpt.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, fileOutput)
                                 End If
+                                ' The report is filtered to one invoice by passing its gMaestra ID
+                                ' as text.
+                                myRpt.SetParameterValue("@gMaestraIds", maestraInfo.ID.ToString())
+                                myRpt.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, fileOutput)
                             Finally
                                 ' The QR record inserted above is removed once the report branch has
                                 ' run, also when the export throws.
