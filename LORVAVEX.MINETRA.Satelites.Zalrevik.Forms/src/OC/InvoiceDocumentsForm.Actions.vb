@@ -170,6 +170,7 @@ Namespace OC
                 ' Only posted invoices have a voucher to show.
                 If EstatusBusqueda <> CLS_gControlOrdenCompra_Info.EstatusFactura.Registrada Then
                     MessageBox.Show($"Los comprobantes con estatus: [{EstatusBusqueda}] no tienen poliza.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED"})
                     Return
                 End If
 
