@@ -157,9 +157,10 @@ Public Class GroupCreationForm
                 Dim compañiaDAL = New CLS_GruposComprobantesBAL
                 Dim GruposComprobante As List(Of CLS_GruposComprobantesInfo) = compañiaDAL.GetEntityObjectByGroupId(NombreTextEdit.EditValue)
 
-                If Not GruposComprobante Is Nothing Then
+                If Not GruposComprobante Is Nothing AndAlso Me.m_gMaestraList.Count > 0 Then
                     ' Only the first stored entry and the first invoice are compared. The group's
-                    ' period comes from what it already holds.
+                    ' period comes from what it already holds. With every invoice deleted from the
+                    ' grid there is nothing to compare.
                     If GruposComprobante(0).Año <> Me.m_gMaestraList(0).Año OrElse GruposComprobante(0).Mes <> Me.m_gMaestraList(0).Mes Then
                         Throw New Exception("Este grupo solo acepta comprobantes del mes " & GruposComprobante(0).Mes & " y año " & GruposComprobante(0).Año & "")
                     End If

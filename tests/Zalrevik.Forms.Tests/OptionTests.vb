@@ -149,6 +149,38 @@ Public Class OptionTests
         Assert.Equal(1, run.Seen.Where(Function(s) s.StartsWith("ReportGridForm|")).Count())
     End Sub
 
+    ''' <summary>GAD's group screen saves a group whose invoices were all deleted from its grid: they leave the group.</summary>
+    <Fact>
+    Public Sub GAD_GroupScreen_SavesAGroupWithEveryInvoiceDeleted()
+        Dim u = Guid.NewGuid().ToString().ToUpper
+        Dim invoice As New CLS_gMaestraInfo With {.uuid = u, .Origen = "Proveedores", .TipoComprobante = "ingreso", .Año = 2031, .Mes = "Marzo", .Total = 1160,
+            .RFCEmisor = "AAA010101AAA", .RFCReceptor = "BBB010101BBB", .FechaFacturacion = New Date(2031, 3, 15), .FechaTimbrado = New Date(2031, 3, 15)}
+        Call New CLS_gMaestraBAL().Save(invoice)
+        Dim groupId = LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.Functions.InsertinBook("gGruposNombre",
+            New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+                New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Nombre", "Grupo " & u.Substring(0, 8))}, Nothing, LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+        Call New CLS_GruposNombresBAL().GrabaMesAnioGrupo(groupId, 3, 2031)
+        Dim grouped As New CLS_GruposComprobantesBAL
+        grouped.Save(New CLS_GruposComprobantesInfo With {.GruposNombreId = groupId, .gMaestraId = invoice.ID, .UUID = u, .Mes = "Marzo", .Año = 2031, .RFC = invoice.RFCEmisor, .Monto = invoice.Total})
+        Dim watcher As New DialogWatcher(Function(f)
+                                             If TypeOf f IsNot LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.GroupCreationForm Then Return False
+                                             Field(Of DevExpress.XtraEditors.LookUpEdit)(f, "NombreTextEdit").EditValue = groupId
+                                             f.BeginInvoke(New Action(Sub()
+                                                                          Dim delete = Field(Of DevExpress.XtraEditors.Repository.RepositoryItemButtonEdit)(f, "DeleteRepositoryItemButtonEdit")
+                                                                          CType(delete.CreateEditor(), DevExpress.XtraEditors.ButtonEdit).PerformClick(delete.Buttons(0))
+                                                                          Field(Of DevExpress.XtraBars.BarButtonItem)(f, "SaveBarButtonItem").PerformClick()
+                                                                      End Sub))
+                                             Return True
+                                         End Function)
+        Using watcher
+            Using f As New LORVAVEX.MINETRA.Satelites.Zalrevik.Forms.GroupCreationForm With {.gMaestraList = New List(Of CLS_gMaestraInfo) From {invoice}, .MesProceso = 3, .AnioProceso = 2031}
+                f.ShowDialog()
+            End Using
+        End Using
+        Assert.True(watcher.Saw("Grupo grabado correctamente."), String.Join(" || ", watcher.Seen))
+        Assert.Null(grouped.GetEntityObjectByGroupId(groupId))
+    End Sub
+
     <Fact>
     Public Sub GAZ_ExportsTheList_ToAnXlsxNamedInCapitals()
         Dim file = IO.Path.Combine(Environment.CurrentDirectory, "Parametros" & Date.Now.Ticks & ".XLSX")
