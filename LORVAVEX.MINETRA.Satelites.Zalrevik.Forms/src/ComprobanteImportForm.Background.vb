@@ -53,6 +53,7 @@ Partial Public Class ComprobanteImportForm
 
             For Each Files In ListFiles
                 Dim BitacoraDetails As New CLS_BitacoraMultiempresa_Info.detailsInfo
+                uuid = String.Empty
                 Try
 
                     ' filesSincePause also counts failed files because it is incremented in Finally. The

@@ -210,7 +210,7 @@ Public Class ImportTests
         Next
     End Sub
 
-    ''' <summary>A broken file in GIM's folder is a detail line of the run's multi-company log, with status ERROR, and counts as an error.</summary>
+    ''' <summary>A broken file in GIM's folder is a detail line of the run's multi-company log, with status ERROR and no other file's UUID, and counts as an error.</summary>
     <Fact>
     Public Sub GIM_LogsABrokenFile_AsAnErrorOfTheRun()
         Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "Roto" & Date.Now.Ticks)
@@ -219,9 +219,10 @@ Public Class ImportTests
         IO.File.WriteAllText(broken, "<cfdi:Comprobante esto no es xml")
         ConfigureImports(folder)
         OptionTests.RunClean("GIM", Function(f) f.GetType().Name = "ComprobanteImportForm", {"True"})
-        Dim line = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable("SELECT NUM_DOC, Status FROM " & New LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer.CLS_MAESTRA().GetDetailTableName("gBitacoraMultiempresa") &
+        Dim line = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable("SELECT NUM_DOC, Status, UUID FROM " & New LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer.CLS_MAESTRA().GetDetailTableName("gBitacoraMultiempresa") &
             " WHERE Archivo = @f", LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString, New SqlClient.SqlParameter("@f", broken)).Rows.Cast(Of DataRow).Single()
         Assert.Equal("ERROR", line("Status").ToString())
+        Assert.Equal("", line("UUID").ToString())
         Assert.Equal(1, CInt(New CLS_BookDataset("gBitacoraMultiempresa", "NUM_DOC = " & CInt(line("NUM_DOC"))).HeaderTable.Rows(0)("NumError")))
     End Sub
 
