@@ -148,23 +148,28 @@ Public Class DiotWorkbookTests
         Assert.Equal(1160D, CDec(Assert.Single(row.GetChildRows("FacturasPagos"))("ImpPagado")))
     End Sub
 
+    ''' <summary>Opens GJR2 and runs its LoadData on the form's worker for each action in turn, over a month of 2026; Read then reads the form before it closes.</summary>
+    Private Shared Function LoadData(ByVal Month As Integer, ByVal Actions As String(), ByVal Read As Action(Of Form)) As DialogWatcher
+        Return RunOption("GJR2", Function(f)
+                                     If f.GetType().Name <> "DiotReportForm" Then Return False
+                                     f.BeginInvoke(New Action(Sub()
+                                                                  Dim callback = Field(Of CLS_BackgroundCallBack)(f, "Callback")
+                                                                  For Each accion In Actions
+                                                                      callback.RunMethod(New Threading.Thread(Sub() f.GetType().GetMethod("LoadData", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {2026, Month, accion})))
+                                                                      WaitFor(callback)
+                                                                  Next
+                                                                  Read(f)
+                                                                  f.Close()
+                                                              End Sub))
+                                     Return True
+                                 End Function)
+    End Function
+
     ''' <summary>GJR2's "pagos" load, twice as a second search would run it, nests each month's payments under their invoices.</summary>
     <Fact>
     Public Sub GJR2_ThePagosLoad_RelatesTheInvoicesToTheirPayments()
         Dim ds As DataSet = Nothing
-        Dim run = RunOption("GJR2", Function(f)
-                                        If f.GetType().Name <> "DiotReportForm" Then Return False
-                                        f.BeginInvoke(New Action(Sub()
-                                                                     Dim callback = Field(Of CLS_BackgroundCallBack)(f, "Callback")
-                                                                     For i = 1 To 2
-                                                                         callback.RunMethod(New Threading.Thread(Sub() f.GetType().GetMethod("LoadData", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {2026, 3, "pagos"})))
-                                                                         WaitFor(callback)
-                                                                     Next
-                                                                     ds = Field(Of DataSet)(f, "ds")
-                                                                     f.Close()
-                                                                 End Sub))
-                                        Return True
-                                    End Function)
+        Dim run = LoadData(3, {"pagos", "pagos"}, Sub(f) ds = Field(Of DataSet)(f, "ds"))
         Assert.False(run.Saw("LoadData"), String.Join(" || ", run.Seen))
         Assert.Same(ds.Tables(1), ds.Relations("Pagos").ChildTable)
     End Sub
@@ -174,19 +179,7 @@ Public Class DiotWorkbookTests
     Public Sub GJR2_TheDiotLoad_ListsTheMonthsImportDeclarations_WhenNoVoucherApplies()
         Dim fiscal = ImportDeclaration()
         Dim diot As DataTable = Nothing
-        Dim run = RunOption("GJR2", Function(f)
-                                        If f.GetType().Name <> "DiotReportForm" Then Return False
-                                        f.BeginInvoke(New Action(Sub()
-                                                                     Dim callback = Field(Of CLS_BackgroundCallBack)(f, "Callback")
-                                                                     For Each accion In {"pagos", "DIOT"}
-                                                                         callback.RunMethod(New Threading.Thread(Sub() f.GetType().GetMethod("LoadData", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {2026, 2, accion})))
-                                                                         WaitFor(callback)
-                                                                     Next
-                                                                     diot = Field(Of DataTable)(f, "dtDiot")
-                                                                     f.Close()
-                                                                 End Sub))
-                                        Return True
-                                    End Function)
+        Dim run = LoadData(2, {"pagos", "DIOT"}, Sub(f) diot = Field(Of DataTable)(f, "dtDiot"))
         Assert.True(diot IsNot Nothing, String.Join(" || ", run.Seen))
         Dim row = Assert.Single(diot.Select(String.Format("IDFISCAL = '{0}'", fiscal)))
         Assert.Equal(10000D, CDec(row("VALORACTOSBYS16%")))

@@ -50,6 +50,20 @@ Public Class PayrollImportTests
         Assert.All(recibos, Sub(r) Assert.Equal(New CLS_gComprobanteBAL().GetEntityObject(maestra.ID).Id, CInt(r("ComprobanteId"))))
     End Sub
 
+    ''' <summary>GBC's screen, answered: the input and output folders typed in, Generar clicked, the screen closed.</summary>
+    Private Shared Function ExportTxt(ByVal Input As String, ByVal Output As String) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If f.GetType().Name <> "PayrollTxtExportForm" Then Return False
+                   f.BeginInvoke(New Action(Sub()
+                                                Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirEntradaButtonEdit").Text = Input
+                                                Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirSalidaButtonEdit").Text = Output
+                                                Field(Of DevExpress.XtraBars.BarButtonItem)(f, "GenerarBarButtonItem").PerformClick()
+                                                f.Close()
+                                            End Sub))
+                   Return True
+               End Function
+    End Function
+
     ''' <summary>GBC writes a line for the receipt, with its UUID, into the company's file named RFC_nomina.txt in the output folder.</summary>
     <Fact>
     Public Sub GBC_WritesTheReceiptsLine_IntoTheCompanysNominaTxt()
@@ -57,16 +71,7 @@ Public Class PayrollImportTests
         Dim uuid = Guid.NewGuid().ToString().ToUpper, output = IO.Path.Combine(Environment.CurrentDirectory, "Txt" & Date.Now.Ticks)
         Dim input = IO.Path.GetDirectoryName(WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Recibos" & Date.Now.Ticks), uuid, "T" & uuid.Substring(0, 12)))
         IO.Directory.CreateDirectory(output)
-        OptionTests.RunClean("GBC", Function(f)
-                                        If f.GetType().Name <> "PayrollTxtExportForm" Then Return False
-                                        f.BeginInvoke(New Action(Sub()
-                                                                     Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirEntradaButtonEdit").Text = input
-                                                                     Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirSalidaButtonEdit").Text = output
-                                                                     Field(Of DevExpress.XtraBars.BarButtonItem)(f, "GenerarBarButtonItem").PerformClick()
-                                                                     f.Close()
-                                                                 End Sub))
-                                        Return True
-                                    End Function)
+        OptionTests.RunClean("GBC", ExportTxt(input, output))
         Assert.Contains("|" & uuid & "|", IO.File.ReadAllText(IO.Path.Combine(output, "BBB010101BBB_nomina.txt")))
     End Sub
 
@@ -78,16 +83,7 @@ Public Class PayrollImportTests
         Dim file = WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Recibos" & Date.Now.Ticks), uuid, "T" & uuid.Substring(0, 12))
         IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("FechaPago=""2026-03-15""", "FechaPago=""15/03/2026"""))
         IO.Directory.CreateDirectory(output)
-        Dim run = RunOption("GBC", Function(f)
-                                       If f.GetType().Name <> "PayrollTxtExportForm" Then Return False
-                                       f.BeginInvoke(New Action(Sub()
-                                                                    Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirEntradaButtonEdit").Text = IO.Path.GetDirectoryName(file)
-                                                                    Field(Of DevExpress.XtraEditors.ButtonEdit)(f, "DirSalidaButtonEdit").Text = output
-                                                                    Field(Of DevExpress.XtraBars.BarButtonItem)(f, "GenerarBarButtonItem").PerformClick()
-                                                                    f.Close()
-                                                                End Sub))
-                                       Return True
-                                   End Function)
+        Dim run = RunOption("GBC", ExportTxt(IO.Path.GetDirectoryName(file), output))
         Assert.False(run.Saw("con exito"), String.Join(" || ", run.Seen))
         Assert.True(run.Saw(uuid & ".xml"), String.Join(" || ", run.Seen))
     End Sub
