@@ -411,7 +411,8 @@ Partial Public Class XmlImportForm
                 FirstDate = LastDate.AddDays(1)
 
                 ' The stored start date only moves, and the file is only rewritten, when the
-                ' package reports it was processed.
+                ' package reports it was processed. A package that was not ends the run, so
+                ' the next run resumes at it.
                 If DateIsProcessed Then
 
                     If DownloadConfigInfo.ProcessedDatesList Is Nothing Then
@@ -426,6 +427,8 @@ Partial Public Class XmlImportForm
 
                     PackageProcessedDateInfo.StartDate = FirstDate
                     SaveConfig(DownloadConfigInfo)
+                Else
+                    Exit For
                 End If
 
             Next
