@@ -269,9 +269,9 @@ Partial Public Class XmlImportForm
                 Try
                     Dim byteArray As Byte() = System.Text.Encoding.Default.GetBytes(DTR("Xml").ToString())
                     Dim result As String = Encoding.UTF8.GetString(byteArray)
-                    ' Each file is named by the write time to the millisecond. No row field is
-                    ' part of the name.
-                    PROCNASA.BusinessLayer.CLS_Xml.WriteXMLString(Path.Combine(pMeta, $"{Now.ToString("yyyyMMddHHmmssfff")}.xml"), result)
+                    ' Each file is named by the write time to the millisecond and the row's
+                    ' position, so rows written within one clock tick keep their own files.
+                    PROCNASA.BusinessLayer.CLS_Xml.WriteXMLString(Path.Combine(pMeta, $"{Now.ToString("yyyyMMddHHmmssfff")}_{progress}.xml"), result)
                 Catch
                     ' A failed write only counts as an error. The remaining rows are still
                     ' processed.
