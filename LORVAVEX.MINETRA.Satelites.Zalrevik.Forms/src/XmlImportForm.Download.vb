@@ -267,7 +267,7 @@ Partial Public Class XmlImportForm
                 End Try
 
                 Try
-                    Dim byteArray As Byte() = System.Text.Encoding.Default.GetBytes(DTR("Xml").ToString())
+                    Dim byteArray As Byte() = System.Text.Encoding.UTF8.GetBytes(DTR("Xml").ToString())
                     Dim result As String = Encoding.UTF8.GetString(byteArray)
                     ' Each file is named by the write time to the millisecond and the row's
                     ' position, so rows written within one clock tick keep their own files.
