@@ -173,7 +173,7 @@ Partial Public Class BulkXmlImportForm
                             Loop
                             ' ResultGetArchivos holds the UUIDs that the database already has.
                             ' It is filled once per batch, before any row of the batch is
-                            ' built.
+                            ' built, and each file built in the batch adds its UUID.
                             ResultGetArchivos = gMaestraDAL.GetListaUUIDG(CollectionUUIDString)
                             Dim CollecetionUUIDDuplicados As String = String.Empty
 
@@ -249,9 +249,8 @@ Partial Public Class BulkXmlImportForm
 
                                     newPath = CStr(rFile.Item("File"))
 
-                                    ' Files that repeat a UUID inside the same batch are not
-                                    ' in ResultGetArchivos yet, because the lookup ran before
-                                    ' the batch was built.
+                                    ' A file that repeats the UUID of a file built earlier in
+                                    ' the batch finds it here too.
                                     If ResultGetArchivos.Select(String.Format("UUID='{0}'", rZalrevikValidation.Item("UUID"))).Count > 0 Then
                                         ' The per-file Catch overwrites this text with the
                                         ' thrown message, so the log shows "El comprobante ya
@@ -687,6 +686,7 @@ Partial Public Class BulkXmlImportForm
                                         ' later batch as well, because the list is never
                                         ' cleared.
                                         CollectionUUID.Add(NewUUID)
+                                        ResultGetArchivos.Rows.Add(NewUUID)
 
                                         Dim fbal = New CLS_AdditionalComponentsBAL
                                         ' Catalog errors from this call are ignored, so they

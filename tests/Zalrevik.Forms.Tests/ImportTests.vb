@@ -570,14 +570,17 @@ Public Class ImportTests
         Assert.All(log, Sub(r) Assert.False(String.IsNullOrWhiteSpace(r("Message").ToString())))
     End Sub
 
-    ''' <summary>A voucher of another company in GBD's folder is listed with its error and logged, and the vouchers after it are imported.</summary>
+    ''' <summary>
+    ''' A voucher of another company in GBD's folder is listed with its error and logged, and the vouchers after it are imported;
+    ''' a copy of one of them in the same folder is refused as already there.
+    ''' </summary>
     <Fact>
     Public Sub GBD_BulkImport_AVoucherOfAnotherCompany_IsLogged_AndTheOthersImported()
         Dim folder = IO.Path.Combine(Environment.CurrentDirectory, "BulkAjenos" & Date.Now.Ticks)
         Dim foreign = Guid.NewGuid().ToString().ToUpper, good = Guid.NewGuid().ToString().ToUpper
         Dim file = WriteCfdi(folder, foreign, "21")
         IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("BBB010101BBB", "CCC010101CCC"))
-        WriteCfdi(folder, good, "22")
+        IO.File.Copy(WriteCfdi(folder, good, "22"), IO.Path.Combine(folder, "copia.xml"))
         ConfigureImports(folder)
         Dim grid As DataTable = Nothing
         OptionTests.RunClean("GBD", Function(f)
@@ -592,6 +595,8 @@ Public Class ImportTests
         Assert.True(New CLS_gMaestraBAL().ExistComprobante(good))
         Assert.NotEqual("Importado ok", grid.Select("FileName = '" & foreign & ".xml'").Single()("ResultMessage").ToString())
         Assert.NotEmpty(New CLS_BookDataset("gBitacora", "FileName = '" & foreign & ".xml'").HeaderTable.Rows)
+        Assert.Single(New CLS_BookDataset("gMaestra", "uuid = '" & good & "'").HeaderTable.Rows)
+        Assert.Single(grid.Select("ResultMessage = 'Importado ok'"))
     End Sub
 
 End Class
