@@ -176,6 +176,7 @@ Partial Public Class BulkXmlImportForm
                             ' built, and each file built in the batch adds its UUID.
                             ResultGetArchivos = gMaestraDAL.GetListaUUIDG(CollectionUUIDString)
                             Dim CollecetionUUIDDuplicados As String = String.Empty
+                            Dim BatchImported As New List(Of DataRow)
 
                             ' A new DataAccess is made for each batch and all its Ids start at
                             ' 0. Later code uses the Ids as row positions (Rows(Id - 1)),
@@ -716,6 +717,7 @@ Partial Public Class BulkXmlImportForm
                                         rowBitacora.Item("IdgMaestra") = DataAccess.IdMaestra - 1
                                     End If
                                     If String.IsNullOrEmpty(ErrorMessage) Then rZalrevikValidation.Item("ResultMessage") = "Importado ok"
+                                    If String.IsNullOrEmpty(ErrorMessage) Then BatchImported.Add(rZalrevikValidation)
                                     ' NewBitacora is shared by all files. Each field set below
                                     ' replaces the previous file's value, and fields not set
                                     ' here keep what earlier calls left.
@@ -768,8 +770,15 @@ Partial Public Class BulkXmlImportForm
                             Next
 
                             ' InsertBooksG runs once per batch, for all the books filled by
-                            ' that batch's files.
+                            ' that batch's files. When it fails nothing of the batch is written,
+                            ' so each file of the batch logged as imported gets its error.
                             Dim strbit As String = If(CollectionUUID.Count > 0, DataAccess.InsertBooksG(), String.Empty)
+                            If Not String.IsNullOrEmpty(strbit) Then
+                                For Each rImported As DataRow In BatchImported
+                                    rImported.Item("ResultMessage") = strbit
+                                    CLS_BitacoraBAL.PushBitacora("Importación", rImported.Item("FileName"), rImported.Item("FullFileName"), 0, strbit, rImported.Item("Origen"), rImported.Item("XML"))
+                                Next
+                            End If
 
                             ' The status check runs only when InsertBooksG returned an empty
                             ' string and the check box is ticked.
