@@ -325,8 +325,9 @@ Public Class xGDC450011
                                         If Not ListFiles.Exists(Function(Values) Values = FullFileName) Then
                                             ListFiles.Add(FullFileName)
                                             ' The queued value is the row's Cancelado column,
-                                            ' paired with the written XML file.
-                                            ListXMLFilesImport.Add(New IO.FileInfo(FullFileName), row.Item(CanceladoFieldName.BindingFieldName))
+                                            ' paired with the written XML file; empty when that
+                                            ' column is not bound or is NULL.
+                                            ListXMLFilesImport.Add(New IO.FileInfo(FullFileName), If(TableData.Columns.Contains(CanceladoFieldName.BindingFieldName), row.Item(CanceladoFieldName.BindingFieldName).ToString, String.Empty))
 
                                         End If
                                     Else
@@ -476,7 +477,7 @@ Public Class xGDC450011
                                     If IO.File.Exists(FullFileName) Then
                                         If Not ListFiles.Exists(Function(Values) Values = FullFileName) Then
                                             ListFiles.Add(FullFileName)
-                                            ListXMLFilesImport.Add(New IO.FileInfo(FullFileName), row.Item(CanceladoFieldName.BindingFieldName))
+                                            ListXMLFilesImport.Add(New IO.FileInfo(FullFileName), If(TableData.Columns.Contains(CanceladoFieldName.BindingFieldName), row.Item(CanceladoFieldName.BindingFieldName).ToString, String.Empty))
 
                                         End If
                                     Else

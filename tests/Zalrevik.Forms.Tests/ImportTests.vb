@@ -282,8 +282,8 @@ Public Class ImportTests
         Next
     End Sub
 
-    ''' <summary>Puts the files (name, XML) in a new outside table, set up as option GKA saves it, runs GJZ's Importar, then the screen's log (Bitacora de Importación); gives back the grid and the log.</summary>
-    Private Shared Function ImportThroughGJZ(ByVal Files As Tuple(Of String, String)()) As Tuple(Of DataTable, DataTable)
+    ''' <summary>Puts the files (name, XML) in a new outside table, set up as option GKA saves it (Cancelado bound to that column, or left empty), runs GJZ's Importar, then the screen's log (Bitacora de Importación); gives back the grid and the log.</summary>
+    Private Shared Function ImportThroughGJZ(ByVal Files As Tuple(Of String, String)(), Optional ByVal Cancelado As String = "Cancelado") As Tuple(Of DataTable, DataTable)
         ConfigureImports()
         Dim table = "Externos" & Date.Now.Ticks
         Using cn As New SqlClient.SqlConnection(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
@@ -301,7 +301,7 @@ Public Class ImportTests
         settings.ServerConfig.Add(New CLS_ExternalTable_InfoServerConfig With {.Server = sql.DataSource, .UserName = sql.UserID, .Password = sql.Password, .DataBaseName = sql.InitialCatalog, .TableName = table})
         settings.BindingFields.Add(New CLS_ExternalTable_InfoBindingFields)
         For Each name In {"RFC", "XML", "XMLName", "PDF", "PDFName", "Fecha", "Procesado", "Cancelado"}
-            settings.BindingFields(0).Field.Add(New CLS_ExternalTable_InfoBindingFieldsField With {.FieldName = name, .BindingFieldName = If(name.StartsWith("PDF"), "", name)})
+            settings.BindingFields(0).Field.Add(New CLS_ExternalTable_InfoBindingFieldsField With {.FieldName = name, .BindingFieldName = If(name.StartsWith("PDF"), "", If(name = "Cancelado", Cancelado, name))})
         Next
         settings.SaveToFile("ExternalServerConfig2.xml")
 
@@ -387,11 +387,11 @@ Public Class ImportTests
         Assert.Equal("OK", grid.Select("FileName = '" & a & ".xml'").Single()("ResultMessage"))
     End Sub
 
-    ''' <summary>A payroll receipt through GJZ keeps its payroll fields in gMaestra as GAB and GJM keep them, and is listed under the company, its issuer.</summary>
+    ''' <summary>A payroll receipt through GJZ (its Cancelado column left unbound) keeps its payroll fields in gMaestra as GAB and GJM keep them, and is listed under the company, its issuer.</summary>
     <Fact>
     Public Sub GJZ_StoresAPayrollReceiptsPayrollFields_AndListsItUnderTheCompany()
         Dim a = Guid.NewGuid().ToString().ToUpper, text = IO.File.ReadAllText(WritePayroll(IO.Path.Combine(Environment.CurrentDirectory, "Externos" & a), a, "TUNO800101AB1"))
-        Dim grid = ImportThroughGJZ({Tuple.Create(a & ".xml", text)}).Item1
+        Dim grid = ImportThroughGJZ({Tuple.Create(a & ".xml", text)}, "").Item1
         Assert.Equal({"Importado ok", "BBB010101BBB"}, {grid.Rows(0)("ResultMessage").ToString(), grid.Rows(0)("RFCEmpresa").ToString()})
         Dim stored = New CLS_gMaestraBAL().GetEntityObjectsByUUID(a)
         Assert.Equal({a.Replace("-", "") & "0", "O", "04", "2026-03-15"}, {stored.ClaveNomina, stored.TipoNomina, stored.PeriodicidadPago, stored.FechaPago.ToString("yyyy-MM-dd")})
