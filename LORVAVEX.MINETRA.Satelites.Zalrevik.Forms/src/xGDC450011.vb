@@ -210,8 +210,7 @@ Public Class xGDC450011
             End If
 
         Catch ex As Exception
-
-
+            CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgError = String.Format("Process: {0}", ex.Message)})
         End Try
     End Sub
 
@@ -385,7 +384,7 @@ Public Class xGDC450011
                 If Not IsAutomatic Then
                     MessageBox.Show("No se encontrarón registros para importar", "Información", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 End If
-                CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "HIDELOADING"})
+                CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = If(IsAutomatic, "FINISHED", "HIDELOADING")})
             End If
         Catch ex As Exception
             CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgError = String.Format("ImportXML: {0}", ex.Message)})

@@ -398,6 +398,20 @@ Public Class ImportTests
         Assert.Equal(text, stored.XML)
     End Sub
 
+    ''' <summary>GJZ run automatically closes by itself when the outside table has nothing left to import, and, for several companies without their list (MultiEmpresaConfigTablaExterna.xml), once it has said so.</summary>
+    <Theory>
+    <InlineData("0", "")>
+    <InlineData("1", "Process: CargarConfiguracionMultiempresa")>
+    Public Sub GJZ_Automatic_ClosesByItself(ByVal Multiempresa As String, ByVal Message As String)
+        Dim a = Guid.NewGuid().ToString().ToUpper
+        ImportThroughGJZ({Tuple.Create(a & ".xml", IO.File.ReadAllText(WriteCfdi(IO.Path.Combine(Environment.CurrentDirectory, "Externos" & a), a, "22")))})
+        Dim started = Date.Now
+        ' The watcher leaves the screen open for 60 seconds, so only the screen itself closes it sooner.
+        Dim run = OptionTests.RunClean("GJZ", Function(f) f.GetType().Name = "xGDC450011", {"1", Multiempresa})
+        Assert.True((Date.Now - started).TotalSeconds < 30, String.Join(" || ", run.Seen))
+        Assert.Equal(Message, String.Join("", run.Seen.Where(Function(s) s.StartsWith("MessageBox")).Select(Function(s) s.Split("|"c).Last())))
+    End Sub
+
     ''' <summary>
     ''' GAV and GAV2 scanning the configured folder: each txt layout's receipts are imported once, the layouts go to the processed
     ''' month folder, and a layout whose two receipts are not the company's goes to the error month folder.
