@@ -59,9 +59,8 @@ Partial Public Class CfdiImportForm
                                 Exit Sub
                             End If
 
-                            ' Permission index 5 decides only whether the certification provider
-                            ' is called. Without it the row is still marked cancelled and saved
-                            ' locally by the lines that follow.
+                            ' Permission index 5 allows the call to the certification provider.
+                            ' Without it, or without an acknowledgement, the row is left as it is.
                             If ZalrevikPermissions(5) = True Then
                                 Dim ca As New CFDLib.Bussines.FacturaHandler
                                 Dim param = New String() {gMaestra.uuid}
@@ -74,12 +73,11 @@ Partial Public Class CfdiImportForm
                                 CancelacionAcuse = ca.ComercioDigitalCancelaCFDI(pacCredentials.Username, pacCredentials.Password, gMaestra.XML)
 
                                 ' The acknowledgement is the only record of the provider's answer.
-                                ' The lines after this block set Cancelado to True whether or not
-                                ' a call was made.
                                 gMaestra.AcuseCancelado = CancelacionAcuse
                                 gMaestra.Cancelado = Not (String.IsNullOrEmpty(CancelacionAcuse))
 
                             End If
+                            If Not ZalrevikPermissions(5) OrElse String.IsNullOrEmpty(gMaestra.AcuseCancelado) Then Continue For
 
                             gMaestra.IsValid = False
                             gMaestra.Cancelado = True
