@@ -171,11 +171,11 @@ Partial Public Class CfdiImportForm
                             gMaestra.Informacion = newDataTable.Rows(0)("ResultMessage").ToString.Trim
                             gMaestra.IsValid = CBool(newDataTable.Rows(0)("IsValid"))
 
-                            ' Sign rules before saving: Total and Iva are forced non-negative and
-                            ' Subtotal non-positive. For example, Total -116 becomes 116, Subtotal
-                            ' 100 becomes -100, and Iva -16 becomes 16.
+                            ' Sign rules before saving: Total, Subtotal and Iva are forced
+                            ' non-negative. For example, Total -116 becomes 116, Subtotal -100
+                            ' becomes 100, and Iva -16 becomes 16.
                             gMaestra.Total = If(gMaestra.Total < 0, gMaestra.Total * -1, gMaestra.Total)
-                            gMaestra.Subtotal = If(gMaestra.Subtotal > 0, gMaestra.Subtotal * -1, gMaestra.Subtotal)
+                            gMaestra.Subtotal = If(gMaestra.Subtotal < 0, gMaestra.Subtotal * -1, gMaestra.Subtotal)
                             gMaestra.Iva = If(gMaestra.Iva < 0, gMaestra.Iva * -1, gMaestra.Iva)
 
                             gMaestraBAL.Save(gMaestra, Nothing, Nothing)
@@ -520,10 +520,10 @@ Partial Public Class CfdiImportForm
                                 gMaestra.Informacion = "Documento Válido."
                                 gMaestra.IsValid = True
                             End If
-                            ' Same sign rules as in validation: Total and Iva non-negative,
-                            ' Subtotal non-positive.
+                            ' Same sign rules as in validation: Total, Subtotal and Iva
+                            ' non-negative.
                             gMaestra.Total = If(gMaestra.Total < 0, gMaestra.Total * -1, gMaestra.Total)
-                            gMaestra.Subtotal = If(gMaestra.Subtotal > 0, gMaestra.Subtotal * -1, gMaestra.Subtotal)
+                            gMaestra.Subtotal = If(gMaestra.Subtotal < 0, gMaestra.Subtotal * -1, gMaestra.Subtotal)
                             gMaestra.Iva = If(gMaestra.Iva < 0, gMaestra.Iva * -1, gMaestra.Iva)
 
                             ' Persists the status. The caption changes only when the update
