@@ -134,7 +134,7 @@ Partial Public Class ComprobanteImportForm
                 Finally
                     filesSincePause += 1
                     Me.CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "FOCUSROW", .IntValue = i})
-                    i += 1
+                    i = Me.m_DataSource.Rows.Count
                 End Try
                 ' The totals and the detail list are written back on every pass, including passes
                 ' that failed.
