@@ -132,6 +132,31 @@ Public Class UpdateRulesTests
     End Sub
 
     <Fact>
+    Public Sub ACheckRetriedOnce_EndsTheUpdateOnce()
+        Dim Root = PrepareUpdate(Sub(z)
+                                     Using zip As New ZipFile()
+                                         zip.AddEntry("Demo.exe", "new")
+                                         zip.Save(z)
+                                     End Using
+                                 End Sub)
+        ' Asked whether to retry the check, the user says Yes once, then No.
+        Dim Answers As New Queue(Of DialogResult)({DialogResult.Yes, DialogResult.No})
+        Using Tick As New Windows.Forms.Timer With {.Interval = 150}
+            AddHandler Tick.Tick, Sub()
+                                      Dim Box = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.GetType().Name.Contains("MessageBox") AndAlso f.DialogResult = DialogResult.None)
+                                      If Box IsNot Nothing AndAlso Answers.Count > 0 Then Box.DialogResult = Answers.Dequeue()
+                                  End Sub
+            Tick.Start()
+            Using Wizard As New xCNC280010 With {.SatelliteName = "Demo", .SatelliteVersion = "1.1.0.0", .Result = False}
+                Wizard.unZipFile()
+            End Using
+        End Using
+        Assert.Empty(Answers)
+        AssertStatus(CLS_Process.StatusStepType._Completed, CLS_Process.StepTypeUpdate.DeleteZip)
+        Directory.Delete(Root, True)
+    End Sub
+
+    <Fact>
     Public Sub AnUpdateWhoseZipCannotBeRead_ReplacesNothing()
         Dim Root = PrepareUpdate(Sub(z) File.WriteAllText(z, "not a zip"))
         Using Wizard As New xCNC280010 With {.SatelliteName = "Demo", .SatelliteVersion = "1.1.0.0", .Result = True}

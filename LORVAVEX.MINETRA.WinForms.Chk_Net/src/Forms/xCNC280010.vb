@@ -479,7 +479,9 @@ Public Class xCNC280010
             Dim ChkMessage As String = ""
             If (Result = False) Then
                 If MessageBox.Show(String.Format("El proceso de verificación de [{0}] no terminó correctamente. ¿Desea volver a intentar?{1}{1}{2}", SatelliteName, vbCrLf, ChkMessage), "Pregunta", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+                    progressView.Close()
                     ExecuteCHK()
+                    Exit Sub
                 End If
             End If
             progressView.Close()
