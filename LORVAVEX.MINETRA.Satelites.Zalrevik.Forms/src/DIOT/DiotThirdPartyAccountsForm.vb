@@ -143,6 +143,7 @@ Public Class DiotThirdPartyAccountsForm
     End Sub
 
     Private Sub Save()
+        Dim Transaction As PROCNASA.DataAccess.CLS_SqlCommandWithTransaction = Nothing
         Try
 
             ' BEGIN clears bEnableEvents, so the move buttons do nothing while the rows are being
@@ -150,9 +151,10 @@ Public Class DiotThirdPartyAccountsForm
             Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "BEGIN"})
 
             Dim CuentasTerceros As New BusinessLayer.DIOT.CLS_CuentasTerceros_BAL
+            Transaction = New PROCNASA.DataAccess.CLS_SqlCommandWithTransaction(PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
 
             'Delete all
-            CuentasTerceros.Delete(configInfo.configGeneral.OriginCuentas)
+            CuentasTerceros.Delete(configInfo.configGeneral.OriginCuentas, Transaction)
 
             For index = 0 To dtAccountsSuppliers.Rows.Count - 1
                 ' index is zero-based, so with 10 rows the first message reads "Guardando 1 de
@@ -160,13 +162,17 @@ Public Class DiotThirdPartyAccountsForm
                 Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "SHOWSPLASH", .MssgGral = "Por favor, espere un momento...", .MssgDet = String.Format("Guardando {0} de {1}", index + 1, dtAccountsSuppliers.Rows.Count)})
 
                 Dim info As New EntityObjects.DIOT.CLS_CuentasTerceros_Info With {.NumeroCuenta = dtAccountsSuppliers.Rows(index)("NumeroCuenta"), .Origen = configInfo.configGeneral.OriginCuentas}
-                CuentasTerceros.Save(info)
+                CuentasTerceros.Save(info, Transaction)
             Next
+            Transaction.CommitTransaction()
 
 
             Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "FINISHED", .MssgGral = "Guardado correctamente"})
         Catch ex As Exception
+            Transaction?.RollBackTransaction()
             Callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo() With {.StepCustom = "ERROR", .MssgError = String.Format("Save: {0}", ex.Message)})
+        Finally
+            Transaction?.Dispose()
         End Try
     End Sub
 

@@ -29,12 +29,12 @@ Namespace BusinessLayer.DIOT
         End Function
 
         ''' <summary>Forgets every account chosen for the chart of that origin.</summary>
-        Public Function Delete(ByVal Origen As String) As Integer
-            Return Dal().DeleteByOrigen(Origen)
+        Public Function Delete(ByVal Origen As String, Optional ByVal Transaction As PROCNASA.DataAccess.CLS_SqlCommandWithTransaction = Nothing) As Integer
+            Return Dal().DeleteByOrigen(Origen, Transaction)
         End Function
 
-        Public Function Save(ByVal Info As CLS_CuentasTerceros_Info) As Integer
-            Info.Id = Dal().Insert(Info)
+        Public Function Save(ByVal Info As CLS_CuentasTerceros_Info, Optional ByVal Transaction As PROCNASA.DataAccess.CLS_SqlCommandWithTransaction = Nothing) As Integer
+            Info.Id = Dal().Insert(Info, Transaction)
             Return Info.Id
         End Function
 

@@ -18,13 +18,15 @@ Namespace DataLayer.DIOT
             Return ExecuteDatatable(String.Format("SELECT NUM_DOC, NumeroCuenta, Origen FROM {0} WHERE NUM_DOC > 0 AND Origen = @o ORDER BY NumeroCuenta", Table()), {"@o"}, {Origen})
         End Function
 
-        Public Function DeleteByOrigen(ByVal Origen As String) As Integer
-            Return ExecuteNonQuery(String.Format("UPDATE {0} SET NUM_DOC = NUM_DOC * -1 WHERE NUM_DOC > 0 AND Origen = @o", Table()), {"@o"}, {Origen})
+        Public Function DeleteByOrigen(ByVal Origen As String, Optional ByVal Transaction As PROCNASA.DataAccess.CLS_SqlCommandWithTransaction = Nothing) As Integer
+            Dim sql As String = String.Format("UPDATE {0} SET NUM_DOC = NUM_DOC * -1 WHERE NUM_DOC > 0 AND Origen = @o", Table())
+            If Transaction IsNot Nothing Then Return Transaction.ExecuteNonQuery(sql, {"@o"}, {Origen})
+            Return ExecuteNonQuery(sql, {"@o"}, {Origen})
         End Function
 
-        Public Function Insert(ByVal Info As CLS_CuentasTerceros_Info) As Integer
+        Public Function Insert(ByVal Info As CLS_CuentasTerceros_Info, Optional ByVal Transaction As PROCNASA.DataAccess.CLS_SqlCommandWithTransaction = Nothing) As Integer
             Return Functions.InsertinBook(BookName, New List(Of CLS_FieldValues) From {
-                New CLS_FieldValues("NumeroCuenta", Info.NumeroCuenta), New CLS_FieldValues("Origen", Info.Origen)}, Nothing, ConnectionString)
+                New CLS_FieldValues("NumeroCuenta", Info.NumeroCuenta), New CLS_FieldValues("Origen", Info.Origen)}, Transaction, ConnectionString)
         End Function
 
     End Class
