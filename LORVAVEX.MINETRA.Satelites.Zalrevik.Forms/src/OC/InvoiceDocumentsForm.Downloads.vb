@@ -445,9 +445,9 @@ Namespace OC
                                     Try
 
                                         ' The cancellation receipt is written in place of the
-                                        ' invoice XML; a Nothing AcuseCancelado makes Trim throw,
-                                        ' and the invoice is then reported as having no receipt.
-                                        maestraInfo.XML = maestraInfo.AcuseCancelado
+                                        ' invoice XML; an empty AcuseCancelado is made Nothing, so
+                                        ' Trim throws and the invoice is reported as having no receipt.
+                                        maestraInfo.XML = If(maestraInfo.AcuseCancelado = "", Nothing, maestraInfo.AcuseCancelado)
                                         Dim str As String = maestraInfo.XML.Trim()
                                         ' Whitespace between tags is removed, for example "<a>\n
                                         ' <b>" becomes "<a><b>"; text inside elements is left as
