@@ -715,9 +715,9 @@ Partial Public Class BulkXmlImportForm
                                     ' the last maestra row built.
                                     If String.IsNullOrEmpty(ErrorMessage) Then
                                         rowBitacora.Item("IdgMaestra") = DataAccess.IdMaestra - 1
+                                        BatchImported.Add(rZalrevikValidation)
                                     End If
                                     If String.IsNullOrEmpty(ErrorMessage) Then rZalrevikValidation.Item("ResultMessage") = "Importado ok"
-                                    If String.IsNullOrEmpty(ErrorMessage) Then BatchImported.Add(rZalrevikValidation)
                                     ' NewBitacora is shared by all files. Each field set below
                                     ' replaces the previous file's value, and fields not set
                                     ' here keep what earlier calls left.
